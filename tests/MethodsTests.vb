@@ -1,0 +1,44 @@
+''' <summary>
+''' The date rules the Jobs export rests on, and the settings and encryption round trips.
+''' </summary>
+Public Class MethodsTests
+
+    <Fact>
+    Public Sub WorkingDaysCountMondayToFridayBothEndsIncluded()
+        ' Friday 2026-12-11 to Monday 2026-12-14: Friday and Monday.
+        Assert.Equal(2, clsMethods.GetTotalWorkingDays(#12/11/2026#, #12/14/2026#))
+        Assert.Equal(0, clsMethods.GetTotalWorkingDays(#12/14/2026#, #12/11/2026#))
+    End Sub
+
+    <Fact>
+    Public Sub IsoWeekFollowsThursdayRule()
+        ' 2026-12-31 is a Thursday of ISO week 53; 2024-12-30, a Monday, is in week 1 of 2025.
+        Assert.Equal(53, clsMethods.GetISOWeekOfYear(#12/31/2026#))
+        Assert.Equal(1, clsMethods.GetISOWeekOfYear(#12/30/2024#))
+    End Sub
+
+    <Fact>
+    Public Sub PreviousWeekDayIsInThePreviousWeek()
+        ' From Monday 2026-12-14, the previous Sunday is 2026-12-06 and the previous Friday 2026-12-11.
+        Assert.Equal(#12/6/2026#, clsMethods.GetPreviousWeekDayDate(#12/14/2026#, DayOfWeek.Sunday))
+        Assert.Equal(#12/11/2026#, clsMethods.GetPreviousWeekDayDate(#12/14/2026#, DayOfWeek.Friday))
+    End Sub
+
+    <Fact>
+    Public Sub SettingsFileRoundTrip()
+        Dim strPath As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString(), "settings.xml")
+        Dim objSettings As New clsSettings()
+        objSettings.ConnectionString = "Data Source=127.0.0.1,1433;Initial Catalog=Test"
+        objSettings.SaveSettings(strPath)
+        Assert.Equal(objSettings.ConnectionString, clsSettings.LoadSettings(strPath).ConnectionString)
+    End Sub
+
+    <Fact>
+    Public Sub EncryptionRoundTripNeedsTheSameKey()
+        Dim strCipher As String = New clsEncryption("key one").EncryptData("Password=x;")
+        Assert.NotEqual("Password=x;", strCipher)
+        Assert.Equal("Password=x;", New clsEncryption("key one").DecryptData(strCipher))
+        Assert.ThrowsAny(Of Exception)(Function() New clsEncryption("key two").DecryptData(strCipher))
+    End Sub
+
+End Class
