@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Globals that the screens and data classes read; the start sets them.
 ''' </summary>
-Public Module mdlGlobals
+Public Module mdlDeclaration
 
     ''' <summary>
     ''' The connection string of the program's database, taken from g_AppSettings at start.
