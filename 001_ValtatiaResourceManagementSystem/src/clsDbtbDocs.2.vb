@@ -65,7 +65,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ' 
     ' Returns:    DataRow containing requested fields    
     ' *********************************************************************************
-    Friend Shared Function GetDataRow(guidDocID As Guid) As clsDrtbDocs
+    Friend Overloads Shared Function GetDataRow(guidDocID As Guid) As clsDrtbDocs
 
         Const strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs] WHERE [DocID] = @DocID"
 
@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ' 
     '  Returns: DataTable typed as clsDttbDocs
     ' *********************************************************************************
-    Friend Shared Function GetDataTable() As clsDttbDocs
+    Friend Overloads Shared Function GetDataTable() As clsDttbDocs
 
         Const strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
 
@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ' 
     '  Returns: DataTable typed as clsDttbDocs
     ' *********************************************************************************
-    Friend Shared Function GetDataTableSort(strOrderBy As String) As clsDttbDocs
+    Friend Overloads Shared Function GetDataTableSort(strOrderBy As String) As clsDttbDocs
 
         ' BuildOrderBy is evaluated here, before the Try. An invalid sort raises "Invalid sort
         ' expression" directly, and no database call is made.
@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     '  Returns: DataTable typed as clsDttbDocs
     '  Throws System.ApplicationException
     ' *********************************************************************************
-    Friend Shared Function GetDataTable(ParamArray aspParams() As SqlParameter) As clsDttbDocs
+    Friend Overloads Shared Function GetDataTable(ParamArray aspParams() As SqlParameter) As clsDttbDocs
 
         ' * LOCAL VARIABLES SEGMENT *
         Dim lstWhere As New List(Of String)
@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     '  Returns: DataTable typed as clsDttbDocs
     '  Throws System.ApplicationException
     ' *********************************************************************************
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDttbDocs
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDttbDocs
 
         ' * LOCAL VARIABLES SEGMENT *
         Dim lstWhere As New List(Of String)
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     '  Returns: DataTable typed as clsDttbDocs
     '  Throws System.ApplicationException
     ' *********************************************************************************
-    Friend Shared Function GetDataTableLike(ParamArray aspParams() As SqlParameter) As clsDttbDocs
+    Friend Overloads Shared Function GetDataTableLike(ParamArray aspParams() As SqlParameter) As clsDttbDocs
 
         ' * LOCAL VARIABLES SEGMENT *
         Dim lstWhere As New List(Of String)
@@ -369,7 +369,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     '  Returns: DataTable typed as clsDttbDocs
     '  Throws System.ApplicationException
     ' *********************************************************************************
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDttbDocs
+    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDttbDocs
 
         ' * LOCAL VARIABLES SEGMENT *
         Dim lstWhere As New List(Of String)
@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     '
     '  Throws System.ApplicationException
     ' *********************************************************************************
-    Friend Shared Function GetDataTable(guidDocID As Guid) As clsDttbDocs
+    Friend Overloads Shared Function GetDataTable(guidDocID As Guid) As clsDttbDocs
 
         ' Unlike GetDataRow, an unmatched DocID gives an empty table, not Nothing.
         Const strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs] WHERE [DocID] = @DocID"
@@ -472,7 +472,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     '
     '  Throws System.ApplicationException
     ' *********************************************************************************
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, guidDocID As Guid) As clsDttbDocs
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, guidDocID As Guid) As clsDttbDocs
 
         ' Sorting is still validated and applied even though the filter is on the key column.
         Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs] WHERE [DocID] = @DocID ORDER BY " & BuildOrderBy(strOrderBy)
@@ -513,7 +513,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ' 
     '  Returns: DataSet
     ' *********************************************************************************
-    Friend Shared Function GetDataSet() As clsDstbDocs
+    Friend Overloads Shared Function GetDataSet() As clsDstbDocs
 
         Const strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
 
@@ -553,7 +553,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     '  
     '  Returns: DataSet
     ' *********************************************************************************
-    Friend Shared Function GetDataSetSort(strOrderBy As String) As clsDstbDocs
+    Friend Overloads Shared Function GetDataSetSort(strOrderBy As String) As clsDstbDocs
 
         Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs] ORDER BY " & BuildOrderBy(strOrderBy)
 
@@ -593,7 +593,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     '  Returns: DataSet
     '  Throws System.ApplicationException
     ' *********************************************************************************
-    Friend Shared Function GetDataSet(ParamArray aspParams() As SqlParameter) As clsDstbDocs
+    Friend Overloads Shared Function GetDataSet(ParamArray aspParams() As SqlParameter) As clsDstbDocs
 
         ' * LOCAL VARIABLES SEGMENT *
         Dim lstWhere As New List(Of String)
@@ -645,7 +645,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     '  Returns: DataSet
     '  Throws System.ApplicationException
     ' *********************************************************************************
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDstbDocs
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDstbDocs
 
         ' * LOCAL VARIABLES SEGMENT *
         Dim lstWhere As New List(Of String)
@@ -690,5 +690,1686 @@ Partial Friend NotInheritable Class clsDbtbDocs
 
     End Function
 #End Region
+
+
+#Region " Get one DataTable "
+
+  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbDocs
+    'accepts zero or more filters, in the form of SqlParameters. The order of the SqlParameters
+    'must match the order in which they appear in the method's parameter list. By default,
+    'filters are concatenated with AND in the WHERE clause. If you need OR, code it manually.
+    Try
+      Dim strSQL As String
+      Dim slsParams As New List(Of String) 'required to form the WHERE clause
+      ' Fill matches result columns to the typed table by name. The columns of clsDttbDocs must
+      ' therefore keep the names DocID, DocName, DocData and IsActive; a column renamed only here
+      ' would be added to the table as an extra column rather than filling the typed one.
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
+      Dim sp As SqlParameter 'used to iterate through the params passed into the function.
+      For Each sp In aspParams
+        'confirm that all SqlParameters in the list have names that start with @
+        If Not sp.ParameterName.StartsWith("@") Then
+          ' This throw is inside the Try, so the caller receives it wrapped a second time: an
+          ' ApplicationException whose InnerException is this one.
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
+        End If
+        ' The column name is taken from the parameter name, so a parameter named "@DocName"
+        ' produces "[DocName] = @DocName". A name that is not a tbDocs column only fails when SQL
+        ' Server runs the query, and then arrives wrapped like any other error.
+        slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName) 'add parameter to the where clause
+      Next sp 'process next param in the list
+      ' With no filters, no WHERE clause is added and every row of tbDocs is returned. Filters are
+      ' always combined with AND.
+      If slsParams.Count > 0 Then
+        'build and concatenate the WHERE clause from the list of filters
+        strSQL &= " WHERE " & Join(slsParams.ToArray, " AND ")
+      End If
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+        ' The same SqlParameter objects are attached to this command, and ADO.NET lets a parameter
+        ' belong to only one collection at a time. Disposing the command does not detach them, so
+        ' the caller must create new SqlParameter objects for every call instead of passing the
+        ' same ones again.
+        scCommand.Parameters.AddRange(aspParams)
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+          Dim stbTable As New clsDttbDocs()
+          ' Fill opens the connection if it is closed and closes it again afterwards, but leaves
+          ' an already open connection open. The caller therefore controls the connection's
+          ' lifetime.
+          sdaDataAdapter.Fill(stbTable)
+          ' Returning inside the Using blocks disposes the adapter and command but not the table,
+          ' which keeps its rows without them.
+          Return stbTable
+        End Using
+      End Using
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      ' Every other failure, including a bad parameter name, an unknown column or a rejected sort
+      ' order, surfaces as an ApplicationException with the original exception as InnerException.
+      ' Callers must therefore catch that type, not SqlException.
+      Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+  End Function
+
+  ''' <summary>
+  ''' Same as the filtered GetDataTable, plus an ORDER BY. strOrderBy is required, and Nothing or
+  ''' blank throws, so use GetDataTable when no sort is wanted.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbDocs
+    'accepts zero or more filters, in the form of SqlParameters. The order of the SqlParameters
+    'must match the order in which they appear in the method's parameter list. By default,
+    'filters are concatenated with AND in the WHERE clause. If you need OR, code it manually.
+    Try
+      Dim strSQL As String
+      Dim slsParams As New List(Of String) 'required to form the WHERE clause
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
+      Dim sp As SqlParameter 'used to iterate through the params passed into the function.
+      For Each sp In aspParams
+        'confirm that all SqlParameters in the list have names that start with @
+        If Not sp.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
+        End If
+        slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName) 'add parameter to the where clause
+      Next sp 'process next param in the list
+      If slsParams.Count > 0 Then
+        'build and concatenate the WHERE clause from the list of filters
+        strSQL &= " WHERE " & Join(slsParams.ToArray, " AND ")
+      End If
+      ' The ORDER BY is appended after the WHERE clause, as SQL requires. The check runs after the
+      ' parameter loop, so a bad parameter name is reported first. It also runs before any command
+      ' exists, so a rejected sort order sends nothing to the server.
+      strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+        scCommand.Parameters.AddRange(aspParams)
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+          Dim stbTable As New clsDttbDocs()
+          sdaDataAdapter.Fill(stbTable)
+          Return stbTable
+        End Using
+      End Using
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+  End Function
+
+  ''' <summary>
+  ''' Differs from the filtered GetDataTable only in matching String values with LIKE instead of
+  ''' "=".
+  ''' </summary>
+  Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbDocs
+    '***********************************************************************************
+    'This object takes advantage of the SQL 'LIKE' operator of SQL Server. This allows
+    'you to do pattern matching or 'wildcard' searches, instead of just exact text
+    'matches. There are 4 wildcard characters:
+
+    '% = any string of zero or more characters
+
+    '_ = Underscore. Any single character
+
+    '[ ] any single character within the specified range ([a-f]) or set ([abcdef])
+    ' It requires at least 1 character in the range.
+
+    '[^] any single character not within the specified range ([^a-f]) or set ([^abcdef])
+    ' It requires at least 1 character in the range.
+
+    'Keep in mind that using wildcards at the beginning of the search string will not allow
+    'for the use of any indexes, so large tables will have performance issues. Wildcards at
+    'the end of a search string will allow indexing, so performance will not be affected.
+
+    'For complete information on use of 'LIKE' see SQL Server's Books Online.
+
+    'This function will accept one or more filters, in the form of SqlParameters. As well,
+    'the order of the parameters must match the order in which they appear in the function's
+    'parameter list. LIKE pattern matching applies only to text fields, all other field types
+    'get exact matches. This means that if the field is a text field, and there is no
+    'wildcard, the statement will return an exact match. By default, filters are concatenated
+    'with AND in the WHERE clause, but if you need OR, code it manually.
+    '***********************************************************************************
+    Try
+      '***********************************************************
+      'declare a string that will contain the SQL we are building
+      '***********************************************************
+      Dim strSQL As String
+
+      '***********************************************************
+      'a string list required to create the WHERE clause
+      '***********************************************************
+      Dim slsParams As New List(Of String)
+
+      '***********************************************************
+      'declare a local variable of type SqlParameter
+      'THIS VARIABLE WILL BE USED TO ITERATE THROUGH THE PARAMETERS
+      'WE PASSED IN TO THE FUNCTION.
+      '***********************************************************
+      Dim sp As SqlParameter
+
+      '***********************************************************
+      'begin building the SQL
+      '***********************************************************
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
+
+      '***********************************************************
+      'iterate through the aspParams array of parameters passed
+      'in to the procedure.
+      '***********************************************************
+      For Each sp In aspParams
+
+        '***********************************************************
+        'confirm that all SqlParameters in the list have names that
+        'start with @ - the parameter name should match the field
+        'name in the database exactly - if it is not correct, we
+        'throw an ApplicationException.
+        '***********************************************************
+        If Not sp.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
+        Else
+          'check to see if this is a string field
+          If TypeOf sp.Value Is String Then 'conditional operator used for string fields
+            ' The choice depends on the runtime type of Value, not on SqlDbType. Any String value
+            ' gets LIKE, so "%", "_" and "[" inside it act as wildcards even when no pattern was
+            ' meant: "A_1" also matches "AB1". To match such a character literally, enclose it in
+            ' brackets, as in "A[_]1".
+            slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName) 'add parameter to WHERE clause list
+          Else
+            ' Every non-String value gets "=", including DBNull.Value, and "= NULL" matches no row
+            ' under SQL Server's default ANSI_NULLS setting.
+            slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName) 'add parameter to WHERE clause list
+          End If 'not a string field
+        End If 'found @ in parameter name
+
+        '***********************************************************
+        'process next param in the list
+        'ALL PARAMETERS SHOULD BE FOUND IN THE APARAMS ARRAY
+        '***********************************************************
+      Next sp '(sqlParameter)
+
+      ' With no filters, no WHERE clause is added and every row of tbDocs is returned.
+      If slsParams.Count > 0 Then
+
+        '***********************************************************
+        'build and concatenate the WHERE clause from the list
+        '***********************************************************
+        strSQL &= " WHERE " & Join(slsParams.ToArray, " AND ")
+
+      End If
+      '***********************************************************
+      'Create a SqlCommand object with the SQL statement and the
+      'connection. Both parameters are required.
+      'The Using block handles cleanup in the event of exceptions.
+      'When the Using block exits, it automatically closes and
+      'disposes the scCommand object.
+      '***********************************************************
+
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+        '***********************************************************
+        'Add the passed in query parameters to the SqlCommand object
+        '***********************************************************
+        scCommand.Parameters.AddRange(aspParams)
+
+        '***********************************************************
+        'use a SqlDataAdapter object to fill the DataTable connected
+        'to the SqlDataAdapter with the records in our query.
+        'Again, The Using block handles cleanup automatically when
+        'the block is exited.
+        '***********************************************************
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+
+          '***********************************************************
+          'declare a new instance of our clsTbDocsDatatable for this
+          'class. We will need to do this for every data table we
+          'utilitize in our application
+          '***********************************************************
+          Dim stbTable As New clsDttbDocs()
+
+          '***********************************************************
+          'Fill the data table, then return it to the calling method.
+          '***********************************************************
+          sdaDataAdapter.Fill(stbTable)
+          Return stbTable
+
+        End Using '(SqlDataAdapter)
+
+      End Using '(SqlCommand)
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
+  ''' Same as GetDataTableLike, plus a required ORDER BY checked by CheckOrderBy.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbDocs
+    '***********************************************************************************
+    'This object takes advantage of the SQL 'LIKE' operator of SQL Server. This allows
+    'you to do pattern matching or 'wildcard' searches, instead of just exact text
+    'matches. There are 4 wildcard characters:
+
+    '% = any string Of zero or more characters
+
+    '_ = Underscore. Any single character
+
+    '[ ] any single character within the specified range ([a-f]) Or set ([abcdef])
+    ' It requires at least 1 character in the range.
+
+    '[^] any single character not within the specified range ([^a-f]) Or set ([^abcdef])
+    ' It requires at least 1 character in the range.
+
+    'Keep in mind that using wildcards at the beginning of the search string will not allow
+    'for the use of any indexes, so large tables will have performance issues. Wildcards at
+    'the end of a search string will allow indexing, so performance will not be affected.
+
+    'For complete information on use of 'LIKE' see SQL Server's Books Online.
+
+    'This function will accept one or more filters, in the form of SqlParameters. As well,
+    'the order of the parameters must match the order in which they appear in the function's
+    'parameter list. LIKE pattern matching applies only to text fields, all other field types
+    'get exact matches. This means that if the field is a text field, and there is no
+    'wildcard, the statement will return an exact match. By default, filters are concatenated
+    'with AND in the WHERE clause, but if you need OR, code it manually.
+    '***********************************************************************************
+    Try
+      '***********************************************************
+      'declare a string that will contain the SQL we are building
+      '***********************************************************
+      Dim strSQL As String
+
+      '***********************************************************
+      'a string list required to create the WHERE clause
+      '***********************************************************
+      Dim slsParams As New List(Of String)
+
+      '***********************************************************
+      'declare a local variable of type SqlParameter
+      'THIS VARIABLE WILL BE USED TO ITERATE THROUGH THE PARAMETERS
+      'WE PASSED IN TO THE FUNCTION.
+      '***********************************************************
+      Dim sp As SqlParameter
+
+      '***********************************************************
+      'begin building the SQL
+      '***********************************************************
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
+
+      '***********************************************************
+      'iterate through the aspParams array of parameters passed
+      'in to the procedure.
+      '***********************************************************
+      For Each sp In aspParams
+
+        '***********************************************************
+        'confirm that all SqlParameters in the list have names that
+        'start with @ - the parameter name should match the field
+        'name in the database exactly - if it is not correct, we
+        'throw an ApplicationException.
+        '***********************************************************
+        If Not sp.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
+        Else
+          'check to see if this is a string field
+          If TypeOf sp.Value Is String Then 'conditional operator used for string fields
+            ' String values get LIKE, with the same wildcard rules as in GetDataTableLike.
+            slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName) 'add parameter to WHERE clause list
+          Else
+            slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName) 'add parameter to WHERE clause list
+          End If 'not a string field
+        End If 'found @ in parameter name
+
+        '***********************************************************
+        'process next param in the list
+        'ALL PARAMETERS SHOULD BE FOUND IN THE APARAMS ARRAY
+        '***********************************************************
+      Next sp '(sqlParameter)
+
+      If slsParams.Count > 0 Then
+
+        '***********************************************************
+        'build and concatenate the WHERE clause from the list
+        '***********************************************************
+        strSQL &= " WHERE " & Join(slsParams.ToArray, " AND ")
+
+      End If
+
+      ' The ORDER BY goes after the WHERE clause. It is checked before the command is built, and a
+      ' rejected sort order comes back wrapped in an ApplicationException.
+      strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+
+      '***********************************************************
+      'Create a SqlCommand object with the SQL statement and the
+      'connection. Both parameters are required.
+      'The Using block handles cleanup in the event of exceptions.
+      'When the Using block exits, it automatically closes and
+      'disposes the scCommand object.
+      '***********************************************************
+
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+        '***********************************************************
+        'Add the passed in query parameters to the SqlCommand object
+        '***********************************************************
+        scCommand.Parameters.AddRange(aspParams)
+
+        '***********************************************************
+        'use a SqlDataAdapter object to fill the DataTable connected
+        'to the SqlDataAdapter with the records in our query.
+        'Again, The Using block handles cleanup automatically when
+        'the block is exited.
+        '***********************************************************
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+
+          '***********************************************************
+          'declare a new instance of our clsTbDocsDatatable for this
+          'class. We will need to do this for every data table we
+          'utilitize in our application
+          '***********************************************************
+          Dim stbTable As New clsDttbDocs()
+
+          '***********************************************************
+          'Fill the data table, then return it to the calling method.
+          '***********************************************************
+          sdaDataAdapter.Fill(stbTable)
+          Return stbTable
+
+        End Using '(SqlDataAdapter)
+
+      End Using '(SqlCommand)
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
+  ''' Looks up by the primary key only, so the table holds one row, or none when no document has
+  ''' that id. Callers must check Rows.Count before reading the first row.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal guidDocID As System.Guid) As clsDttbDocs
+    '**********************************************************************************
+    'Only gets one record based on the primary key. This generic overload is often used
+    'in 'Edit' and 'Delete' cases. It requires, at a minimum, that the database table
+    'has a primary key.
+    '**********************************************************************************
+    Try
+      '********************************************************************************
+      'the SQL that will be executed to retreive the data
+      '********************************************************************************
+      Dim strSQL As String
+
+      ' @DocID is filled below from a Guid, which ADO.NET sends as uniqueidentifier.
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs] WHERE [DocID] = @DocID"
+
+      '********************************************************************************
+      'Create a SqlCommand object with the SQL statement and the
+      'connection. Both parameters are required.
+      'The Using block handles cleanup in the event of exceptions.
+      'When the Using block exits, it automatically closes and
+      'disposes the scCommand object.
+      '********************************************************************************
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+
+        '********************************************************************************
+        'Add the primary key parameter to the SqlCommand object's parameter
+        'collection
+        '********************************************************************************
+        scCommand.Parameters.AddWithValue("@DocID", guidDocID)
+
+        '********************************************************************************
+        'use a SqlDataAdapter object to fill the DataTable connected
+        'to the SqlDataAdapter with the records in our query.
+        'Again, The Using block handles cleanup automatically when
+        'the block is exited.
+        '********************************************************************************
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+
+          '********************************************************************************
+          'declare a new instance of our clsTbDocsDatatable for this
+          'class. We will need to do this for every data table we
+          'utilitze in our application
+          '********************************************************************************
+          Dim stbTable As New clsDttbDocs()
+
+          '********************************************************************************
+          'Fill the data table, then return it to the calling method.
+          '********************************************************************************
+          sdaDataAdapter.Fill(stbTable)
+          Return stbTable
+
+        End Using '(SqlDataAdapter)
+
+      End Using '(SqlCommand)
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
+  ''' An ORDER BY cannot change the order of a single row, but the sort text is still checked, so an
+  ''' invalid strOrderBy throws here as well.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal guidDocID As System.Guid) As clsDttbDocs
+    'Only gets one record based on the primary key. This generic overload is often used
+    'in 'Edit' and 'Delete' cases. It requires, at a minimum, that the database table
+    'has a primary key.
+    '********************************************************************************
+
+    Try
+      '********************************************************************************
+      'the SQL that will be executed to retreive the data
+      '********************************************************************************
+      Dim strSQL As String
+
+      ' CheckOrderBy runs while the SQL string is built, before the command is created.
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs] WHERE [DocID] = @DocID ORDER BY " & CheckOrderBy(strOrderBy)
+
+      '********************************************************************************
+      'Create a SqlCommand object with the SQL statement and the
+      'connection. Both parameters are required.
+      'The Using block handles cleanup in the event of exceptions.
+      'When the Using block exits, it automatically closes and
+      'disposes the scCommand object.
+      '********************************************************************************
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+
+        '********************************************************************************
+        'Add the primary key parameter to the SqlCommand object's parameter
+        'collection
+        '********************************************************************************
+        scCommand.Parameters.AddWithValue("@DocID", guidDocID)
+
+        '********************************************************************************
+        'use a SqlDataAdapter object to fill the DataTable connected
+        'to the SqlDataAdapter with the records in our query.
+        'Again, The Using block handles cleanup automatically when
+        'the block is exited.
+        '********************************************************************************
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+
+          '********************************************************************************
+          'declare a new instance of our clsTbDocsDatatable for this
+          'class. We will need to do this for every data table we
+          'utilitze in our application
+          '********************************************************************************
+          Dim stbTable As New clsDttbDocs()
+
+          '********************************************************************************
+          'Fill the data table, then return it to the calling method.
+          '********************************************************************************
+          sdaDataAdapter.Fill(stbTable)
+          Return stbTable
+
+        End Using '(SqlDataAdapter)
+
+      End Using '(SqlCommand)
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+#End Region
+
+#Region " Get one DataSet "
+
+  ''' <summary>
+  ''' A call with only the connection binds to this overload rather than to the ParamArray one
+  ''' below. It returns the same rows as that overload with no filters: all of tbDocs.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDstbDocs
+    Try
+      '********************************************************************************
+      'the SQL that will be executed to retreive the data
+      '********************************************************************************
+      Dim strSQL As String
+
+      ' No WHERE clause, so every row of tbDocs is loaded.
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
+
+      '********************************************************************************
+      'Create a SqlCommand object with the SQL statement and the
+      'connection. Both parameters are required.
+      'The Using block handles cleanup in the event of exceptions.
+      'When the Using block exits, it automatically closes and
+      'disposes the scCommand object.
+      '********************************************************************************
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+
+        '********************************************************************************
+        'use a SqlDataAdapter object to fill the DataTable connected
+        'to the SqlDataAdapter with the records in our query.
+        'Again, The Using block handles cleanup automatically when
+        'the block is exited.
+        '********************************************************************************
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+
+          '********************************************************************************
+          'declare a new instance of our clsTbDocsDataSet for this
+          'class. We will need to do this for every data table we
+          'utilitze in our application
+          '********************************************************************************
+          Dim stbTable As New clsDstbDocs()
+
+          '********************************************************************************
+          'Fill the data table, then return it to the calling method.
+          '********************************************************************************
+          sdaDataAdapter.Fill(stbTable, "tbDocs")
+          Return stbTable
+
+        End Using '(SqlDataAdapter)
+
+      End Using '(SqlCommand)
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      ' Any failure reaches the caller as an ApplicationException with the original as
+      ' InnerException.
+      Throw New ApplicationException("clsDbtbDocs.GetDataSet: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
+  ''' Same as GetDataSet with a required ORDER BY. Nothing or a blank string throws.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDstbDocs
+    Try
+      '********************************************************************************
+      'the SQL that will be executed to retreive the data
+      '********************************************************************************
+      Dim strSQL As String
+
+      ' The sort text is checked before the command is created, so a rejected sort order sends
+      ' nothing to the server.
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs] ORDER BY " & CheckOrderBy(strOrderBy)
+
+      '********************************************************************************
+      'Create a SqlCommand object with the SQL statement and the
+      'connection. Both parameters are required.
+      'The Using block handles cleanup in the event of exceptions.
+      'When the Using block exits, it automatically closes and
+      'disposes the scCommand object.
+      '********************************************************************************
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+
+        '********************************************************************************
+        'use a SqlDataAdapter object to fill the DataTable connected
+        'to the SqlDataAdapter with the records in our query.
+        'Again, The Using block handles cleanup automatically when
+        'the block is exited.
+        '********************************************************************************
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+
+          '********************************************************************************
+          'declare a new instance of our clsTbDocsDataSet for this
+          'class. We will need to do this for every data table we
+          'utilitze in our application
+          '********************************************************************************
+          Dim stbTable As New clsDstbDocs()
+
+          '********************************************************************************
+          'Fill the data table, then return it to the calling method.
+          '********************************************************************************
+          sdaDataAdapter.Fill(stbTable, "tbDocs")
+          Return stbTable
+
+        End Using '(SqlDataAdapter)
+
+      End Using '(SqlCommand)
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataSet: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
+  ''' Filters are exact matches, built from the parameter names in the same way as in GetDataTable.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbDocs
+    'accepts zero or more filters, in the form of SqlParameters. The order of the SqlParameters
+    'must match the order in which they appear in the method's parameter list. By default,
+    'filters are concatenated with AND in the WHERE clause. If you need OR, code it manually.
+
+    Try
+      Dim strSQL As String
+      Dim slsParams As New List(Of String) 'required to form the WHERE clause
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
+      Dim sp As SqlParameter 'used to iterate through the params passed into the function.
+      For Each sp In aspParams
+        'confirm that all SqlParameters in the list have names that start with @
+        If Not sp.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
+        End If
+        slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName) 'add parameter to the where clause
+      Next sp 'process next param in the list
+      If slsParams.Count > 0 Then
+        'build and concatenate the WHERE clause from the list of filters
+        strSQL &= " WHERE " & Join(slsParams.ToArray, " AND ")
+      End If
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+        scCommand.Parameters.AddRange(aspParams)
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+          Dim stbTable As New clsDstbDocs()
+          ' Rows go into the data set's table named "tbDocs". If clsDstbDocs has no table by that
+          ' name, Fill adds a new untyped one, so this name must match the typed table's name.
+          sdaDataAdapter.Fill(stbTable, "tbDocs")
+          Return stbTable
+        End Using
+      End Using
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataSet: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
+  ''' Same as the filtered GetDataSet, plus a required ORDER BY.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbDocs
+    'accepts zero or more filters, in the form of SqlParameters. The order of the SqlParameters
+    'must match the order in which they appear in the method's parameter list. By default,
+    'filters are concatenated with AND in the WHERE clause. If you need OR, code it manually.
+
+    Try
+      Dim strSQL As String
+      Dim slsParams As New List(Of String) 'required to form the WHERE clause
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
+      Dim sp As SqlParameter 'used to iterate through the params passed into the function.
+      For Each sp In aspParams
+        'confirm that all SqlParameters in the list have names that start with @
+        If Not sp.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
+        End If
+        slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName) 'add parameter to the where clause
+      Next sp 'process next param in the list
+      If slsParams.Count > 0 Then
+        'build and concatenate the WHERE clause from the list of filters
+        strSQL &= " WHERE " & Join(slsParams.ToArray, " AND ")
+      End If
+
+      ' The ORDER BY is appended after the WHERE clause. The check runs after the parameter loop,
+      ' so a bad parameter name is reported before a bad sort order.
+      strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+        scCommand.Parameters.AddRange(aspParams)
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+          Dim stbTable As New clsDstbDocs()
+          ' The table name "tbDocs" must match the typed table in clsDstbDocs for the rows to land
+          ' there.
+          sdaDataAdapter.Fill(stbTable, "tbDocs")
+          Return stbTable
+        End Using
+      End Using
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataSet: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
+  ''' Same as GetDataTableLike, except the rows are loaded into the data set's "tbDocs" table.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbDocs
+    '***********************************************************************************
+    'This object takes advantage of the SQL 'LIKE' operator of SQL Server. This allows
+    'you to do pattern matching or 'wildcard' searches, instead of just exact text
+    'matches. There are 4 wildcard characters:
+
+    '% = any string of zero or more characters
+
+    '_ = Underscore. Any single character
+
+    '[ ] any single character within the specified range ([a-f]) or set ([abcdef])
+    ' It requires at least 1 character in the range.
+
+    '[^] any single character not within the specified range ([^a-f]) or set ([^abcdef])
+    ' It requires at least 1 character in the range.
+
+    'Keep in mind that using wildcards at the beginning of the search string will not allow
+    'for the use of any indexes, so large tables will have performance issues. Wildcards at
+    'the end of a search string will allow indexing, so performance will not be affected.
+
+    'For complete information on use of 'LIKE' see SQL Server's Books Online.
+
+    'This function will accept one or more filters, in the form of SqlParameters. As well,
+    'the order of the parameters must match the order in which they appear in the function's
+    'parameter list. LIKE pattern matching applies only to text fields, all other field types
+    'get exact matches. This means that if the field is a text field, and there is no
+    'wildcard, the statement will return an exact match. By default, filters are concatenated
+    'with AND in the WHERE clause, but if you need OR, code it manually.
+    '***********************************************************************************
+    Try
+      '***********************************************************
+      'declare a string that will contain the SQL we are building
+      '***********************************************************
+      Dim strSQL As String
+
+      '***********************************************************
+      'a string list required to create the WHERE clause
+      '***********************************************************
+      Dim slsParams As New List(Of String)
+
+      '***********************************************************
+      'declare a local variable of type SqlParameter
+      'THIS VARIABLE WILL BE USED TO ITERATE THROUGH THE PARAMETERS
+      'WE PASSED IN TO THE FUNCTION.
+      '***********************************************************
+      Dim sp As SqlParameter
+
+      '***********************************************************
+      'begin building the SQL
+      '***********************************************************
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
+
+      '***********************************************************
+      'iterate through the aspParams array of parameters passed
+      'in to the procedure.
+      '***********************************************************
+      For Each sp In aspParams
+
+        '***********************************************************
+        'confirm that all SqlParameters in the list have names that
+        'start with @ - the parameter name should match the field
+        'name in the database exactly - if it is not correct, we
+        'throw an ApplicationException.
+        '***********************************************************
+        If Not sp.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
+        Else
+          'check to see if this is a string field
+          If TypeOf sp.Value Is String Then 'conditional operator used for string fields
+            ' String values get LIKE, so "%", "_" and "[" in them act as wildcards, as in
+            ' GetDataTableLike.
+            slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName) 'add parameter to WHERE clause list
+          Else
+            ' Non-String values, including DBNull.Value, get "=".
+            slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName) 'add parameter to WHERE clause list
+          End If 'not a string field
+        End If 'found @ in parameter name
+
+        '***********************************************************
+        'process next param in the list
+        'ALL PARAMETERS SHOULD BE FOUND IN THE APARAMS ARRAY
+        '***********************************************************
+      Next sp '(sqlParameter)
+
+      If slsParams.Count > 0 Then
+
+        '***********************************************************
+        'build and concatenate the WHERE clause from the list
+        '***********************************************************
+        strSQL &= " WHERE " & Join(slsParams.ToArray, " AND ")
+
+      End If
+      '***********************************************************
+      'Create a SqlCommand object with the SQL statement and the
+      'connection. Both parameters are required.
+      'The Using block handles cleanup in the event of exceptions.
+      'When the Using block exits, it automatically closes and
+      'disposes the scCommand object.
+      '***********************************************************
+
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+        '***********************************************************
+        'Add the passed in query parameters to the SqlCommand object
+        '***********************************************************
+        scCommand.Parameters.AddRange(aspParams)
+
+        '********************************************************************************
+        'use a SqlDataAdapter object to fill the DataTable connected
+        'to the SqlDataAdapter with the records in our query.
+        'Again, The Using block handles cleanup automatically when
+        'the block is exited.
+        '********************************************************************************
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+
+          '********************************************************************************
+          'declare a new instance of our clsTbDocsDataSet for this
+          'class. We will need to do this for every data table we
+          'utilitze in our application
+          '********************************************************************************
+          Dim stbTable As New clsDstbDocs()
+
+          '********************************************************************************
+          'Fill the data table, then return it to the calling method.
+          '********************************************************************************
+          sdaDataAdapter.Fill(stbTable, "tbDocs")
+          Return stbTable
+
+        End Using '(SqlDataAdapter)
+
+      End Using '(SqlCommand)
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataSet: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
+  ''' Same as GetDataSetLike, plus a required ORDER BY.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbDocs
+    '***********************************************************************************
+    'This object takes advantage of the SQL 'LIKE' operator of SQL Server. This allows
+    'you to do pattern matching or 'wildcard' searches, instead of just exact text
+    'matches. There are 4 wildcard characters:
+
+    '% = any string Of zero or more characters
+
+    '_ = Underscore. Any single character
+
+    '[ ] any single character within the specified range ([a-f]) Or set ([abcdef])
+    ' It requires at least 1 character in the range.
+
+    '[^] any single character not within the specified range ([^a-f]) Or set ([^abcdef])
+    ' It requires at least 1 character in the range.
+
+    'Keep in mind that using wildcards at the beginning of the search string will not allow
+    'for the use of any indexes, so large tables will have performance issues. Wildcards at
+    'the end of a search string will allow indexing, so performance will not be affected.
+
+    'For complete information on use of 'LIKE' see SQL Server's Books Online.
+
+    'This function will accept one or more filters, in the form of SqlParameters. As well,
+    'the order of the parameters must match the order in which they appear in the function's
+    'parameter list. LIKE pattern matching applies only to text fields, all other field types
+    'get exact matches. This means that if the field is a text field, and there is no
+    'wildcard, the statement will return an exact match. By default, filters are concatenated
+    'with AND in the WHERE clause, but if you need OR, code it manually.
+    '***********************************************************************************
+
+    Try
+      '***********************************************************
+      'declare a string that will contain the SQL we are building
+      '***********************************************************
+      Dim strSQL As String
+
+      '***********************************************************
+      'a string list required to create the WHERE clause
+      '***********************************************************
+      Dim slsParams As New List(Of String)
+
+      '***********************************************************
+      'declare a local variable of type SqlParameter
+      'THIS VARIABLE WILL BE USED TO ITERATE THROUGH THE PARAMETERS
+      'WE PASSED IN TO THE FUNCTION.
+      '***********************************************************
+      Dim sp As SqlParameter
+
+      '***********************************************************
+      'begin building the SQL
+      '***********************************************************
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs]"
+
+      '***********************************************************
+      'iterate through the aspParams array of parameters passed
+      'in to the procedure.
+      '***********************************************************
+      For Each sp In aspParams
+
+        '***********************************************************
+        'confirm that all SqlParameters in the list have names that
+        'start with @ - the parameter name should match the field
+        'name in the database exactly - if it is not correct, we
+        'throw an ApplicationException.
+        '***********************************************************
+        If Not sp.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
+        Else
+          'check to see if this is a string field
+          If TypeOf sp.Value Is String Then 'conditional operator used for string fields
+            ' String values get LIKE, with the same wildcard rules as in GetDataTableLike.
+            slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName) 'add parameter to WHERE clause list
+          Else
+            slsParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName) 'add parameter to WHERE clause list
+          End If 'not a string field
+        End If 'found @ in parameter name
+
+        '***********************************************************
+        'process next param in the list
+        'ALL PARAMETERS SHOULD BE FOUND IN THE APARAMS ARRAY
+        '***********************************************************
+      Next sp '(sqlParameter)
+
+      If slsParams.Count > 0 Then
+
+        '***********************************************************
+        'build and concatenate the WHERE clause from the list
+        '***********************************************************
+        strSQL &= " WHERE " & Join(slsParams.ToArray, " AND ")
+
+      End If
+
+      ' The ORDER BY goes after the WHERE clause. It is checked before the command is built, and a
+      ' rejected sort order comes back wrapped in an ApplicationException.
+      strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+
+      '***********************************************************
+      'Create a SqlCommand object with the SQL statement and the
+      'connection. Both parameters are required.
+      'The Using block handles cleanup in the event of exceptions.
+      'When the Using block exits, it automatically closes and
+      'disposes the scCommand object.
+      '***********************************************************
+
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+        '***********************************************************
+        'Add the passed in query parameters to the SqlCommand object
+        '***********************************************************
+        scCommand.Parameters.AddRange(aspParams)
+
+        '********************************************************************************
+        'use a SqlDataAdapter object to fill the DataTable connected
+        'to the SqlDataAdapter with the records in our query.
+        'Again, The Using block handles cleanup automatically when
+        'the block is exited.
+        '********************************************************************************
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+
+          '********************************************************************************
+          'declare a new instance of our clsTbDocsDataSet for this
+          'class. We will need to do this for every data table we
+          'utilitze in our application
+          '********************************************************************************
+          Dim stbTable As New clsDstbDocs()
+
+          '********************************************************************************
+          'Fill the data table, then return it to the calling method.
+          '********************************************************************************
+          sdaDataAdapter.Fill(stbTable, "tbDocs")
+          Return stbTable
+
+        End Using '(SqlDataAdapter)
+
+      End Using '(SqlCommand)
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataSet: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
+  ''' Loads at most one row, by primary key. When no document has that id, the "tbDocs" table is
+  ''' empty.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal guidDocID As System.Guid) As clsDstbDocs
+    '**********************************************************************************
+    'Only gets one record based on the primary key. This generic overload is often used
+    'in 'Edit' and 'Delete' cases. It requires, at a minimum, that the database table
+    'has a primary key.
+    '**********************************************************************************
+    Try
+      '********************************************************************************
+      'the SQL that will be executed to retreive the data
+      '********************************************************************************
+      Dim strSQL As String
+
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs] WHERE [DocID] = @DocID"
+
+      '********************************************************************************
+      'Create a SqlCommand object with the SQL statement and the
+      'connection. Both parameters are required.
+      'The Using block handles cleanup in the event of exceptions.
+      'When the Using block exits, it automatically closes and
+      'disposes the scCommand object.
+      '********************************************************************************
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+
+        '********************************************************************************
+        'Add the primary key parameter to the SqlCommand object's parameter
+        'collection
+        '********************************************************************************
+        scCommand.Parameters.AddWithValue("@DocID", guidDocID)
+
+        '********************************************************************************
+        'use a SqlDataAdapter object to fill the DataTable connected
+        'to the SqlDataAdapter with the records in our query.
+        'Again, The Using block handles cleanup automatically when
+        'the block is exited.
+        '********************************************************************************
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+
+          '********************************************************************************
+          'declare a new instance of our clsTbDocsDataSet for this
+          'class. We will need to do this for every data table we
+          'utilitze in our application
+          '********************************************************************************
+          Dim stbTable As New clsDstbDocs()
+
+          '********************************************************************************
+          'Fill the data table, then return it to the calling method.
+          '********************************************************************************
+          sdaDataAdapter.Fill(stbTable, "tbDocs")
+          Return stbTable
+
+        End Using '(SqlDataAdapter)
+
+      End Using '(SqlCommand)
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataSet: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
+  ''' The ORDER BY has no effect on a single row, but an invalid strOrderBy still throws.
+  ''' </summary>
+  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal guidDocID As System.Guid) As clsDstbDocs
+    '**********************************************************************************
+    'Only gets one record based on the primary key. This generic overload is often used
+    'in 'Edit' and 'Delete' cases. It requires, at a minimum, that the database table
+    'has a primary key.
+    '**********************************************************************************
+    Try
+      '********************************************************************************
+      'the SQL that will be executed to retreive the data
+      '********************************************************************************
+      Dim strSQL As String
+
+      ' CheckOrderBy runs before the command is created, so a rejected sort order sends nothing to
+      ' the server.
+      strSQL = "SELECT [DocID], [DocName], [DocData], [IsActive] FROM [tbDocs] WHERE [DocID] = @DocID ORDER BY " & CheckOrderBy(strOrderBy)
+
+      '********************************************************************************
+      'Create a SqlCommand object with the SQL statement and the
+      'connection. Both parameters are required.
+      'The Using block handles cleanup in the event of exceptions.
+      'When the Using block exits, it automatically closes and
+      'disposes the scCommand object.
+      '********************************************************************************
+      Using scCommand As New SqlCommand(strSQL, scConnection)
+
+        '********************************************************************************
+        'Add the primary key parameter to the SqlCommand object's parameter
+        'collection
+        '********************************************************************************
+        scCommand.Parameters.AddWithValue("@DocID", guidDocID)
+
+        '********************************************************************************
+        'use a SqlDataAdapter object to fill the DataTable connected
+        'to the SqlDataAdapter with the records in our query.
+        'Again, The Using block handles cleanup automatically when
+        'the block is exited.
+        '********************************************************************************
+        Using sdaDataAdapter As New SqlDataAdapter(scCommand)
+
+          '********************************************************************************
+          'declare a new instance of our clsTbDocsDataSet for this
+          'class. We will need to do this for every data table we
+          'utilitze in our application
+          '********************************************************************************
+          Dim stbTable As New clsDstbDocs()
+
+          '********************************************************************************
+          'Fill the data table, then return it to the calling method.
+          '********************************************************************************
+          sdaDataAdapter.Fill(stbTable, "tbDocs")
+          Return stbTable
+
+        End Using '(SqlDataAdapter)
+
+      End Using '(SqlCommand)
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw 'don't care about ThreadAbortException
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbtbDocs.GetDataSet: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+#End Region
+
+    ''' <summary>
+    ''' Loads the record whose DocID equals guidDocID into a new typed data set. When no row
+    ''' matches, the set comes back with an empty tbDocs table, not Nothing. There is no transaction
+    ''' argument, so this overload cannot run on a connection that has a pending local transaction,
+    ''' because SqlCommand then requires its Transaction to be set.
+    ''' </summary>
+    Friend Shared Function GetRecord(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                      ByVal guidDocID As System.Guid) As clsDstbDocs
+        Try
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs] " & _
+                                    "WHERE [DocID] = @DocID"
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection)
+
+                scmGet.Parameters.AddWithValue("@DocID", guidDocID)
+
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    Dim dstData As clsDstbDocs = New clsDstbDocs
+                    ' The source table name "tbDocs" makes Fill load the typed table of that name.
+                    ' A different name would make Fill add a new untyped table and leave the typed
+                    ' one empty. Fill opens a closed connection and closes it again, and leaves an
+                    ' open one open.
+                    sdaGet.Fill(dstData, "tbDocs")
+                    GetRecord = dstData
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            ' Rethrown as is so the general handler below does not wrap a thread abort in an
+            ' ApplicationException.
+            Throw
+        Catch ex As Exception
+            ' Every other failure is wrapped with the method and table name, and the original is
+            ' kept as InnerException.
+            Throw New ApplicationException("clsDbtbDocs.GetRecord: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    Friend Shared Function GetRecord(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                      ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
+                                      As clsDstbDocs
+        Try
+            Dim alstWhere As List(Of String) = New List(Of String)
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]"
+
+            For Each spmParam As SqlParameter In aspParams
+                ' Names are checked only for the leading "@". The rest of the name goes between
+                ' brackets as the column and must match a column of tbDocs, or the query fails and
+                ' is wrapped below.
+                If Not spmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
+                                                   spmParam.ParameterName)
+                End If
+                ' Trim removes "@" from both ends of the name, so "@DocID" becomes "DocID".
+                alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & _
+                              spmParam.ParameterName)
+            Next
+            If alstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(alstWhere.ToArray, " AND ")
+            End If
+
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection)
+                ' The caller's own SqlParameter objects are attached to this command, so the same
+                ' instances are both the filter text source and the values sent.
+                scmGet.Parameters.AddRange(aspParams)
+
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    Dim dstData As clsDstbDocs = New clsDstbDocs
+                    sdaGet.Fill(dstData, "tbDocs")
+                    GetRecord = dstData
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetRecord: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Like the equality filter, but a parameter whose Value is a String is compared with LIKE. The
+    ''' caller supplies any wildcards: "%plan%" matches names containing "plan", and a value without
+    ''' wildcards behaves like equality. A parameter with any other value type, including DBNull or
+    ''' Nothing, is still compared with "=".
+    ''' </summary>
+    Friend Shared Function GetRecordLike(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                         ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDstbDocs
+        Try
+            Dim alstWhere As List(Of String) = New List(Of String)
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]"
+
+            For Each spmParam As SqlParameter In aspParams
+                If Not spmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
+                                                   spmParam.ParameterName)
+                End If
+                If TypeOf (spmParam.Value) Is String Then
+                    alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & _
+                                  spmParam.ParameterName)
+                Else
+                    alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & _
+                                  spmParam.ParameterName)
+                End If
+            Next
+            If alstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(alstWhere.ToArray, " AND ")
+            End If
+
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection)
+                scmGet.Parameters.AddRange(aspParams)
+
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    Dim dstData As clsDstbDocs = New clsDstbDocs
+                    sdaGet.Fill(dstData, "tbDocs")
+                    GetRecordLike = dstData
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetRecord: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Returns the first row of the whole table, or Nothing when the table is empty. The query has
+    ''' no ORDER BY, so which row is first is left to SQL Server.
+    ''' </summary>
+    Friend Overloads Shared Function GetDataRow(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                          ByVal stTransaction As SqlTransaction) As clsDrtbDocs
+
+        GetDataRow = Nothing
+        Try
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]"
+            ' The transaction is passed to the command because SqlCommand refuses to execute on a
+            ' connection with a pending local transaction unless the command is enlisted in it.
+            ' Nothing is allowed when there is none.
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    Dim dttData As clsDttbDocs = New clsDttbDocs
+                    Try
+                        sdaGet.Fill(dttData)
+                        If dttData.Rows.Count > 0 Then
+                            ' Only the first row is returned, and further matches are ignored.
+                            GetDataRow = CType(dttData.Rows(0), clsDrtbDocs)
+                        End If
+                    Finally
+                        dttData.Dispose()
+                    End Try
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetDataRow: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The first row matching all equality filters, or Nothing. The filter is built as in
+    ''' GetRecord. With no parameters, this behaves like the overload without a filter.
+    ''' </summary>
+    Friend Overloads Shared Function GetDataRow(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                              ByVal stTransaction As SqlTransaction, _
+                                              ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
+                                              As clsDrtbDocs
+
+        GetDataRow = Nothing
+        Try
+            Dim alstWhere As List(Of String) = New List(Of String)
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]"
+
+            For Each spmParam As SqlParameter In aspParams
+                If Not spmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
+                                                   spmParam.ParameterName)
+                End If
+                alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & _
+                              spmParam.ParameterName)
+            Next
+            If alstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(alstWhere.ToArray, " AND ")
+            End If
+
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
+                scmGet.Parameters.AddRange(aspParams)
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    Dim dttData As clsDttbDocs = New clsDttbDocs
+                    Try
+                        sdaGet.Fill(dttData)
+                        If dttData.Rows.Count > 0 Then
+                            GetDataRow = CType(dttData.Rows(0), clsDrtbDocs)
+                        End If
+                    Finally
+                        dttData.Dispose()
+                    End Try
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetDataRow: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+
+    End Function
+
+    ''' <summary>
+    ''' The first row matching the filters, with LIKE used for string values and "=" for everything
+    ''' else, or Nothing when no row matches.
+    ''' </summary>
+    Friend Shared Function GetDataRowLike(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                          ByVal stTransaction As SqlTransaction, _
+                                          ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
+                                          As clsDrtbDocs
+
+        GetDataRowLike = Nothing
+        Try
+            Dim alstWhere As List(Of String) = New List(Of String)
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]"
+
+            For Each spmParam As SqlParameter In aspParams
+                If Not spmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
+                                                   spmParam.ParameterName)
+                End If
+                If TypeOf (spmParam.Value) Is String Then
+                    alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & _
+                                  spmParam.ParameterName)
+                Else
+                    alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & _
+                                  spmParam.ParameterName)
+                End If
+            Next
+            If alstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(alstWhere.ToArray, " AND ")
+            End If
+
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
+                scmGet.Parameters.AddRange(aspParams)
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    Dim dttData As clsDttbDocs = New clsDttbDocs
+                    Try
+                        sdaGet.Fill(dttData)
+                        If dttData.Rows.Count > 0 Then
+                            GetDataRowLike = CType(dttData.Rows(0), clsDrtbDocs)
+                        End If
+                    Finally
+                        dttData.Dispose()
+                    End Try
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetDataRow: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The row with the given DocID, or Nothing when there is none. It runs inside stTransaction
+    ''' when one is given.
+    ''' </summary>
+    Friend Overloads Shared Function GetDataRow(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                          ByVal stTransaction As SqlTransaction, _
+                          ByVal guidDocID As System.Guid) As clsDrtbDocs
+
+        GetDataRow = Nothing
+        Try
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs] " & _
+                                    "WHERE [DocID] = @DocID"
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
+
+                scmGet.Parameters.AddWithValue("@DocID", guidDocID)
+
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    Dim dttData As clsDttbDocs = New clsDttbDocs
+                    Try
+                        sdaGet.Fill(dttData)
+                        If dttData.Rows.Count > 0 Then
+                            GetDataRow = CType(dttData.Rows(0), clsDrtbDocs)
+                        End If
+                    Finally
+                        dttData.Dispose()
+                    End Try
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetDataRow: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' All rows of tbDocs in one typed table, in no guaranteed order. An empty table means no rows.
+    ''' </summary>
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                        ByVal stTransaction As SqlTransaction) As clsDttbDocs
+        Try
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]"
+
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    GetDataTable = New clsDttbDocs
+                    sdaGet.Fill(GetDataTable)
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Like GetDataTable, but strOrderBy is appended verbatim after ORDER BY. For example,
+    ''' "[DocName] DESC, [DocID]".
+    ''' </summary>
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+                                ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                ByVal stTransaction As SqlTransaction) As clsDttbDocs
+        Try
+            ' The check runs inside the try, so a rejected clause reaches the caller wrapped in a
+            ' second ApplicationException.
+            CheckOrderBy(strOrderBy)
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]" & _
+                                    " ORDER BY " & strOrderBy
+
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    GetDataTableSort = New clsDttbDocs
+                    sdaGet.Fill(GetDataTableSort)
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' All rows matching every equality filter, combined with AND. No parameters returns the whole
+    ''' table.
+    ''' </summary>
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                        ByVal stTransaction As SqlTransaction, _
+                                        ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
+                                        As clsDttbDocs
+        Try
+            Dim alstWhere As List(Of String) = New List(Of String)
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]"
+
+            For Each spmParam As SqlParameter In aspParams
+                If Not spmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
+                                                    spmParam.ParameterName)
+                End If
+                alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & _
+                               spmParam.ParameterName)
+            Next
+            If alstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(alstWhere.ToArray, " AND ")
+            End If
+
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
+                scmGet.Parameters.AddRange(aspParams)
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    GetDataTable = New clsDttbDocs
+                    sdaGet.Fill(GetDataTable)
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Equality filter plus ORDER BY. The WHERE text is built and its parameter names are checked
+    ''' before the order clause is validated.
+    ''' </summary>
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+                                            ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                            ByVal stTransaction As SqlTransaction, _
+                                            ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
+                                            As clsDttbDocs
+        Try
+            Dim alstWhere As List(Of String) = New List(Of String)
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]"
+
+            For Each spmParam As SqlParameter In aspParams
+                If Not spmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
+                                                   spmParam.ParameterName)
+                End If
+                alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & _
+                              spmParam.ParameterName)
+            Next
+            If alstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(alstWhere.ToArray, " AND ")
+            End If
+
+            CheckOrderBy(strOrderBy)
+            ' The order clause is appended after WHERE because SQL Server requires ORDER BY to
+            ' come last.
+            strSQL &= " ORDER BY " & strOrderBy
+
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
+                scmGet.Parameters.AddRange(aspParams)
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    GetDataTableSort = New clsDttbDocs
+                    sdaGet.Fill(GetDataTableSort)
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' All rows matching the filters, with LIKE for string values and "=" for other values.
+    ''' </summary>
+    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                            ByVal stTransaction As SqlTransaction, _
+                                            ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
+                                            As clsDttbDocs
+        Try
+            Dim alstWhere As List(Of String) = New List(Of String)
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]"
+
+            For Each spmParam As SqlParameter In aspParams
+                If Not spmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
+                                                   spmParam.ParameterName)
+                End If
+                If TypeOf (spmParam.Value) Is String Then
+                    alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & _
+                                  spmParam.ParameterName)
+                Else
+                    alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & _
+                                  spmParam.ParameterName)
+                End If
+            Next
+            If alstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(alstWhere.ToArray, " AND ")
+            End If
+
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
+                scmGet.Parameters.AddRange(aspParams)
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    GetDataTableLike = New clsDttbDocs
+                    sdaGet.Fill(GetDataTableLike)
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' LIKE or equality filter as in GetDataTableLike, followed by the validated ORDER BY clause.
+    ''' </summary>
+    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+                                                ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+                                                ByVal stTransaction As SqlTransaction, _
+                                                ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
+                                                As clsDttbDocs
+        Try
+            Dim alstWhere As List(Of String) = New List(Of String)
+            Dim strSQL As String = "SELECT [DocID], [DocName], [DocData], [IsActive] " & _
+                                    "FROM [tbDocs]"
+
+            For Each spmParam As SqlParameter In aspParams
+                If Not spmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
+                                                   spmParam.ParameterName)
+                End If
+                If TypeOf (spmParam.Value) Is String Then
+                    alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & _
+                                  spmParam.ParameterName)
+                Else
+                    alstWhere.Add("[" & spmParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & _
+                                  spmParam.ParameterName)
+                End If
+            Next
+            If alstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(alstWhere.ToArray, " AND ")
+            End If
+
+            CheckOrderBy(strOrderBy)
+            strSQL &= " ORDER BY " & strOrderBy
+
+            Using scmGet As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
+                scmGet.Parameters.AddRange(aspParams)
+                Using sdaGet As SqlDataAdapter = New SqlDataAdapter(scmGet)
+                    GetDataTableLikeSort = New clsDttbDocs
+                    sdaGet.Fill(GetDataTableLikeSort)
+                End Using
+            End Using
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbDocs.GetDataTable: Error retrieving data from table ""tbDocs"": " & ex.Message, ex)
+        End Try
+    End Function
 
 End Class 'clsDbtbDocs 

@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ''' <param name="aspParams">Colection of parameters to get items that match parameters.</param>
     ''' <returns>Data set filled with matching items.</returns>
     ''' <remarks>LIKE parameters are automaticaly detected and handled seted accordingly.</remarks>
-    Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDstbDocs
+    Friend Overloads Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDstbDocs
         ' Builds a WHERE clause from the parameter names and runs it on a new connection opened
         ' from g_strConnectionString. With no parameters there is no WHERE, and every row of
         ' tbDocs comes back. The caller's SqlParameter objects are added to this command. A
@@ -143,7 +143,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ''' <param name="aspParams">Colection of parameters to get items that match parameters.</param>
     ''' <returns>Data set filled with matching items.</returns>
     ''' <remarks>LIKE parameters are automaticaly detected and handled seted accordingly.</remarks>
-    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, _
+    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, _
             ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDstbDocs
         ' Same filtering as GetDataSetLike, followed by an ORDER BY built from strOrderBy.
         ' CheckOrderBy runs before the connection is opened, so a rejected order by string fails
@@ -226,7 +226,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ''' <param name="guidDocID">Document unique ID.</param>
     ''' <returns>Data set filled with items.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataSet( _
+    Friend Overloads Shared Function GetDataSet( _
             ByVal guidDocID As System.Guid) As clsDstbDocs
         ' Selects by DocID with a single parameter. On success it returns a new data set whose
         ' "tbDocs" table is empty when no document has that ID.
@@ -284,7 +284,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ''' <param name="guidDocID">Document unique ID.</param>
     ''' <returns>Data set filled with items ordered by order by string passed to function.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataSetSort( _
+    Friend Overloads Shared Function GetDataSetSort( _
             ByVal strOrderBy As String, _
             ByVal guidDocID As System.Guid) As clsDstbDocs
         ' CheckOrderBy is called while the SQL string is built, before any connection is opened. A
@@ -553,7 +553,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ''' <param name="scConnection">SqlClient.SqlConnection object used for reading data.</param>
     ''' <returns>Row object filled with proper item.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataRow( _
+    Friend Overloads Shared Function GetDataRow( _
             ByVal scConnection As SqlClient.SqlConnection) As clsDrtbDocs
         ' Stays Nothing when the query returns no rows, which is how callers learn that nothing
         ' was found.
@@ -606,7 +606,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ''' <param name="aspParams">Colection of parameters to get items that match parameters.</param>
     ''' <returns>Row object filled with proper item.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataRow( _
+    Friend Overloads Shared Function GetDataRow( _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbDocs
         ' Stays Nothing when no row matches; when several rows match, only the first is kept.
@@ -750,7 +750,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ''' <param name="guidDocID">Document unique ID.</param>
     ''' <returns>Row object filled with proper item.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataRow( _
+    Friend Overloads Shared Function GetDataRow( _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal guidDocID As System.Guid) As clsDrtbDocs
         ' Stays Nothing when no document has this ID.
@@ -803,7 +803,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ''' Gets all items in one table.
     ''' </summary>
     ''' <param name="scConnection">SqlClient.SqlConnection object used for reading data.</param>
-    Friend Shared Function GetDataTable( _
+    Friend Overloads Shared Function GetDataTable( _
             ByVal scConnection As SqlClient.SqlConnection) As clsDttbDocs
         ' Assigned only inside Try. Every catch path throws, so the Return below always has a
         ' table.
@@ -849,7 +849,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     ''' </summary>
     ''' <param name="scConnection">SqlClient.SqlConnection object used for reading data.</param>
     ''' <param name="strOrderBy">String used for ordering data in table.</param>
-    Friend Shared Function GetDataTableSort( _
+    Friend Overloads Shared Function GetDataTableSort( _
             ByVal strOrderBy As String, _
             ByVal scConnection As SqlClient.SqlConnection) As clsDttbDocs
         ' Assigned only inside Try. Every catch path throws, so the Return below always has a

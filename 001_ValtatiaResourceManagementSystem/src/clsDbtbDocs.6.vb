@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
    ''' Fills the typed table with the row whose DocID matches. An unknown id gives an empty table,
    ''' not an error.
    ''' </summary>
-   Friend Shared Function GetDataTable( _
+   Friend Overloads Shared Function GetDataTable( _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction, _
          ByVal guidDocID As System.Guid) As clsDttbDocs
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
 
    End Function
 
-   Friend Shared Function GetDataTableSort( _
+   Friend Overloads Shared Function GetDataTableSort( _
          ByVal strOrderBy As String, _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction, _
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
    ''' <summary>
    ''' Returns every row of tbDocs, including inactive ones, in a table named "tbDocs".
    ''' </summary>
-   Friend Shared Function GetDataSet( _
+   Friend Overloads Shared Function GetDataSet( _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction) As clsDstbDocs
 
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
 
    End Function
 
-   Friend Shared Function GetDataSetSort( _
+   Friend Overloads Shared Function GetDataSetSort( _
          ByVal strOrderBy As String, _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction) As clsDstbDocs
@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
    ''' Builds one equality test per parameter and joins them with AND. No parameters means no WHERE
    ''' clause, so all rows come back.
    ''' </summary>
-   Friend Shared Function GetDataSet( _
+   Friend Overloads Shared Function GetDataSet( _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction, _
          ByVal ParamArray aspParams() As SqlParameter) As clsDstbDocs
@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
    ''' Same filtering as GetDataSet with parameters. The validated sort is appended after the WHERE
    ''' clause.
    ''' </summary>
-   Friend Shared Function GetDataSetSort( _
+   Friend Overloads Shared Function GetDataSetSort( _
          ByVal strOrderBy As String, _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction, _
@@ -339,7 +339,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
    ''' String values are compared with LIKE, so the caller supplies wildcards such as "Rep%". Other
    ''' values use equality.
    ''' </summary>
-   Friend Shared Function GetDataSetLike( _
+   Friend Overloads Shared Function GetDataSetLike( _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction, _
          ByVal ParamArray aspParams() As SqlParameter) As clsDstbDocs
@@ -400,7 +400,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
    ''' <summary>
    ''' Like GetDataSetLike, with a validated ORDER BY appended after the filter.
    ''' </summary>
-   Friend Shared Function GetDataSetLikeSort( _
+   Friend Overloads Shared Function GetDataSetLikeSort( _
          ByVal strOrderBy As String, _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction, _
@@ -466,7 +466,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
    ''' <summary>
    ''' Returns the matching row in the typed dataset rather than in a bare typed table.
    ''' </summary>
-   Friend Shared Function GetDataSet( _
+   Friend Overloads Shared Function GetDataSet( _
          ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal guidDocID As System.Guid) As clsDstbDocs
 
       Const _strSQL As String = "SELECT " & _

@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' <param name="scConnection">The connection object - it must already be connected to the database.</param>
     ''' <exception cref="System.ApplicationException">If there is an error inserting the record (exception inherits from ApplicationException).</exception>
     ''' <remarks>Auto-generated.</remarks>
-    Friend Shared Sub Insert(ByVal scConnection As SqlConnection, _
+    Friend Overloads Shared Sub Insert(ByVal scConnection As SqlConnection, _
         ByVal guidJobStageID As System.Guid, ByVal guidJobID As System.Nullable(Of System.Guid), ByVal intStageNo As System.Nullable(Of Integer), ByVal strRigName As String, _
         ByVal intManpower As System.Nullable(Of Integer), ByVal intProbability As System.Nullable(Of Integer), ByVal dtStartDate As System.Nullable(Of Date), ByVal dtFinishDate As System.Nullable(Of Date), ByVal strJobStatus As String, _
         ByVal decBudgetSale As System.Nullable(Of Decimal), ByVal decBudgetMargin As System.Nullable(Of Decimal), ByVal decBudgetPercent As System.Nullable(Of Decimal), ByVal decFCSale As System.Nullable(Of Decimal), ByVal decFCMargin As System.Nullable(Of Decimal), _
@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' <returns>The new JobStageID.</returns>
     ''' <exception cref="System.ApplicationException">If there is an error inserting the record (exception inherits from ApplicationException).</exception>
     ''' <remarks>Auto-generated.</remarks>
-    Friend Shared Function Insert(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+    Friend Overloads Shared Function Insert(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
         ByVal guidJobID As System.Nullable(Of System.Guid), ByVal intStageNo As System.Nullable(Of Integer), ByVal strRigName As String, _
         ByVal intManpower As System.Nullable(Of Integer), ByVal intProbability As System.Nullable(Of Integer), ByVal dtStartDate As System.Nullable(Of Date), ByVal dtFinishDate As System.Nullable(Of Date), ByVal strJobStatus As String, _
         ByVal decBudgetSale As System.Nullable(Of Decimal), ByVal decBudgetMargin As System.Nullable(Of Decimal), ByVal decBudgetPercent As System.Nullable(Of Decimal), ByVal decFCSale As System.Nullable(Of Decimal), ByVal decFCMargin As System.Nullable(Of Decimal), _
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' <param name="guidJobStageID">The value for the JobStageID field.</param>
     ''' <exception cref="System.ApplicationException">If there is an error inserting the record (exception inherits from ApplicationException).</exception>
     ''' <remarks>Auto-generated.</remarks>
-    Friend Shared Sub Insert(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+    Friend Overloads Shared Sub Insert(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
         ByVal guidJobStageID As System.Guid, ByVal guidJobID As System.Nullable(Of System.Guid), ByVal intStageNo As System.Nullable(Of Integer), ByVal strRigName As String, _
         ByVal intManpower As System.Nullable(Of Integer), ByVal intProbability As System.Nullable(Of Integer), ByVal dtStartDate As System.Nullable(Of Date), ByVal dtFinishDate As System.Nullable(Of Date), ByVal strJobStatus As String, _
         ByVal decBudgetSale As System.Nullable(Of Decimal), ByVal decBudgetMargin As System.Nullable(Of Decimal), ByVal decBudgetPercent As System.Nullable(Of Decimal), ByVal decFCSale As System.Nullable(Of Decimal), ByVal decFCMargin As System.Nullable(Of Decimal), _

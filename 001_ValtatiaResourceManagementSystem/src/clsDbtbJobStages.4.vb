@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' <summary>
     ''' Get the first record in the table
     ''' </summary>
-    Friend Shared Function GetDataRow() As clsDrtbJobStages
+    Friend Overloads Shared Function GetDataRow() As clsDrtbJobStages
 
         Dim drResult As clsDrtbJobStages = Nothing
         Dim strQuery As String
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' Get the first record matching the parameters
     ''' </summary>
     ''' <param name="aspParams">Parameters to filter on</param>
-    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbJobStages
+    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbJobStages
 
         Dim drResult As clsDrtbJobStages = Nothing
         Dim lstrWhereList As List(Of String)
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' Get the first record matching the parameters (string parameters are matched with LIKE)
     ''' </summary>
     ''' <param name="aspParams">Parameters to filter on</param>
-    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbJobStages
+    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbJobStages
 
         Dim drResult As clsDrtbJobStages = Nothing
         Dim lstrWhereList As List(Of String)
@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' Get the record with the given ID
     ''' </summary>
     ''' <param name="guidJobStageID">ID of the record</param>
-    Friend Shared Function GetDataRow(ByVal guidJobStageID As System.Guid) As clsDrtbJobStages
+    Friend Overloads Shared Function GetDataRow(ByVal guidJobStageID As System.Guid) As clsDrtbJobStages
 
         Dim drResult As clsDrtbJobStages = Nothing
         Dim strQuery As String
@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' <summary>
     ''' Get all records in the table
     ''' </summary>
-    Friend Shared Function GetDataTable() As clsDttbJobStages
+    Friend Overloads Shared Function GetDataTable() As clsDttbJobStages
 
         Dim dtResult As clsDttbJobStages
         Dim strQuery As String
@@ -302,7 +302,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' Get all records in the table, sorted
     ''' </summary>
     ''' <param name="strOrderBy">Sort expression</param>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDttbJobStages
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDttbJobStages
 
         Dim dtResult As clsDttbJobStages
         Dim strQuery As String
@@ -342,7 +342,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' Get all records matching the parameters
     ''' </summary>
     ''' <param name="aspParams">Parameters to filter on</param>
-    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbJobStages
+    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbJobStages
 
         Dim dtResult As clsDttbJobStages
         Dim lstrWhereList As List(Of String)
@@ -391,7 +391,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' </summary>
     ''' <param name="strOrderBy">Sort expression</param>
     ''' <param name="aspParams">Parameters to filter on</param>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbJobStages
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbJobStages
 
         Dim dtResult As clsDttbJobStages
         Dim lstrWhereList As List(Of String)
@@ -441,7 +441,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' Get all records matching the parameters (string parameters are matched with LIKE)
     ''' </summary>
     ''' <param name="aspParams">Parameters to filter on</param>
-    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbJobStages
+    Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbJobStages
 
         Dim dtResult As clsDttbJobStages
         Dim lstrWhereList As List(Of String)
@@ -494,7 +494,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' </summary>
     ''' <param name="strOrderBy">Sort expression</param>
     ''' <param name="aspParams">Parameters to filter on</param>
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbJobStages
+    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbJobStages
 
         Dim dtResult As clsDttbJobStages
         Dim lstrWhereList As List(Of String)

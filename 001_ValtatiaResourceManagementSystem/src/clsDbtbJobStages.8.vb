@@ -707,4 +707,130 @@ Partial Friend NotInheritable Class clsDbtbJobStages
         End If
     End Sub
 
+#Region "Forward schedule methods"
+
+    ''' <summary>
+    ''' Active stages of active jobs that are still running on or after dtFrom (FinishDate on or
+    ''' after dtFrom), with their job and rig: JobStageID, JobID, RigID, JobCode, TenderNumber,
+    ''' JobName, RegionName, LocationName, Probability, Manpower, StartDate, FinishDate, FCSale
+    ''' and FCMargin, ordered by StartDate.
+    ''' </summary>
+    ''' <param name="dtFrom">The first day of the schedule.</param>
+    ''' <returns>An untyped DataTable, empty when no stage qualifies.</returns>
+    ''' <remarks>The Jobs export (frmJobsView1.ExportToExcel) draws these stages per rig.</remarks>
+    Friend Overloads Shared Function GetJobStages(ByVal dtFrom As Date) As DataTable
+
+        Dim strSQL As String = GetJobStagesSelect() & _
+                               " AND js.[FinishDate] >= @FromDate" & _
+                               " ORDER BY js.[StartDate] ASC, js.[StageNo] ASC"
+
+        Try
+            Using scConnection As New SqlConnection(g_strConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlCommand(strSQL, scConnection)
+                    scCommand.Parameters.Add("@FromDate", SqlDbType.DateTime).Value = dtFrom
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
+                        Dim dtResult As New DataTable("tbJobStages")
+                        sdaAdapter.Fill(dtResult)
+                        Return dtResult
+                    End Using
+                End Using
+            End Using
+        Catch ex As System.Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbJobStages.GetJobStages: Error retrieving data from table ""tbJobStages"": " & ex.Message, ex)
+        End Try
+
+    End Function
+
+    ''' <summary>
+    ''' Active stages of active jobs that overlap the period dtStart..dtEnd (the stage starts on
+    ''' or before dtEnd and finishes on or after dtStart), with the same columns and order as
+    ''' GetJobStages(dtFrom).
+    ''' </summary>
+    ''' <param name="dtStart">The first moment of the period.</param>
+    ''' <param name="dtEnd">The last moment of the period.</param>
+    ''' <returns>An untyped DataTable, empty when no stage qualifies.</returns>
+    ''' <remarks>The FC sale and margin totals (frmJobsView1.CalculateFCSaleMargin) read these.</remarks>
+    Friend Overloads Shared Function GetJobStages(ByVal dtStart As Date, ByVal dtEnd As Date) As DataTable
+
+        Dim strSQL As String = GetJobStagesSelect() & _
+                               " AND js.[StartDate] <= @EndDate AND js.[FinishDate] >= @StartDate" & _
+                               " ORDER BY js.[StartDate] ASC, js.[StageNo] ASC"
+
+        Try
+            Using scConnection As New SqlConnection(g_strConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlCommand(strSQL, scConnection)
+                    scCommand.Parameters.Add("@StartDate", SqlDbType.DateTime).Value = dtStart
+                    scCommand.Parameters.Add("@EndDate", SqlDbType.DateTime).Value = dtEnd
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
+                        Dim dtResult As New DataTable("tbJobStages")
+                        sdaAdapter.Fill(dtResult)
+                        Return dtResult
+                    End Using
+                End Using
+            End Using
+        Catch ex As System.Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbJobStages.GetJobStages: Error retrieving data from table ""tbJobStages"": " & ex.Message, ex)
+        End Try
+
+    End Function
+
+    ''' <summary>
+    ''' The SELECT shared by both GetJobStages overloads, ending in its WHERE clause so that each
+    ''' overload appends its own date conditions. FC sale and margin fall back to the budget
+    ''' figures when they are NULL, as they do in the Jobs screen. The job's location is the
+    ''' tbLocations row whose StreetAddress2 is the job's Address2 (the Site Address 2 that the
+    ''' Jobs screen picks from tbLocations); grouping keeps one row per stage.
+    ''' </summary>
+    Private Shared Function GetJobStagesSelect() As String
+
+        Return "SELECT js.[JobStageID], js.[JobID], js.[RigID], j.[JobCode], j.[TenderNumber], j.[JobName], j.[RegionName]," & _
+               " l.[LocationName], js.[Probability], js.[Manpower], js.[StartDate], js.[FinishDate]," & _
+               " COALESCE(js.[FCSale], js.[BudgetSale]) AS [FCSale], COALESCE(js.[FCMargin], js.[BudgetMargin]) AS [FCMargin]" & _
+               " FROM [tbJobStages] AS js" & _
+               " INNER JOIN [tbJobs] AS j ON js.[JobID] = j.[JobID]" & _
+               " LEFT OUTER JOIN (SELECT [StreetAddress2], MIN([LocationName]) AS [LocationName] FROM [tbLocations] GROUP BY [StreetAddress2]) AS l" & _
+               " ON j.[Address2] = l.[StreetAddress2]" & _
+               " WHERE js.[IsActive] = 1 AND j.[IsActive] = 1"
+
+    End Function
+
+#End Region
+
+#Region "Delete"
+
+    ''' <summary>
+    ''' Deletes the record in the "tbJobStages" table matching the primary key field. An ID that
+    ''' matches no row deletes nothing and raises no error.
+    ''' </summary>
+    ''' <param name="guidJobStageID">The Job Stage ID.</param>
+    ''' <remarks>Throws an ApplicationException containing the error message.</remarks>
+    Friend Shared Sub Delete(ByVal guidJobStageID As Guid)
+
+        Const strSQL As String = "DELETE FROM [tbJobStages] WHERE [JobStageID] = @JobStageID"
+
+        Try
+            Using scConnection As New SqlConnection(g_strConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlCommand(strSQL, scConnection)
+                    scCommand.Parameters.Add("@JobStageID", SqlDbType.UniqueIdentifier).Value = guidJobStageID
+                    scCommand.ExecuteNonQuery()
+                End Using
+                scConnection.Close()
+            End Using
+        Catch ex As System.Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbJobStages.Delete: Error deleting data from table ""tbJobStages"": " & ex.Message, ex)
+        End Try
+
+    End Sub
+
+#End Region
+
 End Class

@@ -121,7 +121,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataTable Method - No filter.
 
-    Friend Shared Function GetDataTable() As clsDttbJobStatus
+    Friend Overloads Shared Function GetDataTable() As clsDttbJobStatus
 
         ' Left unassigned; every failure path throws, so the Return only runs after Fill has
         ' loaded the new table.
@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataTableSort Method - No filter but sorted by input string.
 
-    Friend Shared Function GetDataTableSort(strOrderBy As String) As clsDttbJobStatus
+    Friend Overloads Shared Function GetDataTableSort(strOrderBy As String) As clsDttbJobStatus
 
         Dim dttbJobStatus As clsDttbJobStatus
 
@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataTable Method - Dynamic filters.
 
-    Friend Shared Function GetDataTable(ParamArray aspParams() As SqlParameter) As clsDttbJobStatus
+    Friend Overloads Shared Function GetDataTable(ParamArray aspParams() As SqlParameter) As clsDttbJobStatus
 
         Dim dttbJobStatus As clsDttbJobStatus
 
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataTableSort Method - Dynamic filters but sorted by input string.
 
-    Friend Shared Function GetDataTableSort(strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDttbJobStatus
+    Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDttbJobStatus
 
         Dim dttbJobStatus As clsDttbJobStatus
 
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataTableLike Method - Dynamic filters using LIKE operator.
 
-    Friend Shared Function GetDataTableLike(ParamArray aspParams() As SqlParameter) As clsDttbJobStatus
+    Friend Overloads Shared Function GetDataTableLike(ParamArray aspParams() As SqlParameter) As clsDttbJobStatus
 
         Dim dttbJobStatus As clsDttbJobStatus
 
@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataTableLikeSort Method - Dynamic filters using LIKE operator but sorted by input string.
 
-    Friend Shared Function GetDataTableLikeSort(strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDttbJobStatus
+    Friend Overloads Shared Function GetDataTableLikeSort(strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDttbJobStatus
 
         Dim dttbJobStatus As clsDttbJobStatus
 
@@ -379,7 +379,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataTable Method - Primary key filter (JobStatusID).
 
-    Friend Shared Function GetDataTable(ByVal guidJobStatusID As Guid) As clsDttbJobStatus
+    Friend Overloads Shared Function GetDataTable(ByVal guidJobStatusID As Guid) As clsDttbJobStatus
 
         Dim dttbJobStatus As clsDttbJobStatus
 
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataTableSort Method - Primary key filter (JobStatusID) but sorted by input string.
 
-    Friend Shared Function GetDataTableSort(strOrderBy As String, ByVal guidJobStatusID As Guid) As clsDttbJobStatus
+    Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, ByVal guidJobStatusID As Guid) As clsDttbJobStatus
 
         Dim dttbJobStatus As clsDttbJobStatus
 
@@ -454,7 +454,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataSet Method - No filter.
 
-    Friend Shared Function GetDataSet() As clsDstbJobStatus
+    Friend Overloads Shared Function GetDataSet() As clsDstbJobStatus
 
         Dim dstbJobStatus As clsDstbJobStatus
 
@@ -491,7 +491,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataSetSort Method - No filter but sorted by input string.
 
-    Friend Shared Function GetDataSetSort(strOrderBy As String) As clsDstbJobStatus
+    Friend Overloads Shared Function GetDataSetSort(strOrderBy As String) As clsDstbJobStatus
 
         Dim dstbJobStatus As clsDstbJobStatus
 
@@ -527,7 +527,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 
     '   GetDataSet Method - Dynamic filters.
 
-    Friend Shared Function GetDataSet(ParamArray aspParams() As SqlParameter) As clsDstbJobStatus
+    Friend Overloads Shared Function GetDataSet(ParamArray aspParams() As SqlParameter) As clsDstbJobStatus
 
         Dim dstbJobStatus As clsDstbJobStatus
 

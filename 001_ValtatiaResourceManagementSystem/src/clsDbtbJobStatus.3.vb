@@ -25,7 +25,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' The original exception is included.
     ''' </exception>
     ''' </exceptions>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDstbJobStatus
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDstbJobStatus
 
         ' Every SqlParameter in aspParams is attached to the command built below. A SqlParameter
         ' can belong to only one command's parameter collection, so pass new parameter objects on
@@ -126,7 +126,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' The original exception is included.
     ''' </exception>
     ''' </exceptions>
-    Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDstbJobStatus
+    Friend Overloads Shared Function GetDataSetLike(ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDstbJobStatus
 
         ' No ORDER BY is added here, so rows arrive in whatever order SQL Server returns them. The
         ' same one-collection rule for SqlParameter objects applies to aspParams.
@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' The original exception is included.
     ''' </exception>
     ''' </exceptions>
-    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDstbJobStatus
+    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDstbJobStatus
 
         ' This combines the LIKE rules with a required sort. ValidateOrderBy runs before the
         ' connection opens, so a bad sort string fails without a database call.
@@ -304,7 +304,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' Thrown when a SqlException or another Exception has been thrown. 
     ''' The original exception is included.
     ''' </exceptions>
-    Friend Shared Function GetDataSet(ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
+    Friend Overloads Shared Function GetDataSet(ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
 
         ' AddWithValue infers a uniqueidentifier parameter from the Guid. The data set holds every
         ' row with this JobStatusID and is empty when there is none.
@@ -369,7 +369,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' Thrown when a SqlException or another Exception has been thrown. 
     ''' The original exception is included.
     ''' </exceptions>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
 
         ' Here ValidateOrderBy runs after the connection has been opened. An invalid sort string
         ' therefore fails while the connection is open, and the Using block closes it on the way
@@ -467,7 +467,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' Thrown when a SqlException or another Exception has been thrown. 
     ''' The original exception is included.
     ''' </exceptions>
-    Friend Shared Function GetRecord(ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
+    Friend Overloads Shared Function GetRecord(ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
 
         ' Despite its name, this returns the same data set as GetDataSet for this key, not a
         ' single row. Read the first row of table "tbJobStatus" to get the record.
@@ -530,7 +530,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' The original exception is included.
     ''' </exception>
     ''' </exceptions>
-    Friend Shared Function GetRecord(ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDstbJobStatus
+    Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDstbJobStatus
 
         ' All matching rows are returned, not just one, and with no parameters that means the
         ' whole table. The same one-collection rule for SqlParameter objects applies.

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' </summary>
 	''' <param name="scConnection">Required SqlConnection. Must be initialised before calling the method and closed when finished.</param>
 	''' <returns>Typed DataTable containing data requested.</returns>
-	Friend Shared Function GetDataTable( _
+	Friend Overloads Shared Function GetDataTable( _
 	 ByVal scConnection As SqlConnection _
 	 ) As clsDttbJobStatus
 
@@ -52,7 +52,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <param name="strOrderBy">String containing column and order to sort by, e.g. "[CustomerName] DESC, [CustomerCode] ASC".</param>
 	''' <param name="scConnection">Required SqlConnection. Must be initialised before calling the method and closed when finished.</param>
 	''' <returns>Typed DataTable containing data requested.</returns>
-	Friend Shared Function GetDataTableSort( _
+	Friend Overloads Shared Function GetDataTableSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection _
 	 ) As clsDttbJobStatus
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <param name="scConnection">Required SqlConnection. Must be initialised before calling the method and closed when finished.</param>
 	''' <param name="aspParams">Optional ParamArray of SqlParameters as input parameters.</param>
 	''' <returns>Typed DataTable containing data requested.</returns>
-	Friend Shared Function GetDataTable( _
+	Friend Overloads Shared Function GetDataTable( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	 ) As clsDttbJobStatus
@@ -148,7 +148,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <param name="scConnection">Required SqlConnection. Must be initialised before calling the method and closed when finished.</param>
 	''' <param name="aspParams">Optional ParamArray of SqlParameters as input parameters.</param>
 	''' <returns>Typed DataTable containing data requested.</returns>
-	Friend Shared Function GetDataTableSort( _
+	Friend Overloads Shared Function GetDataTableSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <returns>Typed DataTable containing data requested.</returns>
 	''' <remarks>If string values are included in the parameter array they will be used as LIKE comparisons, 
 	''' otherwise elements are handled as standard equals (=) comparisons.</remarks>
-	Friend Shared Function GetDataTableLike( _
+	Friend Overloads Shared Function GetDataTableLike( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	 ) As clsDttbJobStatus
@@ -262,7 +262,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <returns>Typed DataTable containing data requested.</returns>
 	''' <remarks>If string values are included in the parameter array they will be used as LIKE comparisons, 
 	''' otherwise elements are handled as standard equals (=) comparisons.</remarks>
-	Friend Shared Function GetDataTableLikeSort( _
+	Friend Overloads Shared Function GetDataTableLikeSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
@@ -319,7 +319,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <param name="scConnection">Required SqlConnection. Must be initialised before calling the method and closed when finished.</param>
 	''' <param name="guidJobStatusID">guidJobStatusID column value to filter by.</param>
 	''' <returns>Typed DataTable containing data requested.</returns>
-	Friend Shared Function GetDataTable( _
+	Friend Overloads Shared Function GetDataTable( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal guidJobStatusID As Guid _
 	 ) As clsDttbJobStatus
@@ -359,7 +359,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <param name="scConnection">Required SqlConnection. Must be initialised before calling the method and closed when finished.</param>
 	''' <param name="guidJobStatusID">guidJobStatusID column value to filter by.</param>
 	''' <returns>Typed DataTable containing data requested.</returns>
-	Friend Shared Function GetDataTableSort( _
+	Friend Overloads Shared Function GetDataTableSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal guidJobStatusID As Guid _
@@ -397,7 +397,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <returns>Typed DataSet containing data requested.</returns>
 	''' <remarks>Using a typed DataSet with a default table name allows modification of column name in underlying SQL SELECT statement 
 	''' with no change required to the Typed DataSet, Stored Procedure, BLL code, or anything 'upward' from the BLL.</remarks>
-	Friend Shared Function GetDataSet( _
+	Friend Overloads Shared Function GetDataSet( _
 	 ByVal scConnection As SqlConnection _
 	 ) As clsDstbJobStatus
 
@@ -435,7 +435,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <returns>Typed DataSet containing data requested.</returns>
 	''' <remarks>Using a typed DataSet with a default table name allows modification of column name in underlying SQL SELECT statement 
 	''' with no change required to the Typed DataSet, Stored Procedure, BLL code, or anything 'upward' from the BLL.</remarks>
-	Friend Shared Function GetDataSetSort( _
+	Friend Overloads Shared Function GetDataSetSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection _
 	 ) As clsDstbJobStatus
@@ -472,7 +472,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <returns>Typed DataSet containing data requested.</returns>
 	''' <remarks>Using a typed DataSet with a default table name allows modification of column name in underlying SQL SELECT statement 
 	''' with no change required to the Typed DataSet, Stored Procedure, BLL code, or anything 'upward' from the BLL.</remarks>
-	Friend Shared Function GetDataSet( _
+	Friend Overloads Shared Function GetDataSet( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	 ) As clsDstbJobStatus
@@ -522,7 +522,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' <returns>Typed DataSet containing data requested.</returns>
 	''' <remarks>Using a typed DataSet with a default table name allows modification of column name in underlying SQL SELECT statement 
 	''' with no change required to the Typed DataSet, Stored Procedure, BLL code, or anything 'upward' from the BLL.</remarks>
-	Friend Shared Function GetDataSetSort( _
+	Friend Overloads Shared Function GetDataSetSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
@@ -577,7 +577,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' with no change required to the Typed DataSet, Stored Procedure, BLL code, or anything 'upward' from the BLL.
 	''' If string values are included in the parameter array they will be used as LIKE comparisons, 
 	''' otherwise elements are handled as standard equals (=) comparisons.</remarks>
-	Friend Shared Function GetDataSetLike( _
+	Friend Overloads Shared Function GetDataSetLike( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	 ) As clsDstbJobStatus
@@ -635,7 +635,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
 	''' with no change required to the Typed DataSet, Stored Procedure, BLL code, or anything 'upward' from the BLL.
 	''' If string values are included in the parameter array they will be used as LIKE comparisons, 
 	''' otherwise elements are handled as standard equals (=) comparisons.</remarks>
-	Friend Shared Function GetDataSetLikeSort( _
+	Friend Overloads Shared Function GetDataSetLikeSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' </summary>
     ''' <returns>A strongly-typed DataSet containing the results.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
         ' Each call runs a fresh SELECT and returns a new DataSet that the caller owns. Fill
         ' opens the connection if it is closed and closes it again afterwards. A connection
         ' that is already open is left open.
@@ -44,7 +44,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' </summary>
     ''' <returns>A strongly-typed DataSet containing the results.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
         Try
             ' strOrderBy becomes part of the statement text. For example, "[JobStatusName]
             ' DESC" gives "... WHERE [JobStatusID] = @JobStatusID ORDER BY [JobStatusName]
@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' </summary>
     ''' <returns>A strongly-typed DataSet containing the results. The DataSet will contain zero or one records.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
+    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, ByVal guidJobStatusID As System.Guid) As clsDstbJobStatus
         ' This is the same query as GetDataSet. It filters only on JobStatusID.
         Try
             Dim strSQL As String = _
@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' </summary>
     ''' <returns>A strongly-typed DataSet containing the results.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, _
                                      ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDstbJobStatus
         ' Each parameter becomes one equality test against the column whose name matches the
         ' parameter name. The tests are joined with AND.
@@ -386,7 +386,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' </summary>
     ''' <returns>A strongly-typed DataTable containing the results.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDbtbJobStatus.clsDttbJobStatus
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDbtbJobStatus.clsDttbJobStatus
         ' All rows are returned unfiltered, in whatever order SQL Server produces. A new table
         ' is created on each call and owned by the caller.
         Try
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' </summary>
     ''' <returns>A strongly-typed DataTable containing the results.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDbtbJobStatus.clsDttbJobStatus
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDbtbJobStatus.clsDttbJobStatus
         ' All rows are returned, sorted by strOrderBy.
         Try
             ' strOrderBy is inserted as statement text. For example, "[IsActive] DESC,
@@ -449,7 +449,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' </summary>
     ''' <returns>A strongly-typed DataTable containing the results.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
                                      ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDbtbJobStatus.clsDttbJobStatus
         ' Each parameter adds an equality test on the column of the same name, and the tests
         ' are joined with AND. An empty ParamArray returns every row.
@@ -499,7 +499,7 @@ Partial Friend NotInheritable Class clsDbtbJobStatus
     ''' </summary>
     ''' <returns>A strongly-typed DataTable containing the results.</returns>
     ''' <remarks></remarks>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
                                      ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDbtbJobStatus.clsDttbJobStatus
         ' Filters like GetDataTable with parameters, then sorts by strOrderBy. An empty
         ' ParamArray returns every row, sorted.

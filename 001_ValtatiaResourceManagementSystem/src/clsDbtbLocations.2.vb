@@ -529,7 +529,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
     ''' <summary>
     ''' Loads every location, active or not, in server order.
     ''' </summary>
-    Friend Shared Function GetDataTable() As clsDbtbLocations.clsDttbLocations
+    Friend Overloads Shared Function GetDataTable() As clsDbtbLocations.clsDttbLocations
 
         Dim dtbLocations As clsDbtbLocations.clsDttbLocations
         Dim strSQL As String
@@ -574,7 +574,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
     ''' A null strOrderBy fails on Split and an empty one fails validation. Both surface as
     ''' ApplicationException, so there is no unsorted fallback.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDbtbLocations.clsDttbLocations
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDbtbLocations.clsDttbLocations
 
         Dim dtbLocations As clsDbtbLocations.clsDttbLocations
         Dim strSQL As String
@@ -639,7 +639,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
     ''' Uses the same filter rules as GetDataRow with parameters but returns all matching rows.
     ''' An empty result is an empty table, not Nothing.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal ParamArray aspParams As SqlParameter()) As clsDbtbLocations.clsDttbLocations
+    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams As SqlParameter()) As clsDbtbLocations.clsDttbLocations
 
         Dim dtbLocations As clsDbtbLocations.clsDttbLocations
         Dim lstParams As List(Of String)

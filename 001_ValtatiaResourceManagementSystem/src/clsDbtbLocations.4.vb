@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 	''' <para>The ordinal position of the columns in the select statement determines the column position
 	''' in the returned dataset.</para>
 	''' </remarks>
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal guidLocationID As Guid) As clsDstbLocations
+	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal guidLocationID As Guid) As clsDstbLocations
 
 		' The Try also covers creating and opening the connection, so an open failure reaches the
 		' caller as an ApplicationException, with the original kept as InnerException and its
@@ -595,7 +595,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 	''' <para>The ordinal position of the columns in the select statement determines the column position 
 	''' in the returned table.</para>
 	''' </remarks>
-	Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection) As clsDbtbLocations.clsDttbLocations
+	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection) As clsDbtbLocations.clsDttbLocations
 
 		' There is no filter or sort, so row order is whatever the server returns. Fill opens
 		' scConnection only for the call if it is closed, and otherwise leaves it open. Disposal
@@ -645,7 +645,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 	''' <para>The ordinal position of the columns in the select statement determines the column position 
 	''' in the returned table.</para>
 	''' </remarks>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection) As clsDbtbLocations.clsDttbLocations
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection) As clsDbtbLocations.clsDttbLocations
 
 		' Row order comes only from strOrderBy. The connection is used as in GetDataTable, opened
 		' by Fill only when it is closed and never disposed here.
@@ -703,7 +703,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 	''' value type may be checked and corrected as in: aspParams(0).Value = CType(aspParams(0).Value, String)
 	''' </para>
 	''' </remarks>
-	Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbtbLocations.clsDttbLocations
+	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbtbLocations.clsDttbLocations
 
 		' Trim removes every leading and trailing "@", so "@Suburb" and "@@Suburb@" both map to
 		' [Suburb]. The placeholder in the clause keeps the full ParameterName, so it still
@@ -779,7 +779,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 	''' value type may be checked and corrected as in: aspParams(0).Value = CType(aspParams(0).Value, String)
 	''' </para>
 	''' </remarks>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbtbLocations.clsDttbLocations
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbtbLocations.clsDttbLocations
 
 		' The WHERE clause must be appended before ORDER BY, because SQL requires that order. The
 		' sort text is checked only after the parameters have been validated, so a bad parameter
@@ -851,7 +851,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 	''' <para>The ordinal position of the columns in the select statement determines the column position 
 	''' in the returned table.</para>
 	''' </remarks>
-	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbtbLocations.clsDttbLocations
+	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbtbLocations.clsDttbLocations
 
 		' String values use LIKE and others use equality. With no parameters every row is
 		' returned. The parameter objects join this command's collection, so they should not be

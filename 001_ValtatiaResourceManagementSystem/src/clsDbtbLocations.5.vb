@@ -33,7 +33,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataTable filled with the records from the corresponding database table
 		''' </summary>
 		''' <returns>DataTable</returns>
-		Friend Shared Function GetDataTableLikeSort(strOrderBy as String, scConnection As SqlConnection, ParamArray aspParams As SqlParameter()) As clsDttbLocations
+		Friend Overloads Shared Function GetDataTableLikeSort(strOrderBy as String, scConnection As SqlConnection, ParamArray aspParams As SqlParameter()) As clsDttbLocations
 
 			' The '@' check and the ORDER BY check both run inside this Try, so every failure
 			' surfaces as an ApplicationException with the original kept as InnerException. Fill
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataTable filled with the records from the corresponding database table
 		''' </summary>
 		''' <returns>DataTable</returns>
-		Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal guidLocationID As System.Guid) As clsDttbLocations
+		Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal guidLocationID As System.Guid) As clsDttbLocations
 
 			' Filters on the identifier only. An unmatched identifier gives an empty table rather
 			' than an error.
@@ -152,7 +152,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataTable filled with the records from the corresponding database table
 		''' </summary>
 		''' <returns>DataTable</returns>
-		Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal guidLocationID As System.Guid) As clsDttbLocations
+		Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal guidLocationID As System.Guid) As clsDttbLocations
 
 			' SafeOrderBy runs while the SQL string is built, inside the Try, so a rejected ORDER
 			' BY is wrapped like any other retrieval failure. The sort applies only to rows with
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataSet filled with the records from the corresponding database table
 		''' </summary>
 		''' <returns>DataSet</returns>
-		Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDstbLocations
+		Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDstbLocations
 
 			' Fill with the name "tbLocations" puts the rows into the data set's table of that
 			' name. If the set had no such table, Fill would add one.
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataSet filled with the records from the corresponding database table
 		''' </summary>
 		''' <returns>DataSet</returns>
-		Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDstbLocations
+		Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDstbLocations
 
 			' Returns every row of the table in the order given by strOrderBy.
 			Try
@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataSet filled with records from the corresponding database table
 		''' </summary>
 		''' <returns>DataSet</returns>
-		Friend Shared Function GetDataSet(scConnection As SqlConnection, ParamArray aspParams As SqlParameter()) _
+		Friend Overloads Shared Function GetDataSet(scConnection As SqlConnection, ParamArray aspParams As SqlParameter()) _
 			As clsDstbLocations
 
 			' Unlike the Like variants, every parameter here is compared with =, strings included,
@@ -319,7 +319,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataSet filled with records from the corresponding database table
 		''' </summary>
 		''' <returns>DataSet</returns>
-		Friend Shared Function GetDataSetSort(strOrderBy as String, scConnection As SqlConnection, ParamArray aspParams As SqlParameter()) _
+		Friend Overloads Shared Function GetDataSetSort(strOrderBy as String, scConnection As SqlConnection, ParamArray aspParams As SqlParameter()) _
 			As clsDstbLocations
 
 			' Uses the same equality filtering as GetDataSet with parameters, with the checked
@@ -378,7 +378,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataSet filled with records from the corresponding database table
 		''' </summary>
 		''' <returns>DataSet</returns>
-		Friend Shared Function GetDataSetLike(scConnection As SqlConnection, ParamArray aspParams As SqlParameter()) _
+		Friend Overloads Shared Function GetDataSetLike(scConnection As SqlConnection, ParamArray aspParams As SqlParameter()) _
 			As clsDstbLocations
 
 			' Strings go through LIKE and other values through =, as in GetDataTableLikeSort. No
@@ -439,7 +439,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataSet filled with records from the corresponding database table
 		''' </summary>
 		''' <returns>DataSet</returns>
-		Friend Shared Function GetDataSetLikeSort(strOrderBy as String, scConnection As SqlConnection, ParamArray aspParams As SqlParameter()) _
+		Friend Overloads Shared Function GetDataSetLikeSort(strOrderBy as String, scConnection As SqlConnection, ParamArray aspParams As SqlParameter()) _
 			As clsDstbLocations
 
 			' This is the data set form of GetDataTableLikeSort. Strings go through LIKE and other
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataSet filled with the records from the corresponding database table
 		''' </summary>
 		''' <returns>DataSet</returns>
-		Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal guidLocationID As System.Guid) As clsDstbLocations
+		Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal guidLocationID As System.Guid) As clsDstbLocations
 
 			' Runs the same query as GetDataTable with an identifier, with the rows filled into
 			' the set's "tbLocations" table.
@@ -541,7 +541,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		''' Returns a DataSet filled with the records from the corresponding database table
 		''' </summary>
 		''' <returns>DataSet</returns>
-		Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal guidLocationID As System.Guid) As clsDstbLocations
+		Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal guidLocationID As System.Guid) As clsDstbLocations
 
 			' Only rows with this identifier are selected before the checked ORDER BY is applied.
 			Try

@@ -635,4 +635,43 @@ Partial Friend NotInheritable Class clsDbtbLocations
 
 #End Region
 
+#Region "Drop-down Method"
+
+    ''' <summary>
+    ''' Gets the active locations for the site address drop-down of the jobs screen: LocationID,
+    ''' LocationName, StreetAddress2, State and IsActive, sorted by state and then address, so the
+    ''' screen can filter the list by the row's State.
+    ''' </summary>
+    ''' <returns>An untyped DataTable with the five columns above.</returns>
+    Friend Shared Function GetLocation() As DataTable
+
+        Const strSQL As String = "SELECT [LocationID], [LocationName], [StreetAddress2], [State], [IsActive] " & _
+                                 "FROM [tbLocations] WHERE [IsActive] = @IsActive ORDER BY [State] ASC, [StreetAddress2] ASC"
+
+        Dim dtLocations As DataTable
+
+        Try
+            Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
+                    scCommand.Parameters.Add("@IsActive", SqlDbType.Bit).Value = True
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
+                        dtLocations = New DataTable("tbLocations")
+                        sdaAdapter.Fill(dtLocations)
+                    End Using
+                End Using
+                scConnection.Close()
+            End Using
+        Catch exThreadAbort As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbtbLocations.GetLocation: Error retrieving data from table ""tbLocations"": " & ex.Message, ex)
+        End Try
+
+        Return dtLocations
+
+    End Function
+
+#End Region
+
 End Class

@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 	''' Fills a typed DataSet with the rows whose ProductTypeID equals the given Guid. The DataSet
 	''' is empty when nothing matches.
 	''' </summary>
-	Friend Shared Function GetDataSet( _
+	Friend Overloads Shared Function GetDataSet( _
 				ByVal scConnection As SqlConnection, _
 				ByVal guidProductTypeID As System.Guid _
 			) As clsDstbProductTypes
@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 	''' Like GetDataSet, but the rows are sorted by strOrderBy, which must pass IsSafeOrderBy
 	''' because it is appended to the SQL text.
 	''' </summary>
-	Friend Shared Function GetDataSetSort( _
+	Friend Overloads Shared Function GetDataSetSort( _
 				ByVal strOrderBy As String, _
 				ByVal scConnection As SqlConnection, _
 				ByVal guidProductTypeID As System.Guid _
@@ -99,7 +99,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 	''' <summary>
 	''' Same query and result as GetDataSet, by identifier.
 	''' </summary>
-	Friend Shared Function GetRecord( _
+	Friend Overloads Shared Function GetRecord( _
 				ByVal scConnection As SqlConnection, _
 				ByVal guidProductTypeID As System.Guid _
 			) As clsDstbProductTypes
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 	''' <summary>
 	''' Filters by exact equality on every parameter, each named "@" plus a column name.
 	''' </summary>
-	Friend Shared Function GetRecord( _
+	Friend Overloads Shared Function GetRecord( _
 				ByVal scConnection As SqlConnection, _
 				ByVal ParamArray aspParams() As SqlParameter _
 			) As clsDstbProductTypes
@@ -194,7 +194,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 	''' <summary>
 	''' Like the ParamArray GetRecord, but String values are matched with LIKE.
 	''' </summary>
-	Friend Shared Function GetRecordLike( _
+	Friend Overloads Shared Function GetRecordLike( _
 				ByVal scConnection As SqlConnection, _
 				ByVal ParamArray aspParams() As SqlParameter _
 			) As clsDstbProductTypes
@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 	''' Returns one row from the whole table, or Nothing if the table is empty. The command joins
 	''' stTransaction, which must be the connection's open transaction if there is one.
 	''' </summary>
-	Friend Shared Function GetDataRow( _
+	Friend Overloads Shared Function GetDataRow( _
 				ByVal scConnection As SqlConnection, _
 				ByVal stTransaction As SqlTransaction _
 			) As clsDrtbProductTypes
@@ -300,7 +300,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 	''' <summary>
 	''' Returns the first row equal on every parameter, inside stTransaction.
 	''' </summary>
-	Friend Shared Function GetDataRow( _
+	Friend Overloads Shared Function GetDataRow( _
 				ByVal scConnection As SqlConnection, _
 				ByVal stTransaction As SqlTransaction, _
 				ByVal ParamArray aspParams() As SqlParameter _
@@ -359,7 +359,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 	''' <summary>
 	''' Returns the first row matching all parameters, with LIKE for String values.
 	''' </summary>
-	Friend Shared Function GetDataRowLike( _
+	Friend Overloads Shared Function GetDataRowLike( _
 				ByVal scConnection As SqlConnection, _
 				ByVal stTransaction As SqlTransaction, _
 				ByVal ParamArray aspParams() As SqlParameter _
@@ -420,7 +420,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 		Return drtReturn
 	End Function
 
-	Friend Shared Function GetDataRow( _
+	Friend Overloads Shared Function GetDataRow( _
 				ByVal scConnection As SqlConnection, _
 				ByVal stTransaction As SqlTransaction, _
 				ByVal guidProductTypeID As System.Guid _

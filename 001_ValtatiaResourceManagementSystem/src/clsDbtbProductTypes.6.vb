@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
     ''' <summary>
     ''' Returns every row of tbProductTypes inside the typed dataset.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
                                       ByVal stTransaction As System.Data.SqlClient.SqlTransaction) _
                                       As clsDstbProductTypes
 
@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
     ''' <summary>
     ''' Same as the unfiltered GetDataSet but sorted. strOrderBy must pass CheckProductTypesOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection, _
                                           ByVal stTransaction As System.Data.SqlClient.SqlTransaction) _
                                           As clsDstbProductTypes
 
@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
     ''' Exact-match filter. Unlike the Like variants, every parameter, strings included, is compared
     ''' with '='. As a result, % and _ in a string value are matched literally.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
                                       ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
                                       ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
                                       As clsDstbProductTypes
@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
     ''' Exact-match filter plus sort. The WHERE clause is completed before the validated ORDER BY is
     ''' appended.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection, _
                                           ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
                                           ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
                                           As clsDstbProductTypes
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
     ''' Pattern filter returning a dataset. Strings use LIKE and other types use '=', with the same
     ''' rules as GetDataTableLike.
     ''' </summary>
-    Friend Shared Function GetDataSetLike(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
                                           ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
                                           ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
                                           As clsDstbProductTypes
@@ -390,7 +390,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
     ''' Pattern filter plus sort returning a dataset. With no parameters it returns the whole table
     ''' in the requested order.
     ''' </summary>
-    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection, _
                                               ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
                                               ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
                                               As clsDstbProductTypes
@@ -437,7 +437,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
     ''' Key lookup returning a dataset. An unknown ID yields a dataset whose tbProductTypes table
     ''' has no rows.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
                                       ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
                                       ByVal guidProductTypeID As System.Guid) As clsDstbProductTypes
 
@@ -469,7 +469,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
     ''' <summary>
     ''' Runs the same query as GetDataSet by ID. Only the method name in the error message differs.
     ''' </summary>
-    Friend Shared Function GetRecord(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Overloads Shared Function GetRecord(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
                                      ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
                                      ByVal guidProductTypeID As System.Guid) As clsDstbProductTypes
 
@@ -501,7 +501,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
     ''' Exact-match filter, with every parameter compared using '='. Passing no parameters returns
     ''' all rows, not a single record.
     ''' </summary>
-    Friend Shared Function GetRecord(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Overloads Shared Function GetRecord(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
                                      ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
                                      ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) _
                                      As clsDstbProductTypes

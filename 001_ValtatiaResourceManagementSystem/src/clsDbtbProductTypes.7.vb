@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 
 #Region " filling data table "
 #Region " GetRecord "
-    Friend Shared Function GetRecordLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As System.Data.SqlClient.SqlTransaction, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDstbProductTypes
+    Friend Overloads Shared Function GetRecordLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As System.Data.SqlClient.SqlTransaction, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDstbProductTypes
         Try
             Dim alsParams As New List(Of String)
             Dim spParam As System.Data.SqlClient.SqlParameter

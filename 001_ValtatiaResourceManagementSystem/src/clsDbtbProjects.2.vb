@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <returns>Data about all projects.</returns>
     ''' <exception cref="System.Threading.ThreadAbortException">The <b>ThreadAbortException</b>.</exception>
     ''' <exception cref="System.ApplicationException">The <b>ApplicationException</b>.</exception>
-    Friend Shared Function GetDataTable() As clsDttbProjects
+    Friend Overloads Shared Function GetDataTable() As clsDttbProjects
 
         ' Assigned only inside the Using block. Every failure leaves through a Throw in a catch,
         ' so the Return is reached only after Fill has run.
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <returns>Data about all projects.</returns>
     ''' <exception cref="System.Threading.ThreadAbortException">The <b>ThreadAbortException</b>.</exception>
     ''' <exception cref="System.ApplicationException">The <b>ApplicationException</b>.</exception>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDttbProjects
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDttbProjects
 
         Dim dttbProjects As clsDttbProjects
 
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <returns>Data table of the database.</returns>
     ''' <exception cref="System.Threading.ThreadAbortException">The <b>ThreadAbortException</b>.</exception>
     ''' <exception cref="System.ApplicationException">The <b>ApplicationException</b>.</exception>
-    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbProjects
+    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbProjects
 
         Dim dttbProjects As clsDttbProjects
 
@@ -326,7 +326,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <returns>Data table of the database.</returns>
     ''' <exception cref="System.Threading.ThreadAbortException">The <b>ThreadAbortException</b>.</exception>
     ''' <exception cref="System.ApplicationException">The <b>ApplicationException</b>.</exception>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbProjects
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbProjects
 
         ' Called with only a string, Visual Basic picks the overload without the ParamArray; both
         ' build the same SQL when no parameters are given.
@@ -379,7 +379,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <returns>Data table of the database.</returns>
     ''' <exception cref="System.Threading.ThreadAbortException">The <b>ThreadAbortException</b>.</exception>
     ''' <exception cref="System.ApplicationException">The <b>ApplicationException</b>.</exception>
-    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbProjects
+    Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbProjects
 
         Dim dttbProjects As clsDttbProjects
 
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <returns>Data table of the database.</returns>
     ''' <exception cref="System.Threading.ThreadAbortException">The <b>ThreadAbortException</b>.</exception>
     ''' <exception cref="System.ApplicationException">The <b>ApplicationException</b>.</exception>
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbProjects
+    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbProjects
 
         Dim dttbProjects As clsDttbProjects
 
@@ -497,7 +497,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <returns>Data about the project.</returns>
     ''' <exception cref="System.Threading.ThreadAbortException">The <b>ThreadAbortException</b>.</exception>
     ''' <exception cref="System.ApplicationException">The <b>ApplicationException</b>.</exception>
-    Friend Shared Function GetDataTable(ByVal guidProjectID As Guid) As clsDttbProjects
+    Friend Overloads Shared Function GetDataTable(ByVal guidProjectID As Guid) As clsDttbProjects
 
         Dim dttbProjects As clsDttbProjects
 
@@ -538,7 +538,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <returns>Data about all key values.</returns>
     ''' <exception cref="System.Threading.ThreadAbortException">The <b>ThreadAbortException</b>.</exception>
     ''' <exception cref="System.ApplicationException">The <b>ApplicationException</b>.</exception>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal guidProjectID As Guid) As clsDttbProjects
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal guidProjectID As Guid) As clsDttbProjects
 
         Dim dttbProjects As clsDttbProjects
 
@@ -581,7 +581,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <returns>Data about all projects.</returns>
     ''' <exception cref="System.Threading.ThreadAbortException">The <b>ThreadAbortException</b>.</exception>
     ''' <exception cref="System.ApplicationException">The <b>ApplicationException</b>.</exception>
-    Friend Shared Function GetDataSet() As clsDstbProjects
+    Friend Overloads Shared Function GetDataSet() As clsDstbProjects
 
         Dim dstbProjects As clsDstbProjects
 
@@ -620,7 +620,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <returns>Data about all projects.</returns>
     ''' <exception cref="System.Threading.ThreadAbortException">The <b>ThreadAbortException</b>.</exception>
     ''' <exception cref="System.ApplicationException">The <b>ApplicationException</b>.</exception>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDstbProjects
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDstbProjects
 
         Dim dstbProjects As clsDstbProjects
 

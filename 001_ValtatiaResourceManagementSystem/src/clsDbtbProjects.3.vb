@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' </summary>
     ''' <param name="aspParams">Parameters array. You can compose a list of SqlParameter instance witch will be sent to server to filter data.</param>
     ''' <returns>Return a strong typed clsDstbProjects dataset instance which contains one table (tbProjects) filtered with given parameters.</returns>
-    Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
+    Friend Overloads Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
         Dim dstTemp As clsDstbProjects
         Try
             Dim strSQL As String
@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <param name="strOrderBy">Columns' name list comma separated in order to compose the order by clause.</param>
     ''' <param name="aspParams">Parameters array. You can compose a list of SqlParameter instance witch will be sent to server to filter data.</param>
     ''' <returns>Return a strong typed clsDstbProjects dataset instance which contains one table (tbProjects) filtered with given parameters</returns>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
         Dim dstTemp As clsDstbProjects
         Try
             Dim strSQL As String
@@ -137,7 +137,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' </summary>
     ''' <param name="aspParams">Parameters array. You can compose a list of SqlParameter instance witch will be sent to server to filter data.</param>
     ''' <returns>Return a strong typed clsDstbProjects dataset instance which contains one table (tbProjects) filtered with given parameters. Parameters of STRING type uses value like comparison.</returns>
-    Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
+    Friend Overloads Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
         Dim dstTemp As clsDstbProjects
         Try
             Dim strSQL As String
@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <param name="strOrderBy">Columns' name list comma separated in order to compose the order by clause.</param>
     ''' <param name="aspParams">Parameters array. You can compose a list of SqlParameter instance witch will be sent to server to filter data.</param>
     ''' <returns>Return a strong typed clsDstbProjects dataset instance which contains one table (tbProjects) filtered with given parameters. Parameters of STRING type uses value like comparison.</returns>
-    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
+    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
         Dim dstTemp As clsDstbProjects
         Try
             Dim strSQL As String
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' </summary>
     ''' <param name="guidProjectID">ProjectID parameter filter.</param>
     ''' <returns>Return a strong typed clsDstbProjects dataset instance which contains one table (tbProjects) filtered with given parameters.</returns>
-    Friend Shared Function GetDataSet(ByVal guidProjectID As System.Guid) As clsDstbProjects
+    Friend Overloads Shared Function GetDataSet(ByVal guidProjectID As System.Guid) As clsDstbProjects
         Dim dstTemp As clsDstbProjects
         Try
             Dim strSQL As String
@@ -286,7 +286,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <param name="strOrderBy">Columns' name list comma separated in order to compose the order by clause.</param>
     ''' <param name="guidProjectID">ProjectID parameter filter.</param>
     ''' <returns>Return a strong typed clsDstbProjects dataset instance which contains one table (tbProjects) filtered with given parameters.</returns>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal guidProjectID As System.Guid) As clsDstbProjects
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal guidProjectID As System.Guid) As clsDstbProjects
         Dim dstTemp As clsDstbProjects
         Try
             Dim strSQL As String
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' </summary>
     ''' <param name="guidProjectID">ProjectID primary key for field.</param>
     ''' <returns>Return a strong typed clsDstbProjects dataset instance which contains one table (tbProjects) filtering with given parameters. Only one record will be returned.</returns>
-    Friend Shared Function GetRecord(ByVal guidProjectID As System.Guid) As clsDstbProjects
+    Friend Overloads Shared Function GetRecord(ByVal guidProjectID As System.Guid) As clsDstbProjects
         Dim dstTemp As clsDstbProjects
         Try
             Dim strSQL As String
@@ -350,7 +350,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' </summary>
     ''' <param name="aspParams">Parameters array. You can compose a list of SqlParameter instance witch will be sent to server to filter data.</param>
     ''' <returns>Return a strong typed clsDstbProjects dataset instance which contains one table (tbProjects) filtered with given parameters. Only one record will be returned.</returns>
-    Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
+    Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
         Dim dstTemp As clsDstbProjects
         Try
             Dim strSQL As String

@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <summary>
     ''' Returns every project, unfiltered and in whatever order the server delivers.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDttbProjects
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDttbProjects
 
         ' Every path through the Try either assigns this or throws, so the function never returns
         ' Nothing. A query with no matches gives an empty table.
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' passed as a parameter, which is why it is checked first. Nothing or an empty string passes
     ''' the check and leaves "ORDER BY" with no expression for the server to reject.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
       ByVal scConnection As SqlConnection) As clsDttbProjects
 
         Dim dtbProjects As clsDttbProjects
@@ -169,7 +169,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' objects are added to this command's collection, so the same instances cannot be passed to
     ''' another call.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
       ByVal ParamArray aspParams() As SqlParameter) As clsDttbProjects
 
         Dim dtbProjects As clsDttbProjects
@@ -230,7 +230,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' Applies the same equality filter as GetDataTable with parameters, then sorts by strOrderBy.
     ''' An invalid sort expression is rejected before any SQL is built.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
       ByVal scConnection As SqlConnection, _
       ByVal ParamArray aspParams() As SqlParameter) As clsDttbProjects
 
@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' Like GetDataTable with parameters, but String values are matched as LIKE patterns. All
     ''' conditions are still combined with AND.
     ''' </summary>
-    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
+    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
       ByVal ParamArray aspParams() As SqlParameter) As clsDttbProjects
 
         Dim dtbProjects As clsDttbProjects
@@ -355,7 +355,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <summary>
     ''' GetDataTableLike plus sorting. The sort expression is checked before the filter is built.
     ''' </summary>
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
       ByVal scConnection As SqlConnection, _
       ByVal ParamArray aspParams() As SqlParameter) As clsDttbProjects
 
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' Returns the rows with this ID as a table. Unlike GetDataRow, no match gives an empty table
     ''' rather than Nothing.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
       ByVal guidProjectID As Guid) As clsDttbProjects
 
         Dim dtbProjects As clsDttbProjects
@@ -475,7 +475,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <summary>
     ''' Same ID filter as the unsorted overload, with the sort applied to the matching rows.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
       ByVal scConnection As SqlConnection, _
       ByVal guidProjectID As Guid) As clsDttbProjects
 
@@ -535,7 +535,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <summary>
     ''' Returns every project inside a data set rather than a bare table.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDstbProjects
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDstbProjects
 
         Dim dstProjects As clsDstbProjects
         Try
@@ -575,7 +575,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <summary>
     ''' Data set counterpart of GetDataTableSort, with the same check on the sort expression.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
       ByVal scConnection As SqlConnection) As clsDstbProjects
 
         Dim dstProjects As clsDstbProjects
@@ -621,7 +621,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' Data set counterpart of GetDataTable with parameters: equality on every parameter, combined
     ''' with AND.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, _
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, _
       ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
 
         Dim dstProjects As clsDstbProjects
@@ -673,7 +673,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <summary>
     ''' Data set counterpart of GetDataTableSort with parameters.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
       ByVal scConnection As SqlConnection, _
       ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
 
@@ -735,7 +735,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ''' <summary>
     ''' Data set counterpart of GetDataTableLike: String values use LIKE, all others use "=".
     ''' </summary>
-    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, _
+    Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, _
       ByVal ParamArray aspParams() As SqlParameter) As clsDstbProjects
 
         Dim dstProjects As clsDstbProjects

@@ -25,7 +25,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
   ''' <summary>
   ''' Returns a typed DataSet for rows retrieved from the table "tbProjects".
   ''' </summary>
-  Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, _
+  Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, _
                       ByVal scConnection As SqlConnection, _
                       ByVal ParamArray aspParams As SqlParameter()) As clsDstbProjects
     Try
@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
   ''' Returns a typed DataSet with a record from the table "tbProjects"
   ''' (based on the primary key).
   ''' </summary>
-  Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, _
                       ByVal guidProjectID As Guid) As clsDstbProjects
     Try
       Dim strSQL As String = "SELECT [ProjectID], [ProjectKey], [ProjectName], [ProjectStartTime] FROM [tbProjects] WHERE [ProjectID] = @ProjectID"
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
   ''' Returns a typed DataSet with a record from the table "tbProjects"
   ''' (based on the primary key).
   ''' </summary>
-  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
                       ByVal guidProjectID As Guid) As clsDstbProjects
     Try
       ' The sort expression is checked before the SQL text is built. A rejected expression ends
@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
   ''' Returns a typed DataSet with a record from the table "tbProjects"
   ''' (based on the primary key).
   ''' </summary>
-  Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, _
                       ByVal guidProjectID As Guid) As clsDstbProjects
     Try
       Dim strSQL As String = "SELECT [ProjectID], [ProjectKey], [ProjectName], [ProjectStartTime] FROM [tbProjects] WHERE [ProjectID] = @ProjectID"
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
   ''' Returns a typed DataSet with a record from the table "tbProjects"
   ''' (based on the primary key or any other field or fields).
   ''' </summary>
-  Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, _
                       ByVal ParamArray aspParams As SqlParameter()) As clsDstbProjects
     Try
       Dim astrFilter As New List(Of String)()
@@ -426,7 +426,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
   ''' <summary>
   ''' Returns a typed DataTable containing all the records in the table "tbProjects"
   ''' </summary>
-  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) _
+  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) _
                                             As clsDttbProjects
     Try
       Dim strSQL As String = "SELECT [ProjectID], [ProjectKey], [ProjectName], [ProjectStartTime] FROM [tbProjects]"
@@ -451,7 +451,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
   ''' <summary>
   ''' Returns a typed DataTable containing all the records in the table "tbProjects"
   ''' </summary>
-  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) _
+  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) _
                                             As clsDttbProjects
     Try
       Dim strSQL As String = "SELECT [ProjectID], [ProjectKey], [ProjectName], [ProjectStartTime] FROM [tbProjects] ORDER BY " & ValidateOrderBy(strOrderBy)
@@ -475,7 +475,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
   ''' Returns a typed DataTable containing the records in the table "tbProjects"
   ''' that match the given fields.
   ''' </summary>
-  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
                                           ByVal ParamArray aspParams As SqlParameter()) As clsDttbProjects
     Try
       Dim astrFilter As New List(Of String)()
@@ -512,7 +512,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
   ''' Returns a sorted typed DataTable containing the records in the table "tbProjects"
   ''' that match the given fields.
   ''' </summary>
-  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
                                           ByVal ParamArray aspParams As SqlParameter()) As clsDttbProjects
     Try
       Dim astrFilter As New List(Of String)()

@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' sets its column to NULL, so callers must pass the stored values for fields they do not
     ''' mean to change.
     ''' </summary>
-    Friend Shared Sub Update(ByVal guidRigID As System.Guid, _
+    Friend Overloads Shared Sub Update(ByVal guidRigID As System.Guid, _
                                 ByVal strRigName As String, _
                                 ByVal strResourceID As String, _
                                 ByVal strResourceType As String, _
@@ -230,7 +230,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     End Sub
 
     ' With dynamic SQL building and execution.
-    Friend Shared Sub Update(ByVal guidRigID As System.Guid, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter)
+    Friend Overloads Shared Sub Update(ByVal guidRigID As System.Guid, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter)
 
         ' Writes only the columns named by the supplied parameters and leaves every other
         ' column of the row unchanged. Each parameter name, without its "@", must be an
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' The caller owns this connection. It must already be open, and it is neither closed nor
     ''' disposed here, so it can be reused for further statements.
     ''' </summary>
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, _
+    Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, _
                                 ByVal guidRigID As System.Guid, _
                                 ByVal strRigName As String, _
                                 ByVal strResourceID As String, _
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     End Sub
 
     ' With dynamic SQL building and execution.
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, _
+    Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, _
                                 ByVal guidRigID As System.Guid, _
                                 ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter)
 

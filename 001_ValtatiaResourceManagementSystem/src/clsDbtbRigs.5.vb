@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' Opens and closes its own connection from g_strConnectionString. The dataset holds a table
 	''' named "tbRigs", which is empty when no rig has this RigID.
 	''' </summary>
-	Friend Shared Function GetDataSet(ByVal guidRigID As System.Guid) As clsDstbRigs
+	Friend Overloads Shared Function GetDataSet(ByVal guidRigID As System.Guid) As clsDstbRigs
 
 		' dstRigs is assigned only inside the Try. Every failure path throws, so the Return never
 		' sees an unassigned value.
@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' Same query as GetDataSet, with the rows ordered by the validated sort expression. The sort
 	''' is checked while the SQL is being built, before the connection is opened.
 	''' </summary>
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
 			ByVal guidRigID As System.Guid) As clsDstbRigs
 
 		Dim dstRigs As clsDstbRigs
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' <summary>
 	''' Returns the same result as GetDataSet for the same RigID.
 	''' </summary>
-	Friend Shared Function GetRecord( _
+	Friend Overloads Shared Function GetRecord( _
 			ByVal guidRigID As System.Guid) As clsDstbRigs
 
 		Dim dstRigs As clsDstbRigs
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' <summary>
 	''' Exact-match filter on any tbRigs columns, named by the parameters. Opens its own connection.
 	''' </summary>
-	Friend Shared Function GetRecord( _
+	Friend Overloads Shared Function GetRecord( _
 			ByVal ParamArray aspParams() As SqlParameter) As clsDstbRigs
 
 		Dim dstRigs As clsDstbRigs
@@ -325,7 +325,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' The caller owns scConnection, and it is neither opened nor closed here. SqlDataAdapter.Fill
 	''' opens a closed connection and closes it again, so an open connection stays open.
 	''' </summary>
-	Friend Shared Function GetDataRow( _
+	Friend Overloads Shared Function GetDataRow( _
 			ByVal scConnection As SqlConnection) As clsDbtbRigs.clsDrtbRigs
 
 		Dim drtbRigs As clsDbtbRigs.clsDrtbRigs = Nothing
@@ -371,7 +371,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' Exact-match filter using the caller's connection. It follows the same parameter rules as
 	''' GetRecord.
 	''' </summary>
-	Friend Shared Function GetDataRow( _
+	Friend Overloads Shared Function GetDataRow( _
 			ByVal scConnection As SqlConnection, _
 			ByVal ParamArray aspParams() As SqlParameter) As clsDbtbRigs.clsDrtbRigs
 
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 
 #Region " GetDataRowLike (Parameterized) "
 
-	Friend Shared Function GetDataRowLike( _
+	Friend Overloads Shared Function GetDataRowLike( _
 			ByVal scConnection As SqlConnection, _
 			ByVal ParamArray aspParams() As SqlParameter) As clsDbtbRigs.clsDrtbRigs
 
@@ -500,7 +500,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 
 #Region " GetDataRow (PrimaryKey) "
 
-	Friend Shared Function GetDataRow( _
+	Friend Overloads Shared Function GetDataRow( _
 			ByVal scConnection As SqlConnection, _
 			ByVal guidRigID As System.Guid) As clsDbtbRigs.clsDrtbRigs
 
@@ -551,7 +551,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' Returns every row of tbRigs. The table is created here and handed to the caller, who becomes
 	''' responsible for it.
 	''' </summary>
-	Friend Shared Function GetDataTable( _
+	Friend Overloads Shared Function GetDataTable( _
 			ByVal scConnection As SqlConnection) As clsDbtbRigs.clsDttbRigs
 
 		Try
@@ -597,7 +597,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' The sort text is validated before any database work. An invalid sort throws an
 	''' ArgumentException, and the Catch below wraps it as an ApplicationException.
 	''' </summary>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
 			ByVal scConnection As SqlConnection) As clsDbtbRigs.clsDttbRigs
 
 		Try
@@ -695,7 +695,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' <summary>
 	''' Exact-match filter using the caller's connection, returning every matching row.
 	''' </summary>
-	Friend Shared Function GetDataTable( _
+	Friend Overloads Shared Function GetDataTable( _
 			ByVal scConnection As SqlConnection, _
 			ByVal ParamArray aspParams() As SqlParameter) As clsDbtbRigs.clsDttbRigs
 

@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' Returns rigs that equal every given parameter, sorted by strOrderBy. Each parameter name
     ''' must start with "@" and name a tbRigs column.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbRigs
+    Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbRigs
         Try
 
             Dim lstrParamClauses As New List(Of String)
@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' Like the parameter filter, but string values are matched with LIKE. Rows come back in no
     ''' guaranteed order.
     ''' </summary>
-    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbRigs
+    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbRigs
         Try
 
             Dim lstrParamClauses As New List(Of String)
@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' <summary>
     ''' String values are matched with LIKE and the result is sorted by strOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataTableLikeSort(strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbRigs
+    Friend Overloads Shared Function GetDataTableLikeSort(strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbRigs
         Try
 
             Dim lstrParamClauses As New List(Of String)
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' <summary>
     ''' Returns the rows whose RigID equals guidRigID. The table is empty when nothing matches.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal guidRigID As System.Guid) As clsDttbRigs
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal guidRigID As System.Guid) As clsDttbRigs
         Try
             Dim strSql As String = "SELECT [RigID], [RigName], [ResourceID], [ResourceType], [ResourceSubType], " _
                  & "[Manufacturer], [RigModel], [Torque], [Yard], [LocationID], [OperatingWeight], [YearManufacture], " _
@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' <summary>
     ''' The RigID filter comes first. The sort then applies only to the rows that filter returns.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(strOrderBy As String, ByVal scConnection As SqlConnection, ByVal guidRigID As System.Guid) As clsDttbRigs
+    Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, ByVal scConnection As SqlConnection, ByVal guidRigID As System.Guid) As clsDttbRigs
         Try
             Dim strSql As String = "SELECT [RigID], [RigName], [ResourceID], [ResourceType], [ResourceSubType], " _
                  & "[Manufacturer], [RigModel], [Torque], [Yard], [LocationID], [OperatingWeight], [YearManufacture], " _
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' <summary>
     ''' Returns the whole table, unfiltered and in no guaranteed order.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDstbRigs
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDstbRigs
         Try
             Dim strSql As String = "SELECT [RigID], [RigName], [ResourceID], [ResourceType], [ResourceSubType], " _
                  & "[Manufacturer], [RigModel], [Torque], [Yard], [LocationID], [OperatingWeight], [YearManufacture], " _
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' Returns the whole table sorted by strOrderBy. A Nothing or invalid sort throws before the
     ''' query runs.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(strOrderBy As String, ByVal scConnection As SqlConnection) As clsDstbRigs
+    Friend Overloads Shared Function GetDataSetSort(strOrderBy As String, ByVal scConnection As SqlConnection) As clsDstbRigs
         Try
             Dim strSql As String = "SELECT [RigID], [RigName], [ResourceID], [ResourceType], [ResourceSubType], " _
                  & "[Manufacturer], [RigModel], [Torque], [Yard], [LocationID], [OperatingWeight], [YearManufacture], " _
@@ -240,7 +240,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' <summary>
     ''' This is the data set counterpart of the parameter filter that compares every value with "=".
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbRigs
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbRigs
         Try
 
             Dim lstrParamClauses As New List(Of String)
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' <summary>
     ''' Every value is compared with "=", and the result is then sorted by strOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbRigs
+    Friend Overloads Shared Function GetDataSetSort(strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbRigs
         Try
 
             Dim lstrParamClauses As New List(Of String)
@@ -312,7 +312,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' <summary>
     ''' String values are matched with LIKE and all other values with "=".
     ''' </summary>
-    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbRigs
+    Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbRigs
         Try
 
             Dim lstrParamClauses As New List(Of String)
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' <summary>
     ''' String values are matched with LIKE and the result is then sorted by strOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataSetLikeSort(strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbRigs
+    Friend Overloads Shared Function GetDataSetLikeSort(strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbRigs
         Try
 
             Dim lstrParamClauses As New List(Of String)
@@ -392,7 +392,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' <summary>
     ''' Returns the rows for one RigID, placed in the typed data set's "tbRigs" table.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal guidRigID As System.Guid) As clsDstbRigs
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal guidRigID As System.Guid) As clsDstbRigs
         Try
             Dim strSql As String = "SELECT [RigID], [RigName], [ResourceID], [ResourceType], [ResourceSubType], " _
                  & "[Manufacturer], [RigModel], [Torque], [Yard], [LocationID], [OperatingWeight], [YearManufacture], " _

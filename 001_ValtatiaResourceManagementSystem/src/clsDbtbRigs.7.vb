@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' Returns only the rows whose RigID matches, in the requested order. If nothing matches, the
 	''' tbRigs table in the returned set is empty.
 	''' </summary>
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal guidRigID As Guid) As clsDstbRigs
+	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal guidRigID As Guid) As clsDstbRigs
 		Try
 			Dim strSQL As String = "SELECT " + _
 				"[RigID], " + _
@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' <summary>
 	''' The result is empty rather than Nothing when no rig has this id.
 	''' </summary>
-	Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal guidRigID As Guid) As clsDstbRigs
+	Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal guidRigID As Guid) As clsDstbRigs
 		Try
 			Const strSQL As String = "SELECT " + _
 				"[RigID], " + _
@@ -128,7 +128,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' Each parameter name, minus its '@', is used as the column name. With no parameters there is
 	''' no WHERE, and the whole table is read.
 	''' </summary>
-	Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ParamArray ByVal aspParams() As SqlParameter) As clsDstbRigs
+	Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, ParamArray ByVal aspParams() As SqlParameter) As clsDstbRigs
 		Try
 			Dim astrParams As New List(Of String)
 			Dim strSQL As String = "SELECT " + _
@@ -255,7 +255,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' Reads the whole table but keeps only the first row. The query has no ORDER BY, so which row
 	''' that is depends on the server.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDrtbRigs
+	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDrtbRigs
 		' This stays Nothing when the table has no rows, so callers must check for Nothing.
 		GetDataRow = Nothing
 		Try
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' Returns only the first row that matches the exact filters, or Nothing when none match. Any
 	''' further matches are dropped.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) As clsDrtbRigs
+	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) As clsDrtbRigs
 		GetDataRow = Nothing
 		Try
 			Dim astrParams As New List(Of String)
@@ -368,7 +368,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' Returns the first matching row, or Nothing. String parameters are compared with LIKE, so a
 	''' pattern that matches many rows still yields just one.
 	''' </summary>
-	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) As clsDrtbRigs
+	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) As clsDrtbRigs
 		GetDataRowLike = Nothing
 		Try
 			Dim astrParams As New List(Of String)
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' RigID is the key for this lookup, so at most one row is expected. Nothing means there is no
 	''' such rig.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal guidRigID As Guid) As clsDrtbRigs
+	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal guidRigID As Guid) As clsDrtbRigs
 		GetDataRow = Nothing
 		Try
 			Const strSQL As String = "SELECT " + _
@@ -484,7 +484,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' Returns every rig, unfiltered and unordered. An empty table comes back as an empty table,
 	''' not Nothing.
 	''' </summary>
-	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDttbRigs
+	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDttbRigs
 		Try
 			Const strSQL As String = "SELECT " + _
 				"[RigID], " + _
@@ -527,7 +527,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' CheckOrderBy runs while the SQL string is being built, so a bad sort expression fails before
 	''' the command is created.
 	''' </summary>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDttbRigs
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDttbRigs
 		Try
 			Dim strSQL As String = "SELECT " + _
 				"[RigID], " + _
@@ -571,7 +571,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' This is the exact-match filter again, returning every matching row. With no parameters it
 	''' returns the whole table.
 	''' </summary>
-	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) As clsDttbRigs
+	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) As clsDttbRigs
 		Try
 			Dim astrParams As New List(Of String)
 			Dim strSQL As String = "SELECT " + _
@@ -627,7 +627,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 	''' <summary>
 	''' Filters with exact matches first, then sorts.
 	''' </summary>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) As clsDttbRigs
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) As clsDttbRigs
 		Try
 			Dim astrParams As New List(Of String)
 			Dim strSQL As String = "SELECT " + _

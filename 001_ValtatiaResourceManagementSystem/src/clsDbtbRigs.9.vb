@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
     ''' <summary>
     ''' Retrieve a single record from table "tbRigs".
     ''' </summary>
-    Friend Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDstbRigs
+    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDstbRigs
 
         ' Each parameter becomes an equality filter on the column of the same name. With no
         ' parameters the whole table is returned, so more than one row can come back. If the
@@ -650,7 +650,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
 
         Try
             Dim strSQL As String = _
-                "SELECT r.[RigID], r.[RigName], r.[RigModel], r.Manufacturer, r.[ResourceID] FROM [tbRigs] as r "
+                "SELECT r.[RigID], r.[RigName], r.[RigModel], r.Manufacturer, y.Address2 as [Address2], r.[ResourceID] FROM [tbRigs] as r LEFT OUTER JOIN [tbYards] as y ON r.LocationID=y.YardID "
             ' Only active rigs whose ResourceType is exactly 'Piling Rig' are listed, sorted by
             ' name for the combo box.
             strSQL += " WHERE r.[IsActive] =1 AND r.[ResourceType] = 'Piling Rig' ORDER BY r.[RigName] ASC"
@@ -658,7 +658,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
                 cnDBConnection.Open()
                 Using cmCommand As New SqlClient.SqlCommand(strSQL, cnDBConnection)
                     Using adBDataAdapter As New SqlClient.SqlDataAdapter(cmCommand)
-                        ' A plain untyped table holding just the five selected columns, not the
+                        ' A plain untyped table holding just the six selected columns, not the
                         ' typed clsDttbRigs.
                         GetRigs = New DataTable("tbRigs")
                         adBDataAdapter.Fill(GetRigs)

@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
 	''' <param name="aspParams">The search criteria for filtering and sorting the data.</param>
 	''' <returns>A clsDttbRoles datatable containing the retrieved data.</returns>
 	''' -----------------------------------------------------------------------------------------------------------
-	Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDttbRoles
+	Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDttbRoles
 
 		' With no parameters the ParamArray is an empty array, so no WHERE is added and every row
 		' is returned. Passing Nothing explicitly fails in the For Each and comes back wrapped in
@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
 	''' <param name="aspParams">The search criteria for filtering the data.</param>
 	''' <returns>A clsDttbRoles datatable containing the retrieved data.</returns>
 	''' -----------------------------------------------------------------------------------------------------------
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDttbRoles
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDttbRoles
 
 		' This works the same as GetDataTable(ParamArray), with the validated sort appended after
 		' the WHERE.
@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
 	''' remove these datatypes from the RaiseException function in modTemplates.GetDataTableLike
 	''' </remarks>
 	''' -----------------------------------------------------------------------------------------------------------
-	Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDttbRoles
+	Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDttbRoles
 
 		' Strings are matched with LIKE and all other values with "=", so one call can mix pattern
 		' and exact filters.
@@ -278,7 +278,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
 	''' <param name="intRoleID">The search criteria for filtering the data.</param>
 	''' <returns>A clsDttbRoles datatable containing the retrieved data.</returns>
 	''' -----------------------------------------------------------------------------------------------------------
-	Friend Shared Function GetDataTable(ByVal intRoleID As Integer) As clsDttbRoles
+	Friend Overloads Shared Function GetDataTable(ByVal intRoleID As Integer) As clsDttbRoles
 
 		' The table is created before Fill, so an ID with no matching row returns an empty
 		' clsDttbRoles and not Nothing.
@@ -320,7 +320,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
 	''' <param name="intRoleID">The search criteria for filtering the data.</param>
 	''' <returns>A clsDttbRoles datatable containing the retrieved data.</returns>
 	''' -----------------------------------------------------------------------------------------------------------
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intRoleID As Integer) As clsDttbRoles
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intRoleID As Integer) As clsDttbRoles
 
 		' ValidateOrderBy runs while the SQL string is being built, before any connection is
 		' opened, so an invalid sort costs no round trip.

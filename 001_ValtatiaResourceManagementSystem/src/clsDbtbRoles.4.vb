@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
 	'	@param intRoleID: ID (primary key)
 	'
 	'**************************************************************************************************
-	Friend Shared Function GetDataTable( _
+	Friend Overloads Shared Function GetDataTable( _
 		ByVal scConnection As SqlConnection, _
 		ByVal intRoleID As Integer _
 	) As clsDttbRoles
@@ -178,7 +178,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
 	'	@param intRoleID: ID (primary key)
 	'
 	'**************************************************************************************************
-	Friend Shared Function GetDataTableSort( _
+	Friend Overloads Shared Function GetDataTableSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection, _
 		ByVal intRoleID As Integer _
@@ -830,7 +830,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
 	'	@param stTransaction: SQL transaction object
 	'
 	'**************************************************************************************************
-	Friend Shared Function GetDataRow( _
+	Friend Overloads Shared Function GetDataRow( _
 		ByVal scConnection As SqlConnection, _
 		ByVal stTransaction As SqlTransaction _
 	) As clsDrtbRoles

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
 #Region " Methods "
 
   '------------------------------------------------------------------------------------------
-  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                               ByVal stTransaction As SqlTransaction, _
                                     ParamArray ByVal aspParams() As SqlParameter) As clsDrtbRoles
     '------------------------------------------------------------------------------------------
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
   ''' Like GetDataRow, but string values are matched with LIKE, so the caller supplies the
   ''' wildcards.
   ''' </summary>
-  Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
                                               ByVal stTransaction As SqlTransaction, _
                                     ParamArray ByVal aspParams() As SqlParameter) As clsDrtbRoles
     '------------------------------------------------------------------------------------------
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     Return drtbFillItem
   End Function
   '-------------------------------------------------------------------------------------
-  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                     ByVal stTransaction As SqlTransaction, _
                                     ByVal intRoleID As Integer) As clsDrtbRoles
     '-------------------------------------------------------------------------------------
@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
   End Function
 
   '------------------------------------------------------------------------------------
-  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
                                       ByVal stTransaction As SqlTransaction) As clsDttbRoles
     '------------------------------------------------------------------------------------
     Try
@@ -248,7 +248,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
 
 
   '--------------------------------------------------------------------------------------
-  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                           ByVal scConnection As SqlConnection, _
                                           ByVal stTransaction As SqlTransaction) As clsDttbRoles
     '--------------------------------------------------------------------------------------
@@ -286,7 +286,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     End Try
   End Function
   '------------------------------------------------------------------------------------
-  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
                                       ByVal stTransaction As SqlTransaction, _
                                     ParamArray ByVal aspParams() As SqlParameter) As clsDttbRoles
     '------------------------------------------------------------------------------------
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     End Try
   End Function
   '--------------------------------------------------------------------------------------
-  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                           ByVal scConnection As SqlConnection, _
                                           ByVal stTransaction As SqlTransaction, _
                                         ParamArray ByVal aspParams() As SqlParameter) As clsDttbRoles
@@ -402,7 +402,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     End Try
   End Function
   '------------------------------------------------------------------------------------
-  Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
                                       ByVal stTransaction As SqlTransaction, _
                                     ParamArray ByVal aspParams() As SqlParameter) As clsDttbRoles
     '------------------------------------------------------------------------------------
@@ -525,7 +525,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     End Try
   End Function
   '-------------------------------------------------------------------------------------
-  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
                                       ByVal stTransaction As SqlTransaction, _
                                                   ByVal intRoleID As Integer) As clsDttbRoles
     '-------------------------------------------------------------------------------------
@@ -568,7 +568,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     End Try
   End Function
   '----------------------------------------------------------------------
-  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                           ByVal scConnection As SqlConnection, _
                                           ByVal stTransaction As SqlTransaction, _
                                   ByVal intRoleID As Integer) As clsDttbRoles

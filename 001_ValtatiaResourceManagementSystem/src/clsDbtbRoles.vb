@@ -559,7 +559,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     ''' Retrieves a matching record from the database.
     ''' </summary>
     ''' <returns>A Roles object, populated with the retrieved data. If no match is found, returns Nothing.</returns>
-    Friend Shared Function GetDataRow() As clsDrtbRoles
+    Friend Overloads Shared Function GetDataRow() As clsDrtbRoles
 
         Dim drtbRoles As clsDrtbRoles = Nothing
 
@@ -617,7 +617,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     ''' Retrieves a matching record from the database.
     ''' </summary>
     ''' <returns>A Roles object, populated with the retrieved data. If no match is found, returns Nothing.</returns>
-    Friend Shared Function GetDataRow( _
+    Friend Overloads Shared Function GetDataRow( _
       ByVal ParamArray aspParams() As SqlParameter) As clsDrtbRoles
 
         Dim drtbRoles As clsDrtbRoles = Nothing
@@ -696,7 +696,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     ''' Retrieves a collection of records from the database. This method might be useful to determine
     ''' the rethrieve only those records whose text components are LIKE specified values.
     ''' </summary>
-    Friend Shared Function GetDataRowLike( _
+    Friend Overloads Shared Function GetDataRowLike( _
       ByVal ParamArray aspParams() As SqlParameter) As clsDrtbRoles
 
         Dim drtbRoles As clsDrtbRoles = Nothing
@@ -782,7 +782,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     ''' </summary>
     ''' <param name="intRoleID">a System.Int32 value.</param>
     ''' <returns>A Roles object, populated with the retrieved data. If no match is found, returns Nothing.</returns>
-    Friend Shared Function GetDataRow(ByVal intRoleID As Integer) As clsDrtbRoles
+    Friend Overloads Shared Function GetDataRow(ByVal intRoleID As Integer) As clsDrtbRoles
 
         Dim drtbRoles As clsDrtbRoles = Nothing
 
@@ -841,7 +841,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     ''' </summary>
     ''' <returns>A DataTable object, populated with the data rows retrieved from the database.
     ''' If no matching records are found, returns an empty DataTable.</returns>
-    Friend Shared Function GetDataTable() As clsDttbRoles
+    Friend Overloads Shared Function GetDataTable() As clsDttbRoles
 
         Dim dttbRoles As clsDttbRoles
         Try
@@ -894,7 +894,7 @@ Partial Friend NotInheritable Class clsDbtbRoles
     ''' <param name="strOrderBy">Database table field(s) by which to sort.</param>
     ''' <returns>A DataTable object, populated with the data rows retrieved from the database.
     ''' If no matching records are found, returns an empty DataTable.</returns>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDttbRoles
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDttbRoles
 
         Dim dttbRoles As clsDttbRoles
         Try

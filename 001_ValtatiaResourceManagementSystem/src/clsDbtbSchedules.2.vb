@@ -272,7 +272,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Gets the first record in the table.
     ''' </summary>
-    Friend Shared Function GetDataRow() As clsDrtbSchedules
+    Friend Overloads Shared Function GetDataRow() As clsDrtbSchedules
         Dim drSchedule As clsDrtbSchedules = Nothing
 
         Try
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Gets the first record in the table that matches the parameters.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbSchedules
+    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbSchedules
         Dim drSchedule As clsDrtbSchedules = Nothing
 
         Try
@@ -367,7 +367,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Gets the first record in the table that matches the parameters, comparing strings with LIKE.
     ''' </summary>
-    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbSchedules
+    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbSchedules
         Dim drSchedule As clsDrtbSchedules = Nothing
 
         Try
@@ -425,7 +425,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Gets a record from the table by its key.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal guidScheduleID As Guid) As clsDrtbSchedules
+    Friend Overloads Shared Function GetDataRow(ByVal guidScheduleID As Guid) As clsDrtbSchedules
         Dim drSchedule As clsDrtbSchedules = Nothing
 
         Try
@@ -464,7 +464,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Gets all records in the table.
     ''' </summary>
-    Friend Shared Function GetDataTable() As clsDttbSchedules
+    Friend Overloads Shared Function GetDataTable() As clsDttbSchedules
         ' dttbSchedules is assigned only inside the Try, and every failure throws. The Return
         ' therefore always hands back a table, possibly empty.
         Dim dttbSchedules As clsDttbSchedules
@@ -499,7 +499,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Gets all records in the table in the given order.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDttbSchedules
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDttbSchedules
         Dim dttbSchedules As clsDttbSchedules
 
         Try

@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' Exact-match query. Each parameter filters the column of the same name with "=", and the
     ''' filters are joined by AND.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As _
+    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As _
         clsDttbSchedules
 
         Try
@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Same filtering as GetDataTable, with strOrderBy appended as the ORDER BY clause.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As _
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As _
         clsDttbSchedules
 
         Try
@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Fetches the rows whose ScheduleID equals the given Guid. The table is empty when none match.
     ''' </summary>
-    Friend Shared Function GetDataTable( _
+    Friend Overloads Shared Function GetDataTable( _
         ByVal guidScheduleID As Guid) As clsDttbSchedules
 
         Try
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Same lookup by ScheduleID, with a validated ORDER BY appended.
     ''' </summary>
-    Friend Shared Function GetDataTableSort( _
+    Friend Overloads Shared Function GetDataTableSort( _
         ByVal strOrderBy As String, ByVal guidScheduleID As Guid) As clsDttbSchedules
 
         Try
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Loads the whole table, unfiltered and unsorted, into the typed dataset.
     ''' </summary>
-    Friend Shared Function GetDataSet() As clsDstbSchedules
+    Friend Overloads Shared Function GetDataSet() As clsDstbSchedules
 
         Try
             Dim strSQL As String = _
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Loads the whole table in the order given by strOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataSetSort( _
+    Friend Overloads Shared Function GetDataSetSort( _
         ByVal strOrderBy As String) As clsDstbSchedules
 
         Try
@@ -410,7 +410,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' Exact-match filtering as in GetDataTable, with the result returned in the typed dataset
     ''' instead.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As _
+    Friend Overloads Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As _
         clsDstbSchedules
 
         Try
@@ -461,7 +461,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' Exact-match filtering plus a validated ORDER BY, with the result returned in the typed
     ''' dataset.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As _
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As _
         clsDstbSchedules
 
         Try

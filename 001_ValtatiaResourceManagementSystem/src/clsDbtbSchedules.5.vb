@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
 
 #Region "GetDataTable(Selective)"
 
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbSchedules
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbSchedules
 
 		Try
 			Dim astrWhere As New List(Of String)
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
 	''' <summary>
 	''' Fetches one schedule by ScheduleID. The table comes back empty when no row has that ID.
 	''' </summary>
-	Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal guidScheduleID As Guid) As clsDttbSchedules
+	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal guidScheduleID As Guid) As clsDttbSchedules
 
 		Try
 			Dim strSQL As String = "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] FROM [tbSchedules] WHERE [ScheduleID] = @ScheduleID"
@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
 ''' Same lookup by ScheduleID with a sort clause. The clause is still validated even though the
 ''' result is one row at most.
 ''' </summary>
-Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal guidScheduleID As Guid) As clsDttbSchedules
+Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal guidScheduleID As Guid) As clsDttbSchedules
 
 		Try
 			Dim strSQL As String = "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] FROM [tbSchedules] WHERE [ScheduleID] = @ScheduleID" & " ORDER BY " & CheckedOrderBy(strOrderBy)
@@ -196,7 +196,7 @@ Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConn
 	''' <summary>
 	''' Every row of tbSchedules, unfiltered and in no guaranteed order.
 	''' </summary>
-	Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection) As clsDstbSchedules
+	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection) As clsDstbSchedules
 
 		Try
 			Dim strSQL As String = "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] FROM [tbSchedules]"
@@ -220,7 +220,7 @@ Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConn
 ''' <summary>
 ''' All rows, sorted by strOrderBy. The same ORDER BY rules as the filtered methods apply.
 ''' </summary>
-Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection) As clsDstbSchedules
+Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection) As clsDstbSchedules
 
 		Try
 			Dim strSQL As String = "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] FROM [tbSchedules]" & " ORDER BY " & CheckedOrderBy(strOrderBy)
@@ -246,7 +246,7 @@ Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnec
 	''' <summary>
 	''' Equality filter as in GetDataTableSort, returned as a data set without sorting.
 	''' </summary>
-	Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDstbSchedules
+	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDstbSchedules
 
 		Try
 			Dim astrWhere As New List(Of String)
@@ -280,7 +280,7 @@ Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnec
 ''' <summary>
 ''' Equality filter plus sort, returned as a data set.
 ''' </summary>
-Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDstbSchedules
+Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDstbSchedules
 
 		Try
 			Dim astrWhere As New List(Of String)
@@ -395,7 +395,7 @@ Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnec
 	''' One schedule by ScheduleID, returned as a data set. The data set holds no rows when there is
 	''' no match.
 	''' </summary>
-	Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal guidScheduleID As Guid) As clsDstbSchedules
+	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal guidScheduleID As Guid) As clsDstbSchedules
 
 		Try
 			Dim strSQL As String = "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] FROM [tbSchedules] WHERE [ScheduleID] = @ScheduleID"
@@ -418,7 +418,7 @@ Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnec
 	''' <summary>
 	''' Lookup by ScheduleID with a validated sort clause.
 	''' </summary>
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal guidScheduleID As Guid) As clsDstbSchedules
+	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal guidScheduleID As Guid) As clsDstbSchedules
 
 		Try
 			Dim strSQL As String = "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] FROM [tbSchedules] WHERE [ScheduleID] = @ScheduleID" & " ORDER BY " & CheckedOrderBy(strOrderBy)
@@ -448,7 +448,7 @@ Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnec
 	''' Runs the same query as GetDataSet with a Guid and returns the same shape. Only the error
 	''' message prefix differs.
 	''' </summary>
-	Friend Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, ByVal guidScheduleID As Guid) As clsDstbSchedules
+	Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, ByVal guidScheduleID As Guid) As clsDstbSchedules
 
 		Try
 			Dim strSQL As String = "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] FROM [tbSchedules] WHERE [ScheduleID] = @ScheduleID"

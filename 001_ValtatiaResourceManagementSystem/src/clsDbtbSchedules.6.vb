@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' combined with AND. The command is created without a transaction, so this cannot run on a
     ''' connection with a local transaction pending.
     ''' </summary>
-    Friend Shared Function GetRecord( _
+    Friend Overloads Shared Function GetRecord( _
                                 byVal scConnection As SqlConnection, _
                                         ByVal ParamArray aspParams() As SqlParameter) _
                                                 As clsDstbSchedules
@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Same as GetRecord, except that String values are matched with LIKE.
     ''' </summary>
-    Friend Shared Function GetRecordLike( _
+    Friend Overloads Shared Function GetRecordLike( _
                             byVal scConnection As SqlConnection, _
                                     ByVal ParamArray aspParams() As SqlParameter) _
                                             As clsDstbSchedules
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Returns the first row of the whole table, or Nothing when the table is empty.
     ''' </summary>
-    Friend Shared Function GetDataRow( _
+    Friend Overloads Shared Function GetDataRow( _
                             byVal scConnection As SqlConnection, _
                             byVal stTransaction As SqlTransaction) _
                             As clsDrtbSchedules
@@ -205,7 +205,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' Returns the first row matching every parameter by equality, or Nothing when none match. With
     ''' no parameters it behaves like the overload above.
     ''' </summary>
-    Friend Shared Function GetDataRow( _
+    Friend Overloads Shared Function GetDataRow( _
                             byVal scConnection As SqlConnection, _
                             byVal stTransaction As SqlTransaction, _
                             ByVal ParamArray aspParams() As SqlParameter) _
@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Same as the previous overload, with String values matched by LIKE.
     ''' </summary>
-    Friend Shared Function GetDataRowLike( _
+    Friend Overloads Shared Function GetDataRowLike( _
                             byVal scConnection As SqlConnection, _
                             byVal stTransaction As SqlTransaction, _
                             ByVal ParamArray aspParams() As SqlParameter) _
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Looks up one schedule by ScheduleID and returns Nothing when no row has that ID.
     ''' </summary>
-    Friend Shared Function GetDataRow( _
+    Friend Overloads Shared Function GetDataRow( _
                             byVal scConnection As SqlConnection, _
                             byVal stTransaction As SqlTransaction, _
                             byVal guidScheduleID As Guid _
@@ -404,7 +404,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Returns every row of tbSchedules in a new table, in no fixed order.
     ''' </summary>
-    Friend Shared Function GetDataTable( _
+    Friend Overloads Shared Function GetDataTable( _
                                 byVal scConnection As SqlConnection, _
                                 byVal stTransaction As SqlTransaction) _
                                             As clsDttbSchedules
@@ -444,7 +444,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' Returns every row sorted by strOrderBy. The sort text is written into the statement after
     ''' the whitelist check.
     ''' </summary>
-    Friend Shared Function GetDataTableSort( _
+    Friend Overloads Shared Function GetDataTableSort( _
                                         byVal strOrderBy As String, _
                                         byVal scConnection As SqlConnection, _
                                         byVal stTransaction As SqlTransaction) _
@@ -492,7 +492,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' Returns the rows matching every parameter by equality, or the whole table when none are
     ''' given.
     ''' </summary>
-    Friend Shared Function GetDataTable( _
+    Friend Overloads Shared Function GetDataTable( _
                                 byVal scConnection As SqlConnection, _
                                 byVal stTransaction As SqlTransaction, _
                                 ByVal ParamArray aspParams() As SqlParameter) _
@@ -549,7 +549,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Equality filter plus ORDER BY. With no parameters it sorts the whole table.
     ''' </summary>
-    Friend Shared Function GetDataTableSort( _
+    Friend Overloads Shared Function GetDataTableSort( _
                                         byVal strOrderBy As String, _
                                         byVal scConnection As SqlConnection, _
                                         byVal stTransaction As SqlTransaction, _

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' belong to scConnection, which must be open. Otherwise Fill opens a closed connection and
     ''' closes it again.
     ''' </summary>
-    Friend Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction, guidScheduleID As System.Guid) As clsDttbSchedules
+    Friend Overloads Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction, guidScheduleID As System.Guid) As clsDttbSchedules
         Try
             Dim strSQL As String = "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] FROM [tbSchedules] WHERE [ScheduleID] = @ScheduleID"
             Using scmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -34,7 +34,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
         End Try
     End Function
 
-    Friend Shared Function GetDataTableSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, guidScheduleID As System.Guid) As clsDttbSchedules
+    Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, guidScheduleID As System.Guid) As clsDttbSchedules
         Try
             ' strOrderBy is appended verbatim after the WHERE clause and must be a complete sort
             ' list such as "[RigName] DESC".
@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Reads every row of tbSchedules with no filter into the dataset.
     ''' </summary>
-    Friend Shared Function GetDataSet(
+    Friend Overloads Shared Function GetDataSet(
                 scConnection As SqlConnection,
                 stTransaction As SqlTransaction
             ) As clsDstbSchedules
@@ -92,7 +92,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Reads every row of tbSchedules, sorted by strOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(
+    Friend Overloads Shared Function GetDataSetSort(
                 strOrderBy As String,
                 scConnection As SqlConnection,
                 stTransaction As SqlTransaction
@@ -126,7 +126,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' Exact-match filter on any columns of tbSchedules, one parameter per column. All matching
     ''' rows are returned.
     ''' </summary>
-    Friend Shared Function GetDataSet(
+    Friend Overloads Shared Function GetDataSet(
                 scConnection As SqlConnection,
                 stTransaction As SqlTransaction,
                 ParamArray aspParams() As Data.SqlClient.SqlParameter
@@ -178,7 +178,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Exact-match filter like GetDataSet, then sorted by strOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(
+    Friend Overloads Shared Function GetDataSetSort(
                 strOrderBy As String,
                 scConnection As SqlConnection,
                 stTransaction As SqlTransaction,
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' Reads the schedule with the given id into the dataset table "tbSchedules". The table is
     ''' empty when the id is not found.
     ''' </summary>
-    Friend Shared Function GetDataSet(scConnection As SqlConnection, stTransaction As SqlTransaction, guidScheduleID As System.Guid) As clsDstbSchedules
+    Friend Overloads Shared Function GetDataSet(scConnection As SqlConnection, stTransaction As SqlTransaction, guidScheduleID As System.Guid) As clsDstbSchedules
         Try
             Dim strSQL As String = "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] FROM [tbSchedules] WHERE [ScheduleID] = @ScheduleID"
             Using scmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -342,7 +342,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' Runs the same query as GetDataSet by id. The dataset table is empty when the id is not
     ''' found.
     ''' </summary>
-    Friend Shared Function GetRecord(scConnection As SqlConnection, stTransaction As SqlTransaction, guidScheduleID As System.Guid) As clsDstbSchedules
+    Friend Overloads Shared Function GetRecord(scConnection As SqlConnection, stTransaction As SqlTransaction, guidScheduleID As System.Guid) As clsDstbSchedules
         Try
             Dim strSQL As String = "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] FROM [tbSchedules] WHERE [ScheduleID] = @ScheduleID"
             Using scmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Exact-match filter like GetDataSet. Every matching row is returned, not just the first.
     ''' </summary>
-    Friend Shared Function GetRecord(
+    Friend Overloads Shared Function GetRecord(
                 scConnection As SqlConnection,
                 stTransaction As SqlTransaction,
                 ParamArray aspParams() As Data.SqlClient.SqlParameter
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
     ''' <summary>
     ''' Pattern filter like GetDataSetLike. Every matching row is returned.
     ''' </summary>
-    Friend Shared Function GetRecordLike(
+    Friend Overloads Shared Function GetRecordLike(
                 scConnection As SqlConnection,
                 stTransaction As SqlTransaction,
                 ParamArray aspParams() As Data.SqlClient.SqlParameter

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbtbTasks
     ''' Update one or more values in an existing record in table "tbTasks".
     ''' </summary>
     ''' <remarks>Use this method to update a partial set of values.  The record to be updated is identified by its primary key value(s).</remarks>
-    Friend Shared Sub Update(ByVal guidTaskID As Guid, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Overloads Shared Sub Update(ByVal guidTaskID As Guid, ByVal ParamArray aspParams() As SqlParameter)
         ' The parameter names do double duty. "@RigName" names the parameter and, with the "@"
         ' removed, the column it sets, so each name must match a column of tbTasks exactly.
         Dim aColumnEqualsParameterList As New List(Of String)
@@ -52,7 +52,7 @@ Partial Friend NotInheritable Class clsDbtbTasks
     ''' <summary>
     ''' Update all values in an existing record in table "tbTasks".
     ''' </summary>
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal guidTaskID As Guid, ByVal strProjectKey As String, ByVal strTaskName As String, ByVal dtTaskStartTime As Nullable(Of Date), ByVal strTaskDuration As String, ByVal guidParentTaskID As Nullable(Of Guid), ByVal intTaskPercentComplele As Nullable(Of Integer), ByVal abytAllProperties As Byte(), ByVal strRigName As String)
+    Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal guidTaskID As Guid, ByVal strProjectKey As String, ByVal strTaskName As String, ByVal dtTaskStartTime As Nullable(Of Date), ByVal strTaskDuration As String, ByVal guidParentTaskID As Nullable(Of Guid), ByVal intTaskPercentComplele As Nullable(Of Integer), ByVal abytAllProperties As Byte(), ByVal strRigName As String)
 
         ' Every column is overwritten, so a Nothing argument clears that column to NULL rather
         ' than leaving it unchanged. Use a ParamArray overload to change only some columns.
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class clsDbtbTasks
     ''' Update one or more values in an existing record in table "tbTasks".
     ''' </summary>
     ''' <remarks>Use this method to update a partial set of values.  The record to be updated is identified by its primary key value(s).</remarks>
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal guidTaskID As Guid, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal guidTaskID As Guid, ByVal ParamArray aspParams() As SqlParameter)
         ' The same rules apply as in the overload that opens its own connection: names map to
         ' columns, at least one parameter, no "@TaskID". Here the caller's connection must be open
         ' and have no pending transaction.
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class clsDbtbTasks
     ''' <summary>
     ''' Update all values in an existing record in table "tbTasks".
     ''' </summary>
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal guidTaskID As Guid, ByVal strProjectKey As String, ByVal strTaskName As String, ByVal dtTaskStartTime As Nullable(Of Date), ByVal strTaskDuration As String, ByVal guidParentTaskID As Nullable(Of Guid), ByVal intTaskPercentComplele As Nullable(Of Integer), ByVal abytAllProperties As Byte(), ByVal strRigName As String)
+    Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal guidTaskID As Guid, ByVal strProjectKey As String, ByVal strTaskName As String, ByVal dtTaskStartTime As Nullable(Of Date), ByVal strTaskDuration As String, ByVal guidParentTaskID As Nullable(Of Guid), ByVal intTaskPercentComplele As Nullable(Of Integer), ByVal abytAllProperties As Byte(), ByVal strRigName As String)
 
         ' This uses the same column mapping as the non-transactional full update. The change is
         ' kept or undone only with stTransaction, which the caller owns and must end.
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class clsDbtbTasks
     ''' Update one or more values in an existing record in table "tbTasks".
     ''' </summary>
     ''' <remarks>Use this method to update a partial set of values.  The record to be updated is identified by its primary key value(s).</remarks>
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal guidTaskID As Guid, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal guidTaskID As Guid, ByVal ParamArray aspParams() As SqlParameter)
         ' The same rules apply as in the other partial updates. The change becomes permanent only
         ' when the caller commits stTransaction.
         Dim aColumnEqualsParameterList As New List(Of String)

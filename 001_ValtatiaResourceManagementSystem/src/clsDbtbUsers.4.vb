@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' <summary>
     ''' Looks up one user by id. The data set holds no rows when the id is not found.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal guidUserID As Guid) As clsDstbUsers
+    Friend Overloads Shared Function GetDataSet(ByVal guidUserID As Guid) As clsDstbUsers
 
         Try
 
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 
     End Function
 
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal guidUserID As Guid) As clsDstbUsers
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal guidUserID As Guid) As clsDstbUsers
 
         Try
 
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' The caller owns the connection and may pass it open or closed. Fill opens a closed
     ''' connection and closes it again, and leaves an open one open.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrtbUsers
+    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrtbUsers
 
         ' Nothing is returned when no row matches.
         GetDataRow = Nothing
@@ -400,7 +400,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' This is the exact-match form. Parameters follow the same naming rule as GetRecord, and only
     ''' the first matching row is returned.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbUsers
+    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbUsers
 
         GetDataRow = Nothing
 
@@ -452,7 +452,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' This is the pattern-match form. String values use LIKE, so a pattern matching several users
     ''' still returns a single row.
     ''' </summary>
-    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbUsers
+    Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrtbUsers
 
         GetDataRowLike = Nothing
 
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' <summary>
     ''' Nothing is returned when the id is not found.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal guidUserID As Guid) As clsDrtbUsers
+    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal guidUserID As Guid) As clsDrtbUsers
 
         GetDataRow = Nothing
 
@@ -556,7 +556,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' The connection is supplied and kept by the caller. Fill opens and closes it only if it was
     ''' passed closed.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDttbUsers
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDttbUsers
 
         Try
 
@@ -587,7 +587,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' <summary>
     ''' The sort order is checked before the command is created. Nothing and empty strings throw.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDttbUsers
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDttbUsers
 
         Try
 

@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     'Date Last Modified :    
     '                   :    
     '*****************************************************************************************************************
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbUsers
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbUsers
 
         Try
 
@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' <summary>
     ''' Same equality filter as GetDataTable, followed by a validated ORDER BY clause.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbUsers
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbUsers
 
         Try
 
@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' <summary>
     ''' Same filter as GetDataTable, except that parameters holding a String are matched with LIKE.
     ''' </summary>
-    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbUsers
+    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbUsers
 
         Try
 
@@ -173,7 +173,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' <summary>
     ''' Pattern filter as in GetDataTableLike, then sorted by a validated ORDER BY clause.
     ''' </summary>
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbUsers
+    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDttbUsers
 
         Try
 
@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     'Date Last Modified :    
     '                   :    
     '*****************************************************************************************************************
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
                                         ByVal guidUserID As Guid) As clsDttbUsers
 
         Try
@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' <summary>
     ''' Lookup by UserID as in GetDataTable(Guid), with a validated ORDER BY clause appended.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
+    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
                                             ByVal guidUserID As Guid) As clsDttbUsers
 
         Try
@@ -309,7 +309,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     'Date Last Modified :    
     '                   :    
     '*****************************************************************************************************************
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDstbUsers
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDstbUsers
 
         Try
             Dim strSelect As String = "SELECT [UserID], [RoleID], [Username], [Password], [FirstName], [LastName], " & _
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' <summary>
     ''' Returns every row of tbUsers in a data set, in the order given by the validated clause.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDstbUsers
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDstbUsers
 
         Try
             ValidateOrderByClause(strOrderBy)
@@ -374,7 +374,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' Same equality filter as GetDataTable, filling the "tbUsers" table of a new data set instead
     ''' of a typed table.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbUsers
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbUsers
 
         Try
 
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' <summary>
     ''' Equality filter as in GetDataSet, then sorted by a validated ORDER BY clause.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbUsers
+    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDstbUsers
 
         Try
 
@@ -565,7 +565,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     'Date Last Modified :    
     '                   :    
     '*****************************************************************************************************************
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal guidUserID As Guid) As clsDstbUsers
+    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal guidUserID As Guid) As clsDstbUsers
 
         Try
             Dim strSelect As String = "SELECT [UserID], [RoleID], [Username], [Password], [FirstName], [LastName], " & _

@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 		Return Join(strItems.ToArray, ", ")
 	End Function
 
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
 			ByVal scConnection As SqlClient.SqlConnection, _
 			ByVal guidUserID As Guid) As clsDstbUsers
 
@@ -267,7 +267,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 	''' <summary>
 	''' Returns one row from the whole table, read inside the given transaction.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDrtbUsers
+	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDrtbUsers
 
 		Dim drReturn As clsDrtbUsers = Nothing
 
@@ -314,7 +314,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 	''' Returns the first row whose columns equal the given parameters. The rules for parameter
 	''' names match GetRecord.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDrtbUsers
+	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDrtbUsers
 
 		Dim drReturn As clsDrtbUsers = Nothing
 
@@ -374,7 +374,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 	''' <summary>
 	''' Like GetDataRow with parameters, except that string values are matched with LIKE.
 	''' </summary>
-	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDrtbUsers
+	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDrtbUsers
 
 		Dim drReturn As clsDrtbUsers = Nothing
 
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 	''' <summary>
 	''' Returns the row for the given UserID, or Nothing when there is none.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
+	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
 		ByVal guidUserID As Guid) As clsDrtbUsers
 
 		Dim drReturn As clsDrtbUsers = Nothing
@@ -485,7 +485,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 	''' <summary>
 	''' Returns every row of the table, unfiltered and unsorted.
 	''' </summary>
-	Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDttbUsers
+	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDttbUsers
 
 		Dim strSQL As String
 
@@ -524,7 +524,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 	''' Returns every row, ordered by the validated sort expression. The sort expression may not be
 	''' empty.
 	''' </summary>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
 			ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDttbUsers
 
 		Dim strSQL As String
@@ -564,7 +564,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 	''' <summary>
 	''' Returns the rows whose columns equal the given parameters, or all rows when none are given.
 	''' </summary>
-	Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
+	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
 		ByVal ParamArray aspParams As SqlParameter()) As clsDttbUsers
 
 		'Declare local variables
@@ -618,7 +618,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 	''' <summary>
 	''' Returns the rows matching the parameters exactly, sorted by the validated expression.
 	''' </summary>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
 			ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
 		ByVal ParamArray aspParams As SqlParameter()) As clsDttbUsers
 
@@ -677,7 +677,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
 	''' Returns the rows matching the parameters, with string values compared using LIKE and other
 	''' values using =.
 	''' </summary>
-	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
+	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
 		ByVal ParamArray aspParams As SqlParameter()) As clsDttbUsers
 
 		'Declare local variables

@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class clsDbtbUsers
     ''' Opens and closes its own connection from g_strConnectionString. The returned table is named
     ''' "tbUsers" and holds one row per match, or no rows when nothing matches.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal strFirstName As String, ByVal strLastName As String, ByVal isActive As Boolean) As DataTable
+    Friend Overloads Shared Function GetDataTable(ByVal strFirstName As String, ByVal strLastName As String, ByVal isActive As Boolean) As DataTable
         Dim dtDataTable As DataTable
         Try
             Dim strSelect As String

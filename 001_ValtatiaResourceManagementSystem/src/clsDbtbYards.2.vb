@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 	''' <summary>
 	''' Retrieves Data from Table "tbYards" and returns a DataTable.
 	''' </summary>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbYards
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbYards
 
 		Try
 
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 	''' <remarks>
 	''' String values will be compared using LIKE operator.
 	''' </remarks>
-	Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbYards
+	Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDttbYards
 
 		Try
 
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 	''' <para>Retrieves Records from the [YardID] field that match the guidYardID argument.</para>
 	''' </summary>
 	''' <param name="guidYardID">A Guid value containing the Guid to search for within the [YardID] field.</param>
-	Friend Shared Function GetDataTable(ByVal guidYardID As Guid) As clsDttbYards
+	Friend Overloads Shared Function GetDataTable(ByVal guidYardID As Guid) As clsDttbYards
 
 		Try
 
@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 	''' Retrieves Data from Table "tbYards" and returns a DataTable.
 	''' </summary>
 	''' <param name="guidYardID">A Guid value containing the Guid to search for within the [YardID] field.</param>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal guidYardID As Guid) As clsDttbYards
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal guidYardID As Guid) As clsDttbYards
 
 		Try
 

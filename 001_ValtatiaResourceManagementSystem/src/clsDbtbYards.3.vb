@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return dstData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetRecord(ByVal guidYardID As Guid) As clsDstbYards
+	Friend Overloads Shared Function GetRecord(ByVal guidYardID As Guid) As clsDstbYards
 		' This procedure handles Function "GetRecord".
 		' Function gets data from table "tbYards".
 		' Main method name "GetRecord".
@@ -153,7 +153,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return dstData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDstbYards
+	Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDstbYards
 		' This procedure handles Function "GetRecord".
 		' Function gets data from table "tbYards".
 		' Main method name "GetRecord".
@@ -218,7 +218,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return dstData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDstbYards
+	Friend Overloads Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDstbYards
 		' Variant of "GetRecord" where string parameters are searched 'LIKE'.
 		' Ret GetRecordLike value.
 		Dim dstData As clsDstbYards
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return dstData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrtbYards
+	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrtbYards
 		' This procedure handles Function "GetDataRow".
 		' Function gets data from table "tbYards".
 		' Main method name "GetDatarow".
@@ -325,7 +325,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return drtData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
 			ByVal ParamArray aspParams() As SqlParameter) As clsDrtbYards
 		' This procedure handles Function "GetDataRow".
 		' Function gets data from table "tbYards".
@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return drtData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
+	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
 			ByVal ParamArray aspParams() As SqlParameter) As clsDrtbYards
 		' Variant of "GetDataRow" where string parameters are searched 'LIKE'.
 		' Ret GetDataRowLike value.
@@ -445,7 +445,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return drtData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
 			ByVal guidYardID As Guid) As clsDrtbYards
 		' This procedure handles Function "GetDataRow".
 		' Function gets data from table "tbYards".
@@ -488,7 +488,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return drtData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDttbYards
+	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDttbYards
 		' This procedure handles Function "GetDataTable".
 		' Function gets data from table "tbYards".
 		' Main method name "GetDatatable".
@@ -523,7 +523,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return dttData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
 			ByVal scConnection As SqlConnection) As clsDttbYards
 		' This procedure handles Function "GetDataTableSort".
 		' Function gets data from table "tbYards".
@@ -565,7 +565,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return dttData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
 			ByVal ParamArray aspParams() As SqlParameter) As clsDttbYards
 		' This procedure handles Function "GetDataTable".
 		' Function gets data from table "tbYards".
@@ -618,7 +618,7 @@ Partial Friend NotInheritable Class clsDbtbYards
 		Return dttData
 	End Function
 	'--------------------------------------------------------------------------------
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
 			ByVal scConnection As SqlConnection, _
 			ByVal ParamArray aspParams() As SqlParameter) As clsDttbYards
 		' This procedure handles Function "GetDataTableSort".

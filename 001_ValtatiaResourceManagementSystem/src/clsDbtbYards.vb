@@ -617,4 +617,41 @@ Partial Friend NotInheritable Class clsDbtbYards
     End Sub
 #End Region
 
+#Region "Drop-down Method"
+
+    ''' <summary>
+    ''' Gets the active yards for the yard drop-down of the plant register: YardID as the value and
+    ''' the yard's street address line 2 as "Street Address 2", sorted by that address.
+    ''' </summary>
+    ''' <returns>An untyped DataTable with the columns YardID and "Street Address 2".</returns>
+    Friend Shared Function GetYards() As DataTable
+
+        Const strSQL As String = "SELECT [YardID], [Address2] AS [Street Address 2] FROM [tbYards] " & _
+                                 "WHERE [IsActive] = @IsActive ORDER BY [Address2] ASC"
+
+        Dim dtYards As DataTable
+
+        Try
+            Using scConnection As SqlConnection = New SqlConnection(g_strConnectionString)
+                scConnection.Open()
+                Using scCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
+                    scCommand.Parameters.Add("@IsActive", SqlDbType.Bit).Value = True
+                    Using sdaAdapter As SqlDataAdapter = New SqlDataAdapter(scCommand)
+                        dtYards = New DataTable("tbYards")
+                        sdaAdapter.Fill(dtYards)
+                    End Using
+                End Using
+                scConnection.Close()
+            End Using
+        Catch ex As System.Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New System.ApplicationException("clsDbtbYards.GetYards: Error retrieving data from table ""tbYards"": " & ex.Message, ex)
+        End Try
+
+        Return dtYards
+
+    End Function
+#End Region
+
 End Class

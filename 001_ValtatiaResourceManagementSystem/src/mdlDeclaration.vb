@@ -9,6 +9,18 @@ Public Module mdlDeclaration
     Public g_strConnectionString As String
 
     ''' <summary>
+    ''' The user whose UserName is the operating system's login name, and their ID.
+    ''' </summary>
+    Friend g_userInfo As clsDbtbUsers.clsDrtbUsers
+    Public g_guidUserID As Guid
+
+    ''' <summary>
+    ''' From the user's role: "Admin" may add and delete rows, "View Only" may not edit.
+    ''' </summary>
+    Public g_blnIsAdmin As Boolean
+    Public g_blnIsViewOnlyUser As Boolean
+
+    ''' <summary>
     ''' The program's folder (the Templates folder lies beneath it).
     ''' </summary>
     Public ReadOnly Property AppPath() As String

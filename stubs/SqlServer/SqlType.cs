@@ -1,0 +1,380 @@
+// Stand-in for SQL Server: the SQL Server column types, how their values are kept in SQLite and
+// how they travel in TDS (result columns out, RPC parameters in).
+using System.Globalization;
+using System.Numerics;
+using System.Text;
+using System.Text.RegularExpressions;
+
+namespace SqlServerStandIn;
+
+enum Kind { Int, BigInt, SmallInt, TinyInt, Bit, Guid, DateTime, Decimal, Money, Float, Real, NVarChar, VarBinary }
+
+sealed class SqlType
+{
+    public Kind Kind;
+    public string Name;      // SQL Server's name, lower case: "nvarchar", "decimal", ...
+    public int Length;       // characters (text) or bytes (binary); -1 = max
+    public byte Precision, Scale;
+
+    static readonly CultureInfo Inv = CultureInfo.InvariantCulture;
+    static readonly Regex DeclPattern = new(@"^\s*([a-z_]+(?:\s+precision)?)(?:\s+real)?\s*(?:\(\s*(-?\d+|max)\s*(?:,\s*(\d+)\s*)?\))?", RegexOptions.IgnoreCase);
+
+    /// <summary>The type of a declared column type text such as "NVARCHAR(50)"; null when unknown.</summary>
+    public static SqlType Parse(string strDecl)
+    {
+        if (string.IsNullOrWhiteSpace(strDecl)) return null;
+        Match m = DeclPattern.Match(strDecl);
+        if (!m.Success) return null;
+        string strName = m.Groups[1].Value.ToLowerInvariant();
+        int? intArg1 = m.Groups[2].Success ? (m.Groups[2].Value.ToLowerInvariant() == "max" ? -1 : int.Parse(m.Groups[2].Value)) : null;
+        int? intArg2 = m.Groups[3].Success ? int.Parse(m.Groups[3].Value) : null;
+        var t = new SqlType { Name = strName };
+        switch (strName)
+        {
+            case "int": case "integer": t.Kind = Kind.Int; t.Name = "int"; break;
+            case "bigint": t.Kind = Kind.BigInt; break;
+            case "smallint": t.Kind = Kind.SmallInt; break;
+            case "tinyint": t.Kind = Kind.TinyInt; break;
+            case "bit": t.Kind = Kind.Bit; break;
+            case "uniqueidentifier": t.Kind = Kind.Guid; break;
+            case "datetime": case "smalldatetime": case "date": case "datetime2": t.Kind = Kind.DateTime; break;
+            case "decimal": case "numeric":
+                t.Kind = Kind.Decimal; t.Precision = (byte)(intArg1 ?? 18); t.Scale = (byte)(intArg2 ?? 0); break;
+            case "money": case "smallmoney": t.Kind = Kind.Money; break;
+            case "float": case "double precision": t.Kind = Kind.Float; t.Name = "float"; break;
+            case "real": t.Kind = Kind.Real; break;
+            case "nvarchar": case "varchar": case "nchar": case "char": case "sysname":
+                t.Kind = Kind.NVarChar; t.Length = intArg1 ?? (strName == "sysname" ? 128 : 1); break;
+            case "ntext": case "text": case "xml": t.Kind = Kind.NVarChar; t.Length = -1; break;
+            case "varbinary": case "binary": t.Kind = Kind.VarBinary; t.Length = intArg1 ?? 1; break;
+            case "image": t.Kind = Kind.VarBinary; t.Length = -1; break;
+            default: return null;
+        }
+        return t;
+    }
+
+    public static SqlType Text(int intLength) => new() { Kind = Kind.NVarChar, Name = "nvarchar", Length = intLength };
+
+    /// <summary>The type of an expression column, from the values it holds.</summary>
+    public static SqlType FromValues(IEnumerable<object> values)
+    {
+        bool blnText = false, blnBlob = false, blnReal = false, blnBig = false, blnInt = false, blnDates = true;
+        int intMaxText = 0;
+        foreach (object v in values)
+        {
+            switch (v)
+            {
+                case string s:
+                    blnText = true;
+                    intMaxText = Math.Max(intMaxText, s.Length);
+                    blnDates &= DatePattern.IsMatch(s);
+                    break;
+                case byte[]: blnBlob = true; break;
+                case double: blnReal = true; break;
+                case long l: blnInt = true; if (l < int.MinValue || l > int.MaxValue) blnBig = true; break;
+            }
+        }
+        // A text column holding only dates in the stored form (MIN(StartDate), ...) is a datetime.
+        if (blnText && blnDates && !blnBlob && !blnReal && !blnInt) return new SqlType { Kind = Kind.DateTime, Name = "datetime" };
+        if (blnText) return Text(intMaxText > 4000 ? -1 : 4000);
+        if (blnBlob) return new SqlType { Kind = Kind.VarBinary, Name = "varbinary", Length = -1 };
+        if (blnReal) return new SqlType { Kind = Kind.Float, Name = "float" };
+        if (blnBig) return new SqlType { Kind = Kind.BigInt, Name = "bigint" };
+        if (blnInt) return new SqlType { Kind = Kind.Int, Name = "int" };
+        return Text(4000);
+    }
+
+    static readonly Regex DatePattern = new(@"^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\.\d{3}$");
+
+    /// <summary>True for the types kept as text that compare without regard to case.</summary>
+    public bool IsCaseInsensitiveText => Kind == Kind.NVarChar || Kind == Kind.Guid;
+
+    /// <summary>Decimal and money columns are declared "DECIMAL REAL(18,2)" in SQLite so their values are kept as
+    /// floating point (SQLite's numeric affinity would keep 100000.00 as an integer and divide as integers).</summary>
+    public bool NeedsRealAffinity => Kind == Kind.Decimal || Kind == Kind.Money;
+
+    #region Catalog facts (sys.columns, INFORMATION_SCHEMA.COLUMNS)
+    public (byte Precision, byte Scale, short MaxLength) CatalogSizes() => Kind switch
+    {
+        Kind.Int => (10, 0, 4),
+        Kind.BigInt => (19, 0, 8),
+        Kind.SmallInt => (5, 0, 2),
+        Kind.TinyInt => (3, 0, 1),
+        Kind.Bit => (1, 0, 1),
+        Kind.Guid => (0, 0, 16),
+        Kind.DateTime => Name switch { "date" => (10, 0, 3), "smalldatetime" => (16, 0, 4), "datetime2" => (27, 7, 8), _ => (23, 3, 8) },
+        Kind.Decimal => (Precision, Scale, 17),
+        Kind.Money => Name == "smallmoney" ? ((byte)10, (byte)4, (short)4) : ((byte)19, (byte)4, (short)8),
+        Kind.Float => (53, 0, 8),
+        Kind.Real => (24, 0, 4),
+        Kind.NVarChar => (0, 0, (short)(Length < 0 || Name is "ntext" or "text" or "xml" ? (Name is "ntext" or "text" ? 16 : -1) : Name is "nvarchar" or "nchar" or "sysname" ? Length * 2 : Length)),
+        _ => (0, 0, (short)(Length < 0 ? (Name == "image" ? 16 : -1) : Length)),
+    };
+
+    public int? CharacterMaximumLength => Kind switch
+    {
+        Kind.NVarChar or Kind.VarBinary => Name switch { "ntext" => 1073741823, "text" or "image" => int.MaxValue, _ => Length },
+        _ => null,
+    };
+    #endregion
+
+    #region Values kept in SQLite
+    /// <summary>Canonical text of a date: sorts and compares as a date; rounded as SQL Server's datetime.</summary>
+    public static string DateText(DateTime dt)
+    {
+        (int intDays, int intTicks) = DateTimeParts(dt);
+        DateTime dtRounded = PartsToDate(intDays, intTicks).AddTicks(5000);
+        return dtRounded.AddTicks(-(dtRounded.Ticks % 10000)).ToString("yyyy-MM-dd HH:mm:ss.fff", Inv);
+    }
+
+    public static string GuidText(Guid g) => g.ToString("D").ToUpperInvariant();
+
+    static (int, int) DateTimeParts(DateTime dt)
+    {
+        var epoch = new DateTime(1900, 1, 1);
+        int intDays = (dt.Date - epoch).Days;
+        int intTicks = (int)Math.Round(dt.TimeOfDay.Ticks / (double)TimeSpan.TicksPerSecond * 300.0);
+        if (intTicks >= 300 * 86400) { intDays++; intTicks = 0; }
+        return (intDays, intTicks);
+    }
+
+    static DateTime PartsToDate(int intDays, int intTicks) =>
+        new DateTime(1900, 1, 1).AddDays(intDays).AddTicks((long)Math.Round(intTicks * (TimeSpan.TicksPerSecond / 300.0)));
+
+    static DateTime ToDate(object v) => v switch
+    {
+        string s => DateTime.Parse(s, Inv, DateTimeStyles.AllowWhiteSpaces),
+        _ => throw new InvalidCastException($"Conversion failed when converting '{v}' to datetime."),
+    };
+
+    static decimal ToDecimal(object v) => v switch
+    {
+        long l => l,
+        double d => (decimal)d,
+        string s => decimal.Parse(s, NumberStyles.Float, Inv),
+        _ => throw new InvalidCastException($"Error converting '{v}' to numeric."),
+    };
+
+    static long ToLong(object v) => v switch
+    {
+        long l => l,
+        double d => (long)d,
+        string s => s.Equals("true", StringComparison.OrdinalIgnoreCase) ? 1 : s.Equals("false", StringComparison.OrdinalIgnoreCase) ? 0 : (long)decimal.Parse(s, NumberStyles.Float, Inv),
+        _ => throw new InvalidCastException($"Conversion failed when converting '{v}' to int."),
+    };
+
+    static double ToDouble(object v) => v switch
+    {
+        long l => l,
+        double d => d,
+        string s => double.Parse(s, NumberStyles.Float, Inv),
+        _ => throw new InvalidCastException($"Error converting '{v}' to float."),
+    };
+
+    static string ToText(object v) => v switch
+    {
+        string s => s,
+        long l => l.ToString(Inv),
+        double d => d.ToString("R", Inv),
+        byte[] b => Encoding.UTF8.GetString(b),
+        _ => v.ToString(),
+    };
+    #endregion
+
+    #region TDS: result columns
+    public void WriteTypeInfo(TokenWriter w)
+    {
+        switch (Kind)
+        {
+            case Kind.Int: w.Byte(0x26); w.Byte(4); break;
+            case Kind.BigInt: w.Byte(0x26); w.Byte(8); break;
+            case Kind.SmallInt: w.Byte(0x26); w.Byte(2); break;
+            case Kind.TinyInt: w.Byte(0x26); w.Byte(1); break;
+            case Kind.Bit: w.Byte(0x68); w.Byte(1); break;
+            case Kind.Guid: w.Byte(0x24); w.Byte(16); break;
+            case Kind.DateTime: w.Byte(0x6F); w.Byte(8); break;
+            case Kind.Decimal: w.Byte(Name == "numeric" ? (byte)0x6C : (byte)0x6A); w.Byte(17); w.Byte(Precision); w.Byte(Scale); break;
+            case Kind.Money: w.Byte(0x6E); w.Byte(8); break;
+            case Kind.Float: w.Byte(0x6D); w.Byte(8); break;
+            case Kind.Real: w.Byte(0x6D); w.Byte(4); break;
+            case Kind.NVarChar: w.Byte(0xE7); w.UShort(IsPlp ? 0xFFFF : Length * 2); w.Bytes(TokenWriter.Collation); break;
+            case Kind.VarBinary: w.Byte(0xA5); w.UShort(IsPlp ? 0xFFFF : Length); break;
+        }
+    }
+
+    bool IsPlp => Length < 0 || (Kind == Kind.NVarChar ? Length > 4000 : Length > 8000);
+
+    /// <summary>Writes one value of a ROW token; v is what SQLite holds (null, long, double, string, byte[]).</summary>
+    public void WriteValue(TokenWriter w, object v)
+    {
+        if (v == null)
+        {
+            if (Kind == Kind.NVarChar || Kind == Kind.VarBinary)
+            {
+                if (IsPlp) w.Long(-1); else w.UShort(0xFFFF);
+            }
+            else w.Byte(0);
+            return;
+        }
+        switch (Kind)
+        {
+            case Kind.Int: w.Byte(4); w.Int((int)ToLong(v)); break;
+            case Kind.BigInt: w.Byte(8); w.Long(ToLong(v)); break;
+            case Kind.SmallInt: w.Byte(2); w.UShort((short)ToLong(v)); break;
+            case Kind.TinyInt: w.Byte(1); w.Byte((byte)ToLong(v)); break;
+            case Kind.Bit: w.Byte(1); w.Byte((byte)(ToLong(v) != 0 ? 1 : 0)); break;
+            case Kind.Guid:
+                w.Byte(16);
+                w.Bytes((v is byte[] b && b.Length == 16 ? new Guid(b) : Guid.Parse(ToText(v))).ToByteArray());
+                break;
+            case Kind.DateTime:
+                (int intDays, int intTicks) = DateTimeParts(ToDate(v));
+                w.Byte(8); w.Int(intDays); w.Int(intTicks);
+                break;
+            case Kind.Decimal:
+                decimal dec = Math.Round(ToDecimal(v), Scale, MidpointRounding.AwayFromZero);
+                var big = new BigInteger(Math.Abs(dec) * (decimal)Math.Pow(10, Scale));
+                var mag = new byte[16];
+                big.ToByteArray(isUnsigned: true).CopyTo(mag, 0);
+                w.Byte(17); w.Byte((byte)(dec < 0 ? 0 : 1)); w.Bytes(mag);
+                break;
+            case Kind.Money:
+                long lngMoney = (long)Math.Round(ToDecimal(v) * 10000m);
+                w.Byte(8); w.Int((int)(lngMoney >> 32)); w.UInt((uint)lngMoney);
+                break;
+            case Kind.Float: w.Byte(8); w.Bytes(BitConverter.GetBytes(ToDouble(v))); break;
+            case Kind.Real: w.Byte(4); w.Bytes(BitConverter.GetBytes((float)ToDouble(v))); break;
+            case Kind.NVarChar: WriteBytes(w, Encoding.Unicode.GetBytes(ToText(v))); break;
+            case Kind.VarBinary: WriteBytes(w, v is byte[] bytes ? bytes : Encoding.UTF8.GetBytes(ToText(v))); break;
+        }
+    }
+
+    void WriteBytes(TokenWriter w, byte[] data)
+    {
+        if (!IsPlp) { w.UShort(data.Length); w.Bytes(data); return; }
+        w.Long(data.Length);
+        if (data.Length > 0) { w.Int(data.Length); w.Bytes(data); }
+        w.Int(0);
+    }
+    #endregion
+
+    #region TDS: RPC parameters
+    /// <summary>Reads a parameter's TYPE_INFO and value; returns the value as SQLite keeps it.</summary>
+    public static object ReadParam(TdsReader r)
+    {
+        byte bytType = r.Byte();
+        switch (bytType)
+        {
+            // Fixed-length types: the value follows with no length.
+            case 0x1F: return null;
+            case 0x30: return (long)r.Byte();
+            case 0x32: return (long)(r.Byte() != 0 ? 1 : 0);
+            case 0x34: return (long)(short)r.UShort();
+            case 0x38: return (long)r.Int();
+            case 0x7F: return r.Long();
+            case 0x3B: return (double)BitConverter.ToSingle(r.Bytes(4));
+            case 0x3E: return BitConverter.ToDouble(r.Bytes(8));
+            case 0x3C: case 0x7A: case 0x3A: case 0x3D: return FixedValue(bytType, r, bytType switch { 0x3C or 0x3D => 8, _ => 4 });
+            // Types with a one-byte length.
+            case 0x26: case 0x68: case 0x6D: case 0x6E: case 0x6F: case 0x24:
+            {
+                r.Byte();
+                int n = r.Byte();
+                if (n == 0) return null;
+                switch (bytType)
+                {
+                    case 0x24: return GuidText(new Guid(r.Bytes(16)));
+                    case 0x68: return (long)(r.Byte() != 0 ? 1 : 0);
+                    case 0x6D: return n == 4 ? BitConverter.ToSingle(r.Bytes(4)) : BitConverter.ToDouble(r.Bytes(8));
+                    case 0x6E: return FixedValue(n == 4 ? (byte)0x7A : (byte)0x3C, r, n);
+                    case 0x6F: return FixedValue(n == 4 ? (byte)0x3A : (byte)0x3D, r, n);
+                    default: return n switch { 1 => (long)r.Byte(), 2 => (long)(short)r.UShort(), 4 => (long)r.Int(), _ => r.Long() };
+                }
+            }
+            case 0x6A: case 0x6C:
+            {
+                r.Byte(); r.Byte();
+                byte bytScale = r.Byte();
+                int n = r.Byte();
+                if (n == 0) return null;
+                bool blnPositive = r.Byte() == 1;
+                var mag = new BigInteger(r.Bytes(n - 1), isUnsigned: true);
+                decimal dec = (decimal)mag / (decimal)Math.Pow(10, bytScale);
+                return (double)(blnPositive ? dec : -dec);
+            }
+            case 0x28:
+            {
+                int n = r.Byte();
+                if (n == 0) return null;
+                return DateText(DateTime.MinValue.AddDays(ReadUInt24(r)));
+            }
+            case 0x29: case 0x2A: case 0x2B:
+            {
+                byte bytScale = r.Byte();
+                int n = r.Byte();
+                if (n == 0) return null;
+                int intTimeLen = bytScale <= 2 ? 3 : bytScale <= 4 ? 4 : 5;
+                var tb = r.Bytes(intTimeLen).Concat(new byte[8 - intTimeLen]).ToArray();
+                long lngTicks = BitConverter.ToInt64(tb) * (long)Math.Pow(10, 7 - bytScale);
+                if (bytType == 0x29) return new TimeSpan(lngTicks).ToString("c", Inv);
+                var dt = DateTime.MinValue.AddDays(ReadUInt24(r)).AddTicks(lngTicks);
+                if (bytType == 0x2B) dt = dt.AddMinutes((short)r.UShort());
+                return DateText(dt);
+            }
+            // Types with a two-byte length (or partly length-prefixed when the maximum is 0xFFFF).
+            case 0xA7: case 0xAF: case 0xE7: case 0xEF: case 0xA5: case 0xAD:
+            {
+                int intMax = r.UShort();
+                bool blnText = bytType is not (0xA5 or 0xAD);
+                if (blnText) r.Bytes(5);
+                byte[] data;
+                if (intMax == 0xFFFF) data = r.Plp();
+                else
+                {
+                    int n = r.UShort();
+                    data = n == 0xFFFF ? null : r.Bytes(n);
+                }
+                if (data == null) return null;
+                if (!blnText) return data;
+                return bytType is 0xE7 or 0xEF ? Encoding.Unicode.GetString(data) : Encoding.Latin1.GetString(data);
+            }
+            // text, ntext, image: four-byte lengths.
+            case 0x23: case 0x63: case 0x22:
+            {
+                r.Int();
+                if (bytType != 0x22) r.Bytes(5);
+                int n = r.Int();
+                if (n == -1) return null;
+                byte[] data = r.Bytes(n);
+                return bytType switch { 0x63 => Encoding.Unicode.GetString(data), 0x23 => Encoding.Latin1.GetString(data), _ => data };
+            }
+            case 0xF1:
+            {
+                if (r.Byte() != 0) { r.BVarchar(); r.BVarchar(); r.UsVarchar(); }
+                byte[] data = r.Plp();
+                return data == null ? null : Encoding.Unicode.GetString(data);
+            }
+            default:
+                throw new NotSupportedException($"Parameter type 0x{bytType:X2} is not supported.");
+        }
+    }
+
+    static object FixedValue(byte bytType, TdsReader r, int n)
+    {
+        switch (bytType)
+        {
+            case 0x3C: { long hi = r.Int(); long lo = r.UInt(); return (double)(((hi << 32) | lo) / 10000m); }
+            case 0x7A: return (double)(r.Int() / 10000m);
+            case 0x3A: { int intDays = r.UShort(); int intMinutes = r.UShort(); return DateText(new DateTime(1900, 1, 1).AddDays(intDays).AddMinutes(intMinutes)); }
+            default: { int intDays = r.Int(); int intTicks = r.Int(); return DateText(PartsToDate(intDays, intTicks)); }
+        }
+    }
+
+    static int ReadUInt24(TdsReader r) { var b = r.Bytes(3); return b[0] | (b[1] << 8) | (b[2] << 16); }
+    #endregion
+}
+
+static class TdsReaderExtensions
+{
+    public static string UsVarchar(this TdsReader r) => r.Unicode(r.UShort());
+}
