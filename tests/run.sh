@@ -11,6 +11,7 @@ server=
 trap '[ -n "$server" ] && kill "$server" 2>/dev/null; rm -rf "$work"' EXIT
 if [ -f stubs/SqlServer/SqlServer.csproj ]; then
   dotnet build stubs/SqlServer/SqlServer.csproj -nologo -v q -clp:ErrorsOnly -o "$work/server"
+  export VRMS_SQLSERVER_DLL="$work/server/SqlServer.dll"
   port=$(python3 -c 'import socket; s = socket.socket(); s.bind(("127.0.0.1", 0)); print(s.getsockname()[1])')
   dotnet "$work/server/SqlServer.dll" "$port" "$work/test.db" \
     001_ValtatiaResourceManagementSystem/src/Database/CreateDatabase.sql > "$work/server.log" 2>&1 &
@@ -18,6 +19,7 @@ if [ -f stubs/SqlServer/SqlServer.csproj ]; then
   for _ in $(seq 1 100); do grep -q listening "$work/server.log" && break; sleep 0.2; done
   export VRMS_CONNECTION_STRING="Data Source=127.0.0.1,$port;Initial Catalog=ValtatiaResourceManagementSystem;User ID=sa;Password=test"
 fi
+export XDG_DATA_HOME="$work/data"
 packages=$(dotnet nuget locals global-packages --list | sed 's/^[^:]*: *//')
 export MONO_IOMAP=all
 xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
