@@ -67,8 +67,6 @@ sealed class Engine : IDisposable
     {
         m_conn.CreateFunction("NEWID", () => SqlType.GuidText(Guid.NewGuid()), isDeterministic: false);
         m_conn.CreateFunction("GETDATE", () => SqlType.DateText(DateTime.Now), isDeterministic: false);
-        m_conn.CreateFunction<string, long?>("LEN", s => s?.TrimEnd(' ').Length, isDeterministic: true);
-        m_conn.CreateFunction<string, long?>("YEAR", s => s == null ? null : DateTime.Parse(s, Inv).Year, isDeterministic: true);
         m_conn.CreateFunction<string, long, long, string, string>("STUFF", (s, lngStart, lngLength, strNew) =>
         {
             if (s == null || lngStart < 1 || lngStart > s.Length) return null;

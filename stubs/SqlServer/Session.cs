@@ -138,7 +138,10 @@ sealed class Session
             {
                 var named = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
                 foreach ((string strName, object v) in prms.Skip(2)) named[strName.StartsWith('@') ? strName : "@" + strName] = v;
+                // SET options made inside sp_executesql (the client's SET FMTONLY ON ...) end with it, as in SQL Server.
+                (bool blnFmtOnly, bool blnBrowse) = (m_engine.FmtOnly, m_engine.Browse);
                 blnOk = m_engine.ExecuteBatch(prms[0].Value as string ?? "", named, w, true);
+                (m_engine.FmtOnly, m_engine.Browse) = (blnFmtOnly, blnBrowse);
             }
             else
             {

@@ -1,5 +1,7 @@
 -- The program's database: every table the program's code reads and writes.
 -- tbDBVersion is created by the upgrade module (mdlUpgrade / modDbUpgrade) at start.
+-- The stand-in SQL Server (stubs/SqlServer) runs this file when it creates a new database: T-SQL
+-- CREATE TABLE with SQL Server types and column constraints; each statement ends with ; or a GO line.
 
 -- Users and roles
 CREATE TABLE [tbUsers] (
