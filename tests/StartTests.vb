@@ -23,6 +23,22 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub KnownUserReachesTheNamedScreenWithTheGlobalsOfTheirRole()
+        ForgetLoginUser()
+        ' Role 3 is the seeded "View Only".
+        Dim guidUserID As Guid = clsDbtbUsers.Insert(3, Environment.UserName, Nothing, Nothing, Nothing, Nothing, True, Date.Now, Nothing)
+        Using frmScreen As Form = StartUp(New String() {"frmSchedulesPeriod_Copy"})
+            Assert.IsType(Of frmSchedulesPeriod_Copy)(frmScreen)
+        End Using
+        Assert.Equal(guidUserID, g_guidUserID)
+        Assert.Equal(guidUserID, g_userInfo.UserID)
+        Assert.True(g_blnIsViewOnlyUser)
+        Assert.False(g_blnIsAdmin)
+        Dim lstMessages = AnswerMessageBoxes(Sub() Assert.Null(StartUp(New String() {"frmNoSuchScreen"})))
+        Assert.Equal("There is no screen frmNoSuchScreen.", Assert.Single(lstMessages))
+    End Sub
+
+    <Fact>
     Public Sub UnknownLoginNameEndsWithItsMessage()
         ForgetLoginUser()
         Dim frmScreen As Form = Nothing
