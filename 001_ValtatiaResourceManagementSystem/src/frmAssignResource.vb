@@ -41,15 +41,15 @@ Public Class frmAssignResource
 #Region " Private Methods "
     Private Sub LoadData()
         m_dtRigs = clsDbtbRigs.GetDataTableSort("RigName ASC")
-        m_dtJobs = clsDbtbJobs.GetDataTableSort("JobTitle ASC")
+        m_dtJobs = clsDbtbJobs.GetDataTableSort("JobName ASC")
 
         cboRigNo.DataSource = m_dtRigs
         cboRigNo.DisplayMember = "RigName"
         cboRigNo.ValueMember = "RigName"
 
         cboJobTitle.DataSource = m_dtJobs
-        cboJobTitle.DisplayMember = "JobTitle"
-        cboJobTitle.ValueMember = "JobTitle"
+        cboJobTitle.DisplayMember = "JobName"
+        cboJobTitle.ValueMember = "JobName"
 
         ' Setting Text selects the matching list entry, so the lists must be bound first.
         cboRigNo.Text = m_strRigNo

@@ -11,7 +11,10 @@ Module mdlMain
         Dim frmScreen As Form = StartUp(args)
 
         If frmScreen IsNot Nothing Then
-            Application.Run(frmScreen)
+            ' Shown as a dialog, so that a dialog screen (frmSchedulesPeriod_Copy) closes when its
+            ' buttons set DialogResult; Exit then raises ApplicationExit, on which the settings save.
+            frmScreen.ShowDialog()
+            Application.Exit()
         End If
 
     End Sub
