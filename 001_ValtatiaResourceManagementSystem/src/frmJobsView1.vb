@@ -324,6 +324,7 @@ Public Class frmJobsView1
             newChild.Cells("IsActive").Value = b_isActive
             newChild.Cells("CreatedBy").Value = g_userID
             newChild.Cells("CreatedDate").Value = d_createdDate
+            clsDbtbJobStages.Insert(g_jobStageID, g_jobID, CInt(newChild.Cells("StageNo").Value), Nothing, Nothing, Nothing, Nothing, Nothing, "Lost", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, b_isActive, g_userID, Nothing, d_createdDate, Nothing)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Information")
         Finally
@@ -1003,6 +1004,7 @@ Public Class frmJobsView1
             newChild.Cells("IsActive").Value = b_isActive
             newChild.Cells("CreatedBy").Value = g_userID
             newChild.Cells("CreatedDate").Value = d_createdDate
+            clsDbtbJobStages.Insert(g_jobStageID, g_jobID, CInt(newChild.Cells("StageNo").Value), Nothing, Nothing, Nothing, Nothing, Nothing, "Lost", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, b_isActive, g_userID, Nothing, d_createdDate, Nothing)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error")
         Finally

@@ -26,7 +26,7 @@ Public Class frmPlantRegisterView
 
 		Try
 			Dim strSQL As String = "Select r.RigID, r.RigName, r.Manufacturer, r.RigModel, r.OperatingWeight, r.Torque, r.StandardDepth, r.MaxDepth, r.YearManufacture, r.DateInService, r.DateOutService"
-			strSQL &= " , r.ResourceRate, r.FuelRate, r.ResourceType, r.[ResourceSubType], r.ResourceID, r.IsActive,  r.CreatedDate, r.ModifiedDate "
+			strSQL &= " , r.ResourceRate, r.FuelRate, r.ResourceType, r.[ResourceSubType], r.ResourceID, r.LocationID, r.IsActive,  r.CreatedDate, r.ModifiedDate "
 			strSQL &= " FROM tbRigs as r "
 			strSQL &= " WHERE r.IsActive=1 AND r.RigName LIKE @RigName"
 			strSQL &= " ORDER BY r.RigName ASC"
@@ -217,6 +217,8 @@ Public Class frmPlantRegisterView
 		e.Layout.Bands(0).Columns("ResourceType").Header.Caption = "Type"
 		e.Layout.Bands(0).Columns("ResourceSubType").Header.Caption = "Subtype"
 		e.Layout.Bands(0).Columns("ResourceID").Header.Caption = "Legacy ID"
+		e.Layout.Bands(0).Columns("LocationID").Header.Caption = "Yard"
+		e.Layout.Bands(0).Columns("LocationID").ValueList = cboLocation
 
 		e.Layout.Bands(0).Columns("DateInService").Format = "dd-MMM-yyyy"
 		e.Layout.Bands(0).Columns("DateOutService").Format = "dd-MMM-yyyy"
