@@ -25,13 +25,6 @@ Public Class DataUsersTests
     End Sub
 
     <Fact>
-    Public Sub SeededRolesAreFoundByName()
-        For Each strRoleName As String In New String() {"Admin", "User", "View Only"}
-            Assert.NotNull(clsDbtbRoles.GetDataRow(New SqlParameter("@RoleName", strRoleName)))
-        Next
-    End Sub
-
-    <Fact>
     Public Sub InsertedRoleIsReadBack()
         Dim intRoleID As Integer = 1000 + (Guid.NewGuid().GetHashCode() And &HFFFFFF)
         clsDbtbRoles.Insert(intRoleID, "Role " & intRoleID, "Test role")

@@ -729,6 +729,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
                 scConnection.Open()
                 Using scCommand As New SqlCommand(strSQL, scConnection)
                     scCommand.Parameters.Add("@FromDate", SqlDbType.DateTime).Value = dtFrom
+                    scCommand.Parameters.Add("@IsActive", SqlDbType.Bit).Value = True
                     Using sdaAdapter As New SqlDataAdapter(scCommand)
                         Dim dtResult As New DataTable("tbJobStages")
                         sdaAdapter.Fill(dtResult)
@@ -765,6 +766,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
                 Using scCommand As New SqlCommand(strSQL, scConnection)
                     scCommand.Parameters.Add("@StartDate", SqlDbType.DateTime).Value = dtStart
                     scCommand.Parameters.Add("@EndDate", SqlDbType.DateTime).Value = dtEnd
+                    scCommand.Parameters.Add("@IsActive", SqlDbType.Bit).Value = True
                     Using sdaAdapter As New SqlDataAdapter(scCommand)
                         Dim dtResult As New DataTable("tbJobStages")
                         sdaAdapter.Fill(dtResult)
@@ -796,7 +798,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
                " INNER JOIN [tbJobs] AS j ON js.[JobID] = j.[JobID]" & _
                " LEFT OUTER JOIN (SELECT [StreetAddress2], MIN([LocationName]) AS [LocationName] FROM [tbLocations] GROUP BY [StreetAddress2]) AS l" & _
                " ON j.[Address2] = l.[StreetAddress2]" & _
-               " WHERE js.[IsActive] = 1 AND j.[IsActive] = 1"
+               " WHERE js.[IsActive] = @IsActive AND j.[IsActive] = @IsActive"
 
     End Function
 

@@ -12,11 +12,11 @@ Partial Friend NotInheritable Class clsDbtbStates
     ''' tbStates, optionally bracketed, with an optional ASC or DESC.
     ''' </summary>
     ''' <param name="strOrderBy">Column names and sort directions, e.g. "StateName ASC".</param>
-    ''' <returns>A clsDttbStates with the rows in the requested order.</returns>
+    ''' <returns>A DataTable with the rows in the requested order.</returns>
     ''' <exception cref="ApplicationException">Thrown when the order is refused or the query fails.</exception>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDttbStates
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As DataTable
 
-        Dim dttbStates As clsDttbStates
+        Dim dtStates As DataTable
 
         Try
             Dim strSQL As String = "SELECT [StateID], [StateName], [IsActive] FROM [tbStates] ORDER BY " & CheckOrderBy(strOrderBy)
@@ -25,8 +25,8 @@ Partial Friend NotInheritable Class clsDbtbStates
                 scConnection.Open()
                 Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
                     Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                        dttbStates = New clsDttbStates
-                        sdaAdapter.Fill(dttbStates)
+                        dtStates = New DataTable("tbStates")
+                        sdaAdapter.Fill(dtStates)
                     End Using
                 End Using
                 scConnection.Close()
@@ -38,7 +38,7 @@ Partial Friend NotInheritable Class clsDbtbStates
             Throw New ApplicationException("clsDbtbStates.GetDataTableSort: Error retrieving data from table ""tbStates"": " & ex.Message, ex)
         End Try
 
-        Return dttbStates
+        Return dtStates
 
     End Function
 
@@ -119,259 +119,6 @@ Partial Friend NotInheritable Class clsDbtbStates
         Return String.Join(", ", lstrTerms.ToArray())
 
     End Function
-
-#End Region
-
-#Region " Typed Data Table "
-
-    ''' <summary>
-    ''' Typed table holding StateID (Guid, required), StateName and IsActive (both nullable).
-    ''' </summary>
-    Friend Class clsDttbStates
-        Inherits TypedTableBase(Of clsDrtbStates)
-
-        Private m_dcStateID As DataColumn
-        Private m_dcStateName As DataColumn
-        Private m_dcIsActive As DataColumn
-
-        Public Event tbStatesRowChanging As tbStatesRowChangeEventHandler
-        Public Event tbStatesRowChanged As tbStatesRowChangeEventHandler
-        Public Event tbStatesRowDeleting As tbStatesRowChangeEventHandler
-        Public Event tbStatesRowDeleted As tbStatesRowChangeEventHandler
-
-        Public Sub New()
-            MyBase.New()
-            Me.TableName = "tbStates"
-            Me.BeginInit()
-            Me.InitClass()
-            Me.EndInit()
-        End Sub
-
-        ''' <summary>
-        ''' The source table must belong to a DataSet, because its settings are compared with the
-        ''' DataSet's.
-        ''' </summary>
-        Friend Sub New(ByVal table As DataTable)
-            MyBase.New()
-            Me.TableName = table.TableName
-            If (table.CaseSensitive <> table.DataSet.CaseSensitive) Then
-                Me.CaseSensitive = table.CaseSensitive
-            End If
-            If (table.Locale.ToString() <> table.DataSet.Locale.ToString()) Then
-                Me.Locale = table.Locale
-            End If
-            If (table.Namespace <> table.DataSet.Namespace) Then
-                Me.Namespace = table.Namespace
-            End If
-            Me.Prefix = table.Prefix
-            Me.MinimumCapacity = table.MinimumCapacity
-        End Sub
-
-        Protected Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
-            MyBase.New(info, context)
-            Me.InitVars()
-        End Sub
-
-        Public ReadOnly Property StateIDColumn() As DataColumn
-            Get
-                Return Me.m_dcStateID
-            End Get
-        End Property
-
-        Public ReadOnly Property StateNameColumn() As DataColumn
-            Get
-                Return Me.m_dcStateName
-            End Get
-        End Property
-
-        Public ReadOnly Property IsActiveColumn() As DataColumn
-            Get
-                Return Me.m_dcIsActive
-            End Get
-        End Property
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As clsDrtbStates
-            Get
-                Return CType(Me.Rows(index), clsDrtbStates)
-            End Get
-        End Property
-
-        Public Overloads Sub AddtbStatesRow(ByVal row As clsDrtbStates)
-            Me.Rows.Add(row)
-        End Sub
-
-        Public Overloads Function AddtbStatesRow(ByVal StateID As Guid, ByVal StateName As String, ByVal IsActive As Boolean) As clsDrtbStates
-            Dim rowtbStatesRow As clsDrtbStates = CType(Me.NewRow, clsDrtbStates)
-            ' The value order must match the column order added in InitClass: ID, name, active
-            ' flag.
-            Dim columnValuesArray() As Object = New Object() {StateID, StateName, IsActive}
-            rowtbStatesRow.ItemArray = columnValuesArray
-            Me.Rows.Add(rowtbStatesRow)
-            Return rowtbStatesRow
-        End Function
-
-        Public Overrides Function Clone() As DataTable
-            Dim cln As clsDttbStates = CType(MyBase.Clone, clsDttbStates)
-            cln.InitVars()
-            Return cln
-        End Function
-
-        Protected Overrides Function CreateInstance() As DataTable
-            Return New clsDttbStates
-        End Function
-
-        Friend Sub InitVars()
-            Me.m_dcStateID = MyBase.Columns("StateID")
-            Me.m_dcStateName = MyBase.Columns("StateName")
-            Me.m_dcIsActive = MyBase.Columns("IsActive")
-        End Sub
-
-        Private Sub InitClass()
-            Me.m_dcStateID = New System.Data.DataColumn("StateID", GetType(System.Guid), Nothing, System.Data.MappingType.Element)
-            Me.m_dcStateID.AllowDBNull = False
-            MyBase.Columns.Add(Me.m_dcStateID)
-            Me.m_dcStateName = New System.Data.DataColumn("StateName", GetType(System.String), Nothing, System.Data.MappingType.Element)
-            Me.m_dcStateName.AllowDBNull = True
-            MyBase.Columns.Add(Me.m_dcStateName)
-            Me.m_dcIsActive = New System.Data.DataColumn("IsActive", GetType(System.Boolean), Nothing, System.Data.MappingType.Element)
-            Me.m_dcIsActive.AllowDBNull = True
-            MyBase.Columns.Add(Me.m_dcIsActive)
-        End Sub
-
-        Public Function NewtbStatesRow() As clsDrtbStates
-            Return CType(Me.NewRow, clsDrtbStates)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
-            Return New clsDrtbStates(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(clsDrtbStates)
-        End Function
-
-        Protected Overrides Sub OnRowChanged(ByVal e As DataRowChangeEventArgs)
-            MyBase.OnRowChanged(e)
-            RaiseEvent tbStatesRowChanged(Me, New clsDttbStatesRowChangeEventArgs(CType(e.Row, clsDrtbStates), e.Action))
-        End Sub
-
-        Protected Overrides Sub OnRowChanging(ByVal e As DataRowChangeEventArgs)
-            MyBase.OnRowChanging(e)
-            RaiseEvent tbStatesRowChanging(Me, New clsDttbStatesRowChangeEventArgs(CType(e.Row, clsDrtbStates), e.Action))
-        End Sub
-
-        Protected Overrides Sub OnRowDeleted(ByVal e As DataRowChangeEventArgs)
-            MyBase.OnRowDeleted(e)
-            RaiseEvent tbStatesRowDeleted(Me, New clsDttbStatesRowChangeEventArgs(CType(e.Row, clsDrtbStates), e.Action))
-        End Sub
-
-        Protected Overrides Sub OnRowDeleting(ByVal e As DataRowChangeEventArgs)
-            MyBase.OnRowDeleting(e)
-            RaiseEvent tbStatesRowDeleting(Me, New clsDttbStatesRowChangeEventArgs(CType(e.Row, clsDrtbStates), e.Action))
-        End Sub
-
-        Public Sub RemovetbStatesRow(ByVal row As clsDrtbStates)
-            Me.Rows.Remove(row)
-        End Sub
-
-        Public Delegate Sub tbStatesRowChangeEventHandler(ByVal sender As Object, ByVal e As clsDttbStatesRowChangeEventArgs)
-
-    End Class
-
-    Friend Class clsDrtbStates
-        Inherits DataRow
-
-        Private m_dttbStates As clsDttbStates
-
-        Friend Sub New(ByVal rb As DataRowBuilder)
-            MyBase.New(rb)
-            Me.m_dttbStates = CType(Me.Table, clsDttbStates)
-        End Sub
-
-        Public Property StateID() As Guid
-            Get
-                Return CType(Me(Me.m_dttbStates.StateIDColumn), Guid)
-            End Get
-            Set(ByVal value As Guid)
-                Me(Me.m_dttbStates.StateIDColumn) = value
-            End Set
-        End Property
-
-        Public Property StateName() As String
-            Get
-                Try
-                    Return CType(Me(Me.m_dttbStates.StateNameColumn), String)
-                Catch e As InvalidCastException
-                    Throw New StrongTypingException("The value for column 'StateName' in table 'tbStates' is DBNull.", e)
-                End Try
-            End Get
-            Set(ByVal value As String)
-                Me(Me.m_dttbStates.StateNameColumn) = value
-            End Set
-        End Property
-
-        Public Function IsStateNameNull() As Boolean
-            Return Me.IsNull(Me.m_dttbStates.StateNameColumn)
-        End Function
-
-        Public Sub SetStateNameNull()
-            Me(Me.m_dttbStates.StateNameColumn) = System.Convert.DBNull
-        End Sub
-
-        Public Property IsActive() As Boolean
-            Get
-                Try
-                    Return CType(Me(Me.m_dttbStates.IsActiveColumn), Boolean)
-                Catch e As InvalidCastException
-                    Throw New StrongTypingException("The value for column 'IsActive' in table 'tbStates' is DBNull.", e)
-                End Try
-            End Get
-            Set(ByVal value As Boolean)
-                Me(Me.m_dttbStates.IsActiveColumn) = value
-            End Set
-        End Property
-
-        Public Function IsIsActiveNull() As Boolean
-            Return Me.IsNull(Me.m_dttbStates.IsActiveColumn)
-        End Function
-
-        Public Sub SetIsActiveNull()
-            Me(Me.m_dttbStates.IsActiveColumn) = System.Convert.DBNull
-        End Sub
-
-    End Class
-
-    Friend Class clsDttbStatesRowChangeEventArgs
-        Inherits EventArgs
-
-        Private m_drEventRow As clsDrtbStates
-        Private m_draEventAction As DataRowAction
-
-        Public Sub New(ByVal row As clsDrtbStates, ByVal action As DataRowAction)
-            MyBase.New()
-            Me.m_drEventRow = row
-            Me.m_draEventAction = action
-        End Sub
-
-        Public ReadOnly Property Row() As clsDrtbStates
-            Get
-                Return Me.m_drEventRow
-            End Get
-        End Property
-
-        Public ReadOnly Property Action() As DataRowAction
-            Get
-                Return Me.m_draEventAction
-            End Get
-        End Property
-
-    End Class
 
 #End Region
 
