@@ -269,7 +269,10 @@ Public Class ListScreensTests
     <Fact>
     Public Sub PlantExportWritesTheGridsRowsToAnXlsx()
         Dim strName As String = "E" & Guid.NewGuid().ToString().Substring(0, 8)
-        AddRig(strName)
+        Dim guidYardID As Guid = Guid.NewGuid()
+        Execute("INSERT INTO [tbYards] ([YardID], [BranchName], [Address2], [IsActive]) VALUES (@ID, 'Branch', @Address2, 1)",
+                New SqlParameter("@ID", guidYardID), New SqlParameter("@Address2", "Yard of " & strName))
+        Execute("UPDATE [tbRigs] SET [LocationID] = @YardID WHERE [RigID] = @ID", New SqlParameter("@YardID", guidYardID), New SqlParameter("@ID", AddRig(strName)))
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "Plant Register " & strName & ".xlsx")
 
         Using frmScreen As frmPlantRegisterView = CType(OpenScreen(GetType(frmPlantRegisterView)), frmPlantRegisterView)
@@ -287,6 +290,8 @@ Public Class ListScreensTests
                 ' The handler gives these columns their grid format in the sheet.
                 Assert.Equal("###.0", celTorque.Style.NumberFormat.Format)
                 Assert.Equal("$#,###", rowRig.Cell(lstHeaders.IndexOf("Plant Rate") + 1).Style.NumberFormat.Format)
+                ' The yard drop-down column exports the address it shows.
+                Assert.Equal("Yard of " & strName, rowRig.Cell(lstHeaders.IndexOf("Yard") + 1).GetString())
             End Using
 
             ' The file open in another program: the export says so.

@@ -48,7 +48,8 @@ namespace Infragistics.Win.UltraWinGrid.ExcelExport
                         for (int i = 0; i < cols.Count; i++)
                         {
                             var cell = sheet.Cell(row, i + 1 + band.Index);
-                            var v = r.Cells[cols[i].Column].Value;
+                            // A drop-down column exports the text it shows, not the value behind it.
+                            var v = cols[i].Column.ValueList != null ? UltraGrid.DisplayText(r.Cells[cols[i].Column]) : r.Cells[cols[i].Column].Value;
                             cell.Value = v == null || v is DBNull ? Blank.Value : v is string || v is bool || v is DateTime || v is TimeSpan || (v is IConvertible && !(v is char)) ? XLCellValue.FromObject(v) : v.ToString();
                             if (!string.IsNullOrEmpty(cols[i].Format)) cell.Style.NumberFormat.Format = cols[i].Format;
                         }
