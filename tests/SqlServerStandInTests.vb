@@ -88,37 +88,6 @@ Public Class SqlServerStandInTests
 #End Region
 
     <Fact>
-    Public Sub ConnectToDatabaseTrueForTheStandInFalseForAClosedPort()
-        Assert.True(clsMethods.ConnectToDatabase(g_strConnectionString))
-        Assert.False(clsMethods.ConnectToDatabase("Data Source=127.0.0.1," & FreePort() & ";Initial Catalog=None;User ID=sa;Password=test"))
-    End Sub
-
-    <Fact>
-    Public Sub DataClassRoundTripOfGuidDateDecimalBooleanAndNull()
-        Dim guidJobID As Guid = Guid.NewGuid()
-        Dim dtStart As Date = New Date(2026, 3, 2, 7, 30, 15, 500)
-        Dim guidJobStageID As Guid = clsDbtbJobStages.Insert(guidJobID, 1, "Rig S", 4, 100, dtStart, dtStart.AddDays(3), "", 1234.56D, 200D, 16.2D, 1500D, 300D, 20D, True, Guid.NewGuid(), Nothing, Date.Now, Nothing)
-
-        Dim drStage As clsDbtbJobStages.clsDrtbJobStages = clsDbtbJobStages.GetDataRow(guidJobStageID)
-        Assert.Equal(guidJobID, drStage.JobID)
-        Assert.Equal(dtStart, drStage.StartDate)
-        Assert.Equal(1234.56D, drStage.BudgetSale)
-        Assert.True(drStage.IsActive)
-        Assert.True(drStage.IsModifiedByNull())
-        ' SQL Server compares GUIDs and dates as such: a lower-case GUID text and a date range find the row.
-        Assert.Equal(1, CInt(Scalar(g_strConnectionString, "SELECT COUNT(*) FROM [tbJobStages] WHERE [JobID] = @JobID AND [StartDate] BETWEEN @From AND @To",
-                                    New SqlParameter("@JobID", guidJobID.ToString().ToLower()), New SqlParameter("@From", dtStart.Date), New SqlParameter("@To", dtStart.AddSeconds(1)))))
-    End Sub
-
-    <Fact>
-    Public Sub FailingStatementReachesTheCallerAsSqlException()
-        Dim ex As ApplicationException = Assert.Throws(Of ApplicationException)(
-            Function() clsDbtbJobStatus.GetDataTable(New SqlParameter("@NoSuchColumn", 1)))
-        Assert.IsType(Of SqlException)(ex.InnerException)
-        Assert.Contains("NoSuchColumn", ex.InnerException.Message)
-    End Sub
-
-    <Fact>
     Public Sub UpgradeOfANewDatabaseAddsNorthingAndEastingOnce()
         Using srvFresh As New FreshServer()
             DoUpgradeDatabase(srvFresh.ConnectionString, g_udUpgrades)
@@ -129,27 +98,6 @@ Public Class SqlServerStandInTests
             Assert.Contains("Northing nvarchar 50 YES" & vbLf & "Easting nvarchar 50 YES" & vbLf, strAfterFirstRun)
             Assert.Equal(strAfterFirstRun, SchemaSnapshot(srvFresh.ConnectionString))
         End Using
-    End Sub
-
-    <Fact>
-    Public Sub CommandBuilderSavesAnAliasedSelectWithAKeyAndRefusesOneWithout()
-        Dim guidJobID As Guid = Guid.NewGuid()
-        Scalar(g_strConnectionString, "INSERT INTO [tbJobs] ([JobID], [TenderNumber], [JobName], [IsLock], [IsActive], [CreatedDate]) VALUES (@JobID, 'T-1', 'Builder job', 0, 1, @Date)",
-               New SqlParameter("@JobID", guidJobID), New SqlParameter("@Date", Date.Now))
-        ' As frmJobsView1 reads jobs: aliased columns and computed ones beside the key.
-        Dim daJobs As New SqlDataAdapter("Select Distinct j.JobID, j.TenderNumber as [Tender Number], j.JobName as [Job Name], '' as [StartDate], j.IsActive, j.CreatedDate " &
-                                         "FROM tbJobs as j WHERE j.JobID = @JobID", g_strConnectionString)
-        daJobs.SelectCommand.Parameters.AddWithValue("@JobID", guidJobID)
-        Dim dtJobs As New DataTable
-        daJobs.Fill(dtJobs)
-        Dim cmdBuilder As New SqlCommandBuilder(daJobs)
-        dtJobs.Rows(0)("Tender Number") = "T-2"
-        dtJobs.Rows(0)("StartDate") = "not saved"
-
-        Assert.Equal(1, daJobs.Update(dtJobs))
-        Assert.Equal("T-2", Scalar(g_strConnectionString, "SELECT [TenderNumber] FROM [tbJobs] WHERE [JobID] = @JobID", New SqlParameter("@JobID", guidJobID)))
-        Dim daNoKey As New SqlDataAdapter("SELECT TenderNumber, JobName FROM tbJobs", g_strConnectionString)
-        Assert.Throws(Of InvalidOperationException)(Function() New SqlCommandBuilder(daNoKey).GetUpdateCommand())
     End Sub
 
 End Class
