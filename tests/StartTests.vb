@@ -1,5 +1,5 @@
 ''' <summary>
-''' The start: the database check, the user from the login name and their role, then the screen.
+''' The start: the database check and upgrade, the user from the login name and their role, then the screen.
 ''' </summary>
 Public Class StartTests
 
@@ -7,6 +7,8 @@ Public Class StartTests
         UseTestDatabase()
         g_AppSettings.ConnectionString = g_strConnectionString
     End Sub
+
+#Region "Helpers"
 
     ''' <summary>
     ''' Gives the login name's user (if any) another name, so the login name is unknown.
@@ -21,6 +23,83 @@ Public Class StartTests
             End Using
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A stand-in SQL Server of the test's own, on a free port with a fresh database made from the schema
+    ''' (tests/run.sh names the server in VRMS_SQLSERVER_DLL); ended on Dispose.
+    ''' </summary>
+    Private NotInheritable Class FreshServer
+        Implements IDisposable
+
+        Private ReadOnly m_prcServer As Process
+        Private ReadOnly m_strFolder As String
+        Public ReadOnly ConnectionString As String
+
+        Public Sub New()
+            Dim intPort As Integer = FreePort()
+            m_strFolder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString())
+            IO.Directory.CreateDirectory(m_strFolder)
+            Dim psiServer As New ProcessStartInfo("dotnet", String.Format("""{0}"" {1} ""{2}"" ""{3}""",
+                Environment.GetEnvironmentVariable("VRMS_SQLSERVER_DLL"), intPort, IO.Path.Combine(m_strFolder, "test.db"),
+                SchemaFile()))
+            psiServer.UseShellExecute = False
+            psiServer.RedirectStandardOutput = True
+            m_prcServer = Process.Start(psiServer)
+            Dim strLine As String = m_prcServer.StandardOutput.ReadLine()
+            If strLine Is Nothing OrElse Not strLine.StartsWith("listening") Then Throw New InvalidOperationException("The stand-in SQL Server did not start.")
+            ConnectionString = "Data Source=127.0.0.1," & intPort & ";Initial Catalog=Fresh;User ID=sa;Password=test"
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            SqlConnection.ClearAllPools()
+            m_prcServer.Kill()
+            m_prcServer.WaitForExit()
+            IO.Directory.Delete(m_strFolder, True)
+        End Sub
+
+    End Class
+
+    ''' <summary>Database/CreateDatabase.sql, found from the test assembly's folder upwards.</summary>
+    Private Shared Function SchemaFile() As String
+        Dim strFolder As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until IO.Directory.Exists(IO.Path.Combine(strFolder, "001_ValtatiaResourceManagementSystem"))
+            strFolder = IO.Path.GetDirectoryName(strFolder.TrimEnd(IO.Path.DirectorySeparatorChar))
+        Loop
+        Return IO.Path.Combine(strFolder, "001_ValtatiaResourceManagementSystem", "src", "Database", "CreateDatabase.sql")
+    End Function
+
+    Private Shared Function FreePort() As Integer
+        Dim tlListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        tlListener.Start()
+        FreePort = CType(tlListener.LocalEndpoint, Net.IPEndPoint).Port
+        tlListener.Stop()
+    End Function
+
+    Private Shared Function Scalar(ByVal strConnectionString As String, ByVal strSQL As String, ParamArray aspParams() As SqlParameter) As Object
+        Using scConnection As New SqlConnection(strConnectionString)
+            scConnection.Open()
+            Using scCommand As New SqlCommand(strSQL, scConnection)
+                scCommand.Parameters.AddRange(aspParams)
+                Return scCommand.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>The version row and the columns of tbJobs as the catalog gives them, one line each.</summary>
+    Private Shared Function SchemaSnapshot(ByVal strConnectionString As String) As String
+        Dim dtColumns As New DataTable
+        Using daColumns As New SqlDataAdapter("SELECT [COLUMN_NAME], [DATA_TYPE], [CHARACTER_MAXIMUM_LENGTH], [IS_NULLABLE] FROM INFORMATION_SCHEMA.COLUMNS " &
+                                              "WHERE [TABLE_NAME] = 'tbJobs' ORDER BY [ORDINAL_POSITION]", strConnectionString)
+            daColumns.Fill(dtColumns)
+        End Using
+        Dim strSnapshot As String = CStr(Scalar(strConnectionString, "SELECT COUNT(*) FROM [tbDBVersion]")) & vbLf
+        For Each drColumn As DataRow In dtColumns.Rows
+            strSnapshot &= String.Join(" ", drColumn.ItemArray) & vbLf
+        Next
+        Return strSnapshot
+    End Function
+
+#End Region
 
     <Fact>
     Public Sub KnownUserReachesTheNamedScreenWithTheGlobalsOfTheirRole()
@@ -54,6 +133,19 @@ Public Class StartTests
         Dim lstMessages = AnswerMessageBoxes(Sub() frmScreen = StartUp(New String() {}))
         Assert.Null(frmScreen)
         Assert.StartsWith("Cannot connect to the database", Assert.Single(lstMessages))
+    End Sub
+
+    <Fact>
+    Public Sub UpgradeOfANewDatabaseAddsNorthingAndEastingOnce()
+        Using srvFresh As New FreshServer()
+            DoUpgradeDatabase(srvFresh.ConnectionString, g_udUpgrades)
+            Dim strAfterFirstRun As String = SchemaSnapshot(srvFresh.ConnectionString)
+            DoUpgradeDatabase(srvFresh.ConnectionString, g_udUpgrades)
+
+            Assert.Equal("1.0.0.1", Scalar(srvFresh.ConnectionString, "SELECT [Value] FROM [tbDBVersion] WHERE [Property] = 'DatabaseVersion'"))
+            Assert.Contains("Northing nvarchar 50 YES" & vbLf & "Easting nvarchar 50 YES" & vbLf, strAfterFirstRun)
+            Assert.Equal(strAfterFirstRun, SchemaSnapshot(srvFresh.ConnectionString))
+        End Using
     End Sub
 
 End Class
