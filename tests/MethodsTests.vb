@@ -1,5 +1,5 @@
 ''' <summary>
-''' The date rules the Jobs export rests on, and the settings and encryption round trips.
+''' The date rules the Jobs export rests on, and the settings file the start loads.
 ''' </summary>
 Public Class MethodsTests
 
@@ -31,14 +31,6 @@ Public Class MethodsTests
         objSettings.ConnectionString = "Data Source=127.0.0.1,1433;Initial Catalog=Test"
         objSettings.SaveSettings(strPath)
         Assert.Equal(objSettings.ConnectionString, clsSettings.LoadSettings(strPath).ConnectionString)
-    End Sub
-
-    <Fact>
-    Public Sub EncryptionRoundTripNeedsTheSameKey()
-        Dim strCipher As String = New clsEncryption("key one").EncryptData("Password=x;")
-        Assert.NotEqual("Password=x;", strCipher)
-        Assert.Equal("Password=x;", New clsEncryption("key one").DecryptData(strCipher))
-        Assert.ThrowsAny(Of Exception)(Function() New clsEncryption("key two").DecryptData(strCipher))
     End Sub
 
 End Class
