@@ -52,12 +52,12 @@ Public Class DataJobsTests
         clsDbtbJobStages.Update(guidJobStageID, New SqlParameter("@Manpower", 9), New SqlParameter("@FCSale", 2500D))
 
         Dim drStage As clsDbtbJobStages.clsDrtbJobStages = clsDbtbJobStages.GetDataRow(guidJobStageID)
-        Assert.Equal("Rig T5", drStage.RigName)
-        Assert.Equal(9, drStage.Manpower)
-        Assert.Equal(2500D, drStage.FCSale)
-        Assert.Equal(1000D, drStage.BudgetSale)
-        Assert.Equal(#3/20/2026#, drStage.FinishDate)
-        Assert.True(drStage.IsModifiedByNull())
+        Assert.Equal("Rig T5", drStage("RigName"))
+        Assert.Equal(9, drStage("Manpower"))
+        Assert.Equal(2500D, CDec(drStage("FCSale")))
+        Assert.Equal(1000D, CDec(drStage("BudgetSale")))
+        Assert.Equal(#3/20/2026#, drStage("FinishDate"))
+        Assert.True(drStage.IsNull("ModifiedBy"))
     End Sub
 
     <Fact>

@@ -83,13 +83,13 @@ Public Class DialogsTests
         Assert.Equal({"Saved sucessfully!"}, lstMessages)
 
         Dim drStage As clsDbtbJobStages.clsDrtbJobStages = clsDbtbJobStages.GetDataRow(New SqlParameter("@JobID", guidJobID))
-        Assert.Equal(strRigName, drStage.RigName)
-        Assert.Equal(2, drStage.StageNo)
-        Assert.Equal(6, drStage.Manpower)
-        Assert.Equal(#4/17/2026#, drStage.FinishDate.Date)
-        Assert.Equal(1500D, drStage.FCSale)
-        Assert.True(drStage.IsActive)
-        Assert.Equal(g_guidUserID, drStage.CreatedBy)
+        Assert.Equal(strRigName, drStage("RigName"))
+        Assert.Equal(2, drStage("StageNo"))
+        Assert.Equal(6, drStage("Manpower"))
+        Assert.Equal(#4/17/2026#, CDate(drStage("FinishDate")).Date)
+        Assert.Equal(1500D, CDec(drStage("FCSale")))
+        Assert.True(drStage("IsActive"))
+        Assert.Equal(g_guidUserID, drStage("CreatedBy"))
     End Sub
 
     <Fact>
@@ -112,11 +112,11 @@ Public Class DialogsTests
         Assert.Equal({"Saved sucessfully!"}, lstMessages)
 
         Dim drStage As clsDbtbJobStages.clsDrtbJobStages = clsDbtbJobStages.GetDataRow(guidJobStageID)
-        Assert.Equal(9, drStage.Manpower)
-        Assert.Equal(2500D, drStage.FCSale)
-        Assert.Equal(1000D, drStage.BudgetSale)
-        Assert.Equal(strRigName, drStage.RigName)
-        Assert.Equal(g_guidUserID, drStage.ModifiedBy)
+        Assert.Equal(9, drStage("Manpower"))
+        Assert.Equal(2500D, CDec(drStage("FCSale")))
+        Assert.Equal(1000D, CDec(drStage("BudgetSale")))
+        Assert.Equal(strRigName, drStage("RigName"))
+        Assert.Equal(g_guidUserID, drStage("ModifiedBy"))
     End Sub
 
     <Fact>
@@ -126,7 +126,7 @@ Public Class DialogsTests
         Dim frmStage As New frmJobStageAddEdit(guidJobID, clsDbtbJobStages.GetDataRow(guidJobStageID))
         Dim lstMessages As List(Of String) = RunDialog(frmStage, Sub() frmStage.btnDelete.PerformClick(), DialogResult.Yes)
         Assert.Equal({"Are you sure you want to delete this record?", "Deleted sucessfully!"}, lstMessages)
-        Assert.False(clsDbtbJobStages.GetDataRow(guidJobStageID).IsActive)
+        Assert.False(clsDbtbJobStages.GetDataRow(guidJobStageID)("IsActive"))
     End Sub
 
     <Fact>

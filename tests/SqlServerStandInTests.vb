@@ -100,11 +100,11 @@ Public Class SqlServerStandInTests
         Dim guidJobStageID As Guid = clsDbtbJobStages.Insert(guidJobID, 1, "Rig S", 4, 100, dtStart, dtStart.AddDays(3), "", 1234.56D, 200D, 16.2D, 1500D, 300D, 20D, True, Guid.NewGuid(), Nothing, Date.Now, Nothing)
 
         Dim drStage As clsDbtbJobStages.clsDrtbJobStages = clsDbtbJobStages.GetDataRow(guidJobStageID)
-        Assert.Equal(guidJobID, drStage.JobID)
-        Assert.Equal(dtStart, drStage.StartDate)
-        Assert.Equal(1234.56D, drStage.BudgetSale)
-        Assert.True(drStage.IsActive)
-        Assert.True(drStage.IsModifiedByNull())
+        Assert.Equal(guidJobID, drStage("JobID"))
+        Assert.Equal(dtStart, drStage("StartDate"))
+        Assert.Equal(1234.56D, CDec(drStage("BudgetSale")))
+        Assert.True(drStage("IsActive"))
+        Assert.True(drStage.IsNull("ModifiedBy"))
         ' SQL Server compares GUIDs and dates as such: a lower-case GUID text and a date range find the row.
         Assert.Equal(1, CInt(Scalar(g_strConnectionString, "SELECT COUNT(*) FROM [tbJobStages] WHERE [JobID] = @JobID AND [StartDate] BETWEEN @From AND @To",
                                     New SqlParameter("@JobID", guidJobID.ToString().ToLower()), New SqlParameter("@From", dtStart.Date), New SqlParameter("@To", dtStart.AddSeconds(1)))))

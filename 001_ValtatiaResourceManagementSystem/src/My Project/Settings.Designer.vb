@@ -1,6 +1,3 @@
-Option Strict On
-Option Explicit On
-
 Namespace My
 
     ''' <summary>
@@ -31,23 +28,5 @@ Namespace My
         End Property
 
     End Class
-
-End Namespace
-
-Namespace My
-
-    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
-     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()> _
-    Friend Module MySettingsProperty
-
-        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
-        Friend ReadOnly Property Settings() As Global.Valtatia.ResourceManagementSystem.My.MySettings
-            Get
-                Return Global.Valtatia.ResourceManagementSystem.My.MySettings.Default
-            End Get
-        End Property
-
-    End Module
 
 End Namespace
