@@ -15,7 +15,9 @@ Public Module mdlDeclaration
     Public g_guidUserID As Guid
 
     ''' <summary>
-    ''' From the user's role: "Admin" may add and delete rows, "View Only" may not edit.
+    ''' From the user's role. Only the Plant Register (not an Admin: no New Row or Delete Row, no
+    ''' edits) and the Jobs screen (a job with Admin Lock ticked is greyed out for a user who is not
+    ''' an Admin; only an Admin may tick Admin Lock) read them.
     ''' </summary>
     Public g_blnIsAdmin As Boolean
     Public g_blnIsViewOnlyUser As Boolean
