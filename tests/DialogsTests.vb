@@ -120,6 +120,24 @@ Public Class DialogsTests
     End Sub
 
     <Fact>
+    Public Sub JobStageAddEditRefusesABlankAmountAndKeepsTheStageReadable()
+        Dim guidJobID As Guid = AddJob("Job D blank")
+        Dim guidJobStageID As Guid = clsDbtbJobStages.Insert(guidJobID, 1, "Rig D blank", 4, 50, #5/4/2026#, #5/8/2026#, "", 1000D, 200D, 20D, 1200D, 300D, 25D, True, Guid.NewGuid(), Nothing, Date.Now, Nothing)
+        Dim frmStage As New frmJobStageAddEdit(guidJobID, clsDbtbJobStages.GetDataRow(guidJobStageID))
+        Dim lstMessages As List(Of String) = RunDialog(frmStage,
+            Sub()
+                frmStage.numManpower.Value = 9
+                frmStage.txtFCSale.Text = ""
+                frmStage.btnSave.PerformClick()
+            End Sub)
+        Assert.Contains("Error converting data type nvarchar to numeric.", Assert.Single(lstMessages))
+
+        Dim drStage As clsDbtbJobStages.clsDrtbJobStages = clsDbtbJobStages.GetDataRow(guidJobStageID)
+        Assert.Equal(1200D, drStage.FCSale)
+        Assert.Equal(4, drStage.Manpower)
+    End Sub
+
+    <Fact>
     Public Sub JobStageAddEditDeleteRetiresTheStage()
         Dim guidJobID As Guid = AddJob("Job D delete")
         Dim guidJobStageID As Guid = clsDbtbJobStages.Insert(guidJobID, 1, "Rig D gone", 4, 50, #5/4/2026#, #5/8/2026#, "", 1000D, 200D, 20D, 1200D, 300D, 25D, True, Guid.NewGuid(), Nothing, Date.Now, Nothing)

@@ -66,6 +66,7 @@ sealed class Engine : IDisposable
     void RegisterFunctions()
     {
         m_conn.CreateFunction("NEWID", () => SqlType.GuidText(Guid.NewGuid()), isDeterministic: false);
+        m_conn.CreateFunction<object, string, object>("WRITE_AS", (v, strType) => SqlType.Parse(strType).Write(v), isDeterministic: true);
         m_conn.CreateFunction("GETDATE", () => SqlType.DateText(DateTime.Now), isDeterministic: false);
         m_conn.CreateFunction<string, long, long, string, string>("STUFF", (s, lngStart, lngLength, strNew) =>
         {
@@ -167,6 +168,7 @@ sealed class Engine : IDisposable
             AlterTable(toks);
             return (0, 0, false);
         }
+        if (strVerb is "INSERT" or "UPDATE") toks = TSql.ConvertWrites(toks, strTable => TableColumns("main", strTable));
         string strSql = TSql.Translate(toks);
         string strLower = strSql.ToLowerInvariant();
         if (strLower.Contains("sys.") || strLower.Contains("information_schema") || strLower.Contains("object_id")) RefreshCatalog();

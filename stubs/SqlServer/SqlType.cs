@@ -171,6 +171,61 @@ sealed class SqlType
         _ => throw new InvalidCastException($"Error converting '{v}' to float."),
     };
 
+    /// <summary>The type as WRITE_AS takes it back through Parse: "decimal(18,2)", "int", ...</summary>
+    public override string ToString() => Kind == Kind.Decimal ? $"{Name}({Precision},{Scale})" : Name;
+
+    static readonly Regex ExactPattern = new(@"^\s*[+-]?(\d+\.?\d*|\.\d+)\s*$");
+
+    /// <summary>
+    /// A value written to a column of this type, converted as SQL Server's implicit conversion does and kept as
+    /// the reads above take it: text to int/bit ('' is 0, "true"/"false" for bit), decimal/numeric (digits, sign,
+    /// point; '' fails), money ('' is 0, commas ignored), float, datetime ('' is 1900-01-01), uniqueidentifier.
+    /// Throws SQL Server's conversion error for a value that can't convert.
+    /// </summary>
+    public object Write(object v)
+    {
+        if (v is null or DBNull) return null;
+        string s = v as string, t = s?.Trim();
+        string strFrom = s != null ? "nvarchar" : v is long ? "bigint" : v is double ? "float" : "varbinary";
+        Exception Fail(string strMessage) => new InvalidCastException(strMessage);
+        switch (Kind)
+        {
+            case Kind.Int: case Kind.BigInt: case Kind.SmallInt: case Kind.TinyInt: case Kind.Bit:
+                long lng;
+                if (s == null) lng = v is double d ? (long)Math.Truncate(d) : v is long l ? l : throw Fail($"Operand type clash: {strFrom} is incompatible with {Name}");
+                else if (t == "") lng = 0;
+                else if (Kind == Kind.Bit && bool.TryParse(t, out bool bln)) lng = bln ? 1 : 0;
+                else if (!long.TryParse(t, NumberStyles.AllowLeadingSign, Inv, out lng)) throw Fail($"Conversion failed when converting the nvarchar value '{s}' to data type {Name}.");
+                if (Kind == Kind.Bit) return lng != 0 ? 1L : 0L;
+                (long lngMin, long lngMax) = Kind switch { Kind.Int => (int.MinValue, int.MaxValue), Kind.SmallInt => (short.MinValue, short.MaxValue), Kind.TinyInt => (0, 255), _ => (long.MinValue, long.MaxValue) };
+                if (lng < lngMin || lng > lngMax) throw Fail($"Arithmetic overflow error converting {strFrom} to data type {Name}.");
+                return lng;
+            case Kind.Decimal: case Kind.Money:
+                decimal dec;
+                if (s == null) dec = v is long or double ? ToDecimal(v) : throw Fail($"Operand type clash: {strFrom} is incompatible with {Name}");
+                else if (Kind == Kind.Money) dec = t == "" ? 0 : ExactPattern.IsMatch(t.Replace(",", "")) ? decimal.Parse(t.Replace(",", ""), NumberStyles.Float, Inv)
+                                                   : throw Fail("Cannot convert a char value to money. The char value has incorrect syntax.");
+                else dec = ExactPattern.IsMatch(t) ? decimal.Parse(t, NumberStyles.Float, Inv) : throw Fail("Error converting data type nvarchar to numeric.");
+                int intScale = Kind == Kind.Money ? 4 : Scale;
+                dec = Math.Round(dec, intScale, MidpointRounding.AwayFromZero);
+                if (Kind == Kind.Decimal && Math.Abs(dec) >= (decimal)Math.Pow(10, Precision - Scale)) throw Fail($"Arithmetic overflow error converting {strFrom} to data type numeric.");
+                return (double)dec;
+            case Kind.Float: case Kind.Real:
+                if (s == null) return v is long or double ? ToDouble(v) : throw Fail($"Operand type clash: {strFrom} is incompatible with {Name}");
+                return t == "" ? 0.0 : double.TryParse(t, NumberStyles.Float, Inv, out double dbl) ? dbl : throw Fail($"Error converting data type nvarchar to {Name}.");
+            case Kind.DateTime:
+                if (s == null) return v is long or double ? DateText(new DateTime(1900, 1, 1).AddDays(ToDouble(v))) : throw Fail($"Operand type clash: {strFrom} is incompatible with {Name}");
+                return t == "" ? DateText(new DateTime(1900, 1, 1)) : DateTime.TryParse(t, Inv, DateTimeStyles.None, out DateTime dt) ? DateText(dt)
+                       : throw Fail("Conversion failed when converting date and/or time from character string.");
+            case Kind.Guid:
+                if (v is byte[] b && b.Length == 16) return GuidText(new Guid(b));
+                if (s == null) throw Fail($"Operand type clash: {strFrom} is incompatible with uniqueidentifier");
+                return Guid.TryParseExact(t, "D", out Guid g) || Guid.TryParseExact(t, "B", out g) ? GuidText(g) : throw Fail("Conversion failed when converting from a character string to uniqueidentifier.");
+            case Kind.NVarChar: return v is byte[] ? v : ToText(v);
+            default: return v;
+        }
+    }
+
     static string ToText(object v) => v switch
     {
         string s => s,

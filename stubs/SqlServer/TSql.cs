@@ -187,6 +187,68 @@ static class TSql
         return Join(toks);
     }
 
+    /// <summary>
+    /// INSERT [INTO] t [(columns)] VALUES (...), ... and UPDATE t SET column = value, ...: each value written to a
+    /// column becomes WRITE_AS(value, 'type'), which keeps it in the column's type (SqlType.Write).
+    /// </summary>
+    public static List<Tok> ConvertWrites(List<Tok> input, Func<string, List<ColumnInfo>> columnsOf)
+    {
+        var toks = new List<Tok>(input);
+        DropDbo(toks);
+        int i = Next(toks, Next(toks, -1));
+        if (toks[i].Is("INTO")) i = Next(toks, i);
+        List<ColumnInfo> cols = columnsOf(toks[i].Name);
+        ColumnInfo Find(string strName) => cols.FirstOrDefault(c => c.Name.Equals(strName, StringComparison.OrdinalIgnoreCase));
+        var writes = new List<(int Start, int End, ColumnInfo Column)>();
+        i = Next(toks, i);
+        if (Verb(toks) == "UPDATE")
+        {
+            if (!toks[i].Is("SET")) return toks;
+            int intEnd = Next(toks, i);
+            for (int intDepth = 0; intEnd < toks.Count && !(intDepth == 0 && (toks[intEnd].Is("WHERE") || toks[intEnd].Is("FROM"))); intEnd++)
+                intDepth += toks[intEnd].IsPunct("(") ? 1 : toks[intEnd].IsPunct(")") ? -1 : 0;
+            int k = Next(toks, i);
+            foreach (List<Tok> item in SplitTopLevel(toks.GetRange(k, intEnd - k)))
+            {
+                while (toks[k].Kind == TokKind.Space) k++;
+                int intEq = item.FindIndex(t => t.IsPunct("="));
+                if (intEq > 0) writes.Add((k + Next(item, intEq), k + item.Count - 1, Find(item[Prev(item, intEq)].Name)));
+                k += item.Count;
+                while (k < intEnd && !toks[k].IsPunct(",")) k++;
+                k++;
+            }
+        }
+        else
+        {
+            List<ColumnInfo> targets = cols.OrderBy(c => c.Ordinal).ToList();
+            if (toks[i].IsPunct("("))
+            {
+                int intClose = Close(toks, i);
+                targets = toks.GetRange(i + 1, intClose - i - 1).Where(t => t.Kind is TokKind.Word or TokKind.Quoted).Select(t => Find(t.Name)).ToList();
+                i = Next(toks, intClose);
+            }
+            if (i >= toks.Count || !toks[i].Is("VALUES")) return toks;
+            for (int intOpen = Next(toks, i); intOpen < toks.Count && toks[intOpen].IsPunct("("); intOpen = Next(toks, Next(toks, Close(toks, intOpen))))
+            {
+                int k = intOpen + 1, n = 0;
+                foreach (List<Tok> item in SplitTopLevel(toks.GetRange(k, Close(toks, intOpen) - k)))
+                {
+                    while (toks[k].Kind == TokKind.Space) k++;
+                    if (n < targets.Count) writes.Add((k, k + item.Count - 1, targets[n++]));
+                    k += item.Count;
+                    while (!toks[k].IsPunct(",") && !toks[k].IsPunct(")")) k++;
+                    k++;
+                }
+            }
+        }
+        foreach ((int intStart, int intEnd, ColumnInfo col) in writes.Where(x => x.Column?.Type != null).OrderByDescending(x => x.Start))
+        {
+            toks.InsertRange(intEnd + 1, new[] { new Tok(TokKind.Punct, ","), new Tok(TokKind.String, $"'{col.Type}'"), new Tok(TokKind.Punct, ")") });
+            toks.InsertRange(intStart, new[] { new Tok(TokKind.Word, "WRITE_AS"), new Tok(TokKind.Punct, "(") });
+        }
+        return toks;
+    }
+
     static void DropDbo(List<Tok> toks)
     {
         for (int i = 0; i + 1 < toks.Count; i++)
