@@ -18,9 +18,9 @@ sealed class Database
         using var conn = new SqliteConnection($"Data Source={strFile};Pooling=False");
         conn.Open();
         using var cmd = conn.CreateCommand();
-        // __vrms_columns keeps what SQLite's own schema cannot: identity columns and ALTER COLUMN changes.
+        // __vrms_columns keeps what SQLite's own schema cannot: ALTER COLUMN changes.
         cmd.CommandText = "PRAGMA journal_mode=WAL; CREATE TABLE IF NOT EXISTS __vrms_columns (tbl TEXT COLLATE NOCASE, col TEXT COLLATE NOCASE, " +
-                          "type TEXT, not_null INTEGER, is_identity INTEGER, PRIMARY KEY (tbl, col))";
+                          "type TEXT, not_null INTEGER, PRIMARY KEY (tbl, col))";
         cmd.ExecuteNonQuery();
     }
 }
@@ -30,7 +30,7 @@ sealed class ColumnInfo
     public string Name, Default;
     public int Ordinal;
     public SqlType Type;
-    public bool NotNull, IsKey, IsIdentity;
+    public bool NotNull, IsKey;
 }
 
 sealed class Engine : IDisposable
@@ -53,10 +53,10 @@ sealed class Engine : IDisposable
              "CREATE TABLE sys.indexes (object_id INT, name NVARCHAR(128) COLLATE NOCASE, index_id INT, type TINYINT, is_unique BIT, " +
              "is_primary_key BIT, is_unique_constraint BIT);" +
              "CREATE TABLE INFORMATION_SCHEMA.TABLES (TABLE_CATALOG NVARCHAR(128) COLLATE NOCASE, TABLE_SCHEMA NVARCHAR(128) COLLATE NOCASE, " +
-             "TABLE_NAME NVARCHAR(128) COLLATE NOCASE, TABLE_TYPE VARCHAR(10) COLLATE NOCASE);" +
+             "TABLE_NAME NVARCHAR(128) COLLATE NOCASE, TABLE_TYPE NVARCHAR(10) COLLATE NOCASE);" +
              "CREATE TABLE INFORMATION_SCHEMA.COLUMNS (TABLE_CATALOG NVARCHAR(128) COLLATE NOCASE, TABLE_SCHEMA NVARCHAR(128) COLLATE NOCASE, " +
              "TABLE_NAME NVARCHAR(128) COLLATE NOCASE, COLUMN_NAME NVARCHAR(128) COLLATE NOCASE, ORDINAL_POSITION INT, COLUMN_DEFAULT NVARCHAR(4000), " +
-             "IS_NULLABLE VARCHAR(3), DATA_TYPE NVARCHAR(128) COLLATE NOCASE, CHARACTER_MAXIMUM_LENGTH INT, NUMERIC_PRECISION TINYINT, NUMERIC_SCALE INT)");
+             "IS_NULLABLE NVARCHAR(3), DATA_TYPE NVARCHAR(128) COLLATE NOCASE, CHARACTER_MAXIMUM_LENGTH INT, NUMERIC_PRECISION TINYINT, NUMERIC_SCALE INT)");
         RegisterFunctions();
     }
 
@@ -68,27 +68,11 @@ sealed class Engine : IDisposable
         m_conn.CreateFunction("NEWID", () => SqlType.GuidText(Guid.NewGuid()), isDeterministic: false);
         m_conn.CreateFunction<object, string, object>("WRITE_AS", (v, strType) => SqlType.Parse(strType).Write(v), isDeterministic: true);
         m_conn.CreateFunction("GETDATE", () => SqlType.DateText(DateTime.Now), isDeterministic: false);
-        m_conn.CreateFunction<string, long, long, string, string>("STUFF", (s, lngStart, lngLength, strNew) =>
-        {
-            if (s == null || lngStart < 1 || lngStart > s.Length) return null;
-            int intStart = (int)lngStart - 1;
-            return s[..intStart] + strNew + s[Math.Min(s.Length, intStart + (int)lngLength)..];
-        }, isDeterministic: true);
         m_conn.CreateFunction<string, long?>("OBJECT_ID", strName =>
         {
             string strTable = strName?.Split('.')[^1].Trim('[', ']');
             return strTable != null && m_objects.Contains(strTable) ? ObjectId(strTable) : null;
         }, isDeterministic: false);
-        m_conn.CreateAggregate<string, string, string>("XMLPATH_CONCAT", null, (acc, v) => v == null ? acc : acc + "\u0001" + v, acc => JoinList(acc, false));
-        m_conn.CreateAggregate<string, string, string>("XMLPATH_CONCAT_DISTINCT", null, (acc, v) => v == null ? acc : acc + "\u0001" + v, acc => JoinList(acc, true));
-    }
-
-    static string JoinList(string strAcc, bool blnDistinct)
-    {
-        if (strAcc == null) return null;
-        IEnumerable<string> values = strAcc.Split('\u0001').Skip(1);
-        if (blnDistinct) values = values.Distinct(StringComparer.OrdinalIgnoreCase).OrderBy(v => v, StringComparer.OrdinalIgnoreCase);
-        return string.Concat(values);
     }
 
     static int ObjectId(string strTable)
@@ -152,15 +136,7 @@ sealed class Engine : IDisposable
         if (FmtOnly && strVerb != "SELECT") return (0, 0, false);
         if (strVerb == "CREATE" && words[1].Is("TABLE"))
         {
-            (string strTable, string strCreate, List<ColumnDef> cols) = TSql.CreateTable(toks);
-            Exec(strCreate);
-            foreach (ColumnDef col in cols.Where(c => c.IsIdentity))
-            {
-                SetOverride(strTable, col.Name, col.SqlServerType, true, true);
-                if (!col.SqliteText.EndsWith("AUTOINCREMENT"))
-                    Exec($"CREATE TRIGGER [__vrms_identity_{strTable}_{col.Name}] AFTER INSERT ON [{strTable}] WHEN NEW.[{col.Name}] IS NULL BEGIN " +
-                         $"UPDATE [{strTable}] SET [{col.Name}] = (SELECT IFNULL(MAX([{col.Name}]), 0) + 1 FROM [{strTable}]) WHERE rowid = NEW.rowid; END");
-            }
+            Exec(TSql.CreateTable(toks));
             return (0, 0, false);
         }
         if (strVerb == "ALTER" && words[1].Is("TABLE"))
@@ -289,8 +265,7 @@ sealed class Engine : IDisposable
             ColumnInfo ci = infos[i];
             // Always nullable: the client reads a non-nullable column's INTN/BITN/... values as the fixed-length types.
             int intFlags = 0x01;
-            if (ci?.IsIdentity == true) intFlags |= 0x10;
-            else if (!Browse || tableOf[i] > 0) intFlags |= 0x08;     // updatable "unknown"; 0 (read-only) for expressions
+            if (!Browse || tableOf[i] > 0) intFlags |= 0x08;     // updatable "unknown"; 0 (read-only) for expressions
             w.Int(0);
             w.UShort(intFlags);
             types[i].WriteTypeInfo(w);
@@ -338,7 +313,7 @@ sealed class Engine : IDisposable
                     IsKey = rdr.GetInt32(5) > 0,
                 });
         if (strDb != "main") return cols;
-        cmd.CommandText = "SELECT col, type, not_null, is_identity FROM __vrms_columns WHERE tbl = @tbl";
+        cmd.CommandText = "SELECT col, type, not_null FROM __vrms_columns WHERE tbl = @tbl";
         cmd.Parameters.AddWithValue("@tbl", strTable);
         using (var rdr = cmd.ExecuteReader())
             while (rdr.Read())
@@ -347,21 +322,19 @@ sealed class Engine : IDisposable
                 if (ci == null) continue;
                 ci.Type = SqlType.Parse(rdr.GetString(1)) ?? ci.Type;
                 if (!rdr.IsDBNull(2)) ci.NotNull = rdr.GetInt32(2) != 0;
-                ci.IsIdentity = rdr.GetInt32(3) != 0;
             }
         return cols;
     }
 
-    void SetOverride(string strTable, string strColumn, string strType, bool? blnNotNull, bool blnIdentity)
+    void SetOverride(string strTable, string strColumn, string strType, bool? blnNotNull)
     {
         using var cmd = m_conn.CreateCommand();
-        cmd.CommandText = "INSERT INTO __vrms_columns (tbl, col, type, not_null, is_identity) VALUES (@tbl, @col, @type, @not_null, @identity) " +
+        cmd.CommandText = "INSERT INTO __vrms_columns (tbl, col, type, not_null) VALUES (@tbl, @col, @type, @not_null) " +
                           "ON CONFLICT (tbl, col) DO UPDATE SET type = excluded.type, not_null = excluded.not_null";
         cmd.Parameters.AddWithValue("@tbl", strTable);
         cmd.Parameters.AddWithValue("@col", strColumn);
         cmd.Parameters.AddWithValue("@type", strType);
         cmd.Parameters.AddWithValue("@not_null", blnNotNull.HasValue ? (blnNotNull.Value ? 1 : 0) : DBNull.Value);
-        cmd.Parameters.AddWithValue("@identity", blnIdentity ? 1 : 0);
         cmd.ExecuteNonQuery();
     }
 
@@ -378,12 +351,11 @@ sealed class Engine : IDisposable
         if (!blnAlterColumn)
         {
             Exec($"ALTER TABLE [{strTable}] ADD COLUMN {col.SqliteText}");
-            if (col.IsIdentity) SetOverride(strTable, col.Name, col.SqlServerType, true, true);
             return;
         }
         if (!TableColumns("main", strTable).Any(c => c.Name.Equals(col.Name, StringComparison.OrdinalIgnoreCase)))
             throw new InvalidOperationException($"Invalid column name '{col.Name}'.");
-        SetOverride(strTable, col.Name, col.SqlServerType, col.IsNotNull, false);
+        SetOverride(strTable, col.Name, col.SqlServerType, col.IsNotNull);
     }
 
     /// <summary>Fills sys.columns, sys.indexes, INFORMATION_SCHEMA.TABLES and .COLUMNS from the database's tables.</summary>
@@ -409,21 +381,13 @@ sealed class Engine : IDisposable
                 SqlType t = c.Type ?? SqlType.Text(-1);
                 (byte bytPrecision, byte bytScale, short shtMaxLength) = t.CatalogSizes();
                 bool blnNullable = !(c.NotNull || c.IsKey);
-                Insert("sys.columns", intId, c.Name, c.Ordinal, shtMaxLength, bytPrecision, bytScale, blnNullable ? 1 : 0, c.IsIdentity ? 1 : 0, 0);
+                Insert("sys.columns", intId, c.Name, c.Ordinal, shtMaxLength, bytPrecision, bytScale, blnNullable ? 1 : 0, 0, 0);
                 bool blnNumeric = t.Kind is not (Kind.NVarChar or Kind.VarBinary or Kind.Guid or Kind.DateTime);
                 Insert("INFORMATION_SCHEMA.COLUMNS", "VRMS", "dbo", strTable, c.Name, c.Ordinal, c.Default == null ? null : "(" + c.Default + ")",
                        blnNullable ? "YES" : "NO", t.Name, t.CharacterMaximumLength, blnNumeric ? bytPrecision : null, blnNumeric ? bytScale : null);
             }
             bool blnHasKey = cols.Any(c => c.IsKey);
             Insert("sys.indexes", intId, blnHasKey ? "PK_" + strTable : null, blnHasKey ? 1 : 0, blnHasKey ? 1 : 0, blnHasKey ? 1 : 0, blnHasKey ? 1 : 0, 0);
-            using var cmd = m_conn.CreateCommand();
-            cmd.CommandText = $"PRAGMA main.index_list([{strTable.Replace("]", "]]")}])";
-            var indexes = new List<(string, bool, string)>();
-            using (var rdr = cmd.ExecuteReader())
-                while (rdr.Read()) indexes.Add((rdr.GetString(1), rdr.GetInt32(2) != 0, rdr.GetString(3)));
-            int intIndexId = 2;
-            foreach ((string strIndex, bool blnUnique, string strOrigin) in indexes.Where(x => x.Item3 != "pk").Reverse())
-                Insert("sys.indexes", intId, strIndex, intIndexId++, 2, blnUnique ? 1 : 0, 0, strOrigin == "u" ? 1 : 0);
         }
     }
 

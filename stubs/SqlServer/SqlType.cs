@@ -7,7 +7,7 @@ using System.Text.RegularExpressions;
 
 namespace SqlServerStandIn;
 
-enum Kind { Int, BigInt, SmallInt, TinyInt, Bit, Guid, DateTime, Decimal, Money, Float, Real, NVarChar, VarBinary }
+enum Kind { Int, BigInt, SmallInt, TinyInt, Bit, Guid, DateTime, Decimal, Money, Float, NVarChar, VarBinary }
 
 sealed class SqlType
 {
@@ -17,7 +17,7 @@ sealed class SqlType
     public byte Precision, Scale;
 
     static readonly CultureInfo Inv = CultureInfo.InvariantCulture;
-    static readonly Regex DeclPattern = new(@"^\s*([a-z_]+(?:\s+precision)?)(?:\s+real)?\s*(?:\(\s*(-?\d+|max)\s*(?:,\s*(\d+)\s*)?\))?", RegexOptions.IgnoreCase);
+    static readonly Regex DeclPattern = new(@"^\s*([a-z_]+)(?:\s+real)?\s*(?:\(\s*(-?\d+|max)\s*(?:,\s*(\d+)\s*)?\))?", RegexOptions.IgnoreCase);
 
     /// <summary>The type of a declared column type text such as "NVARCHAR(50)"; null when unknown.</summary>
     public static SqlType Parse(string strDecl)
@@ -31,23 +31,16 @@ sealed class SqlType
         var t = new SqlType { Name = strName };
         switch (strName)
         {
-            case "int": case "integer": t.Kind = Kind.Int; t.Name = "int"; break;
-            case "bigint": t.Kind = Kind.BigInt; break;
+            case "int": t.Kind = Kind.Int; break;
             case "smallint": t.Kind = Kind.SmallInt; break;
-            case "tinyint": t.Kind = Kind.TinyInt; break;
+            case "tinyint": t.Kind = Kind.TinyInt; break;      // the catalog's precision and scale
             case "bit": t.Kind = Kind.Bit; break;
             case "uniqueidentifier": t.Kind = Kind.Guid; break;
-            case "datetime": case "smalldatetime": case "date": case "datetime2": t.Kind = Kind.DateTime; break;
-            case "decimal": case "numeric":
-                t.Kind = Kind.Decimal; t.Precision = (byte)(intArg1 ?? 18); t.Scale = (byte)(intArg2 ?? 0); break;
-            case "money": case "smallmoney": t.Kind = Kind.Money; break;
-            case "float": case "double precision": t.Kind = Kind.Float; t.Name = "float"; break;
-            case "real": t.Kind = Kind.Real; break;
-            case "nvarchar": case "varchar": case "nchar": case "char": case "sysname":
-                t.Kind = Kind.NVarChar; t.Length = intArg1 ?? (strName == "sysname" ? 128 : 1); break;
-            case "ntext": case "text": case "xml": t.Kind = Kind.NVarChar; t.Length = -1; break;
-            case "varbinary": case "binary": t.Kind = Kind.VarBinary; t.Length = intArg1 ?? 1; break;
-            case "image": t.Kind = Kind.VarBinary; t.Length = -1; break;
+            case "datetime": t.Kind = Kind.DateTime; break;
+            case "decimal": t.Kind = Kind.Decimal; t.Precision = (byte)(intArg1 ?? 18); t.Scale = (byte)(intArg2 ?? 0); break;
+            case "money": t.Kind = Kind.Money; break;
+            case "nvarchar": t.Kind = Kind.NVarChar; t.Length = intArg1 ?? 1; break;
+            case "varbinary": t.Kind = Kind.VarBinary; t.Length = intArg1 ?? 1; break;
             default: return null;
         }
         return t;
@@ -58,7 +51,7 @@ sealed class SqlType
     /// <summary>The type of an expression column, from the values it holds.</summary>
     public static SqlType FromValues(IEnumerable<object> values)
     {
-        bool blnText = false, blnBlob = false, blnReal = false, blnBig = false, blnInt = false, blnDates = true;
+        bool blnText = false, blnBlob = false, blnReal = false, blnBig = false, blnInt = false;
         int intMaxText = 0;
         foreach (object v in values)
         {
@@ -67,15 +60,12 @@ sealed class SqlType
                 case string s:
                     blnText = true;
                     intMaxText = Math.Max(intMaxText, s.Length);
-                    blnDates &= DatePattern.IsMatch(s);
                     break;
                 case byte[]: blnBlob = true; break;
                 case double: blnReal = true; break;
                 case long l: blnInt = true; if (l < int.MinValue || l > int.MaxValue) blnBig = true; break;
             }
         }
-        // A text column holding only dates in the stored form (MIN(StartDate), ...) is a datetime.
-        if (blnText && blnDates && !blnBlob && !blnReal && !blnInt) return new SqlType { Kind = Kind.DateTime, Name = "datetime" };
         if (blnText) return Text(intMaxText > 4000 ? -1 : 4000);
         if (blnBlob) return new SqlType { Kind = Kind.VarBinary, Name = "varbinary", Length = -1 };
         if (blnReal) return new SqlType { Kind = Kind.Float, Name = "float" };
@@ -83,8 +73,6 @@ sealed class SqlType
         if (blnInt) return new SqlType { Kind = Kind.Int, Name = "int" };
         return Text(4000);
     }
-
-    static readonly Regex DatePattern = new(@"^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\.\d{3}$");
 
     /// <summary>True for the types kept as text that compare without regard to case.</summary>
     public bool IsCaseInsensitiveText => Kind == Kind.NVarChar || Kind == Kind.Guid;
@@ -102,20 +90,15 @@ sealed class SqlType
         Kind.TinyInt => (3, 0, 1),
         Kind.Bit => (1, 0, 1),
         Kind.Guid => (0, 0, 16),
-        Kind.DateTime => Name switch { "date" => (10, 0, 3), "smalldatetime" => (16, 0, 4), "datetime2" => (27, 7, 8), _ => (23, 3, 8) },
+        Kind.DateTime => (23, 3, 8),
         Kind.Decimal => (Precision, Scale, 17),
-        Kind.Money => Name == "smallmoney" ? ((byte)10, (byte)4, (short)4) : ((byte)19, (byte)4, (short)8),
+        Kind.Money => (19, 4, 8),
         Kind.Float => (53, 0, 8),
-        Kind.Real => (24, 0, 4),
-        Kind.NVarChar => (0, 0, (short)(Length < 0 || Name is "ntext" or "text" or "xml" ? (Name is "ntext" or "text" ? 16 : -1) : Name is "nvarchar" or "nchar" or "sysname" ? Length * 2 : Length)),
-        _ => (0, 0, (short)(Length < 0 ? (Name == "image" ? 16 : -1) : Length)),
+        Kind.NVarChar => (0, 0, (short)(Length < 0 ? -1 : Length * 2)),
+        _ => (0, 0, (short)Length),
     };
 
-    public int? CharacterMaximumLength => Kind switch
-    {
-        Kind.NVarChar or Kind.VarBinary => Name switch { "ntext" => 1073741823, "text" or "image" => int.MaxValue, _ => Length },
-        _ => null,
-    };
+    public int? CharacterMaximumLength => Kind is Kind.NVarChar or Kind.VarBinary ? Length : null;
     #endregion
 
     #region Values kept in SQLite
@@ -178,7 +161,7 @@ sealed class SqlType
 
     /// <summary>
     /// A value written to a column of this type, converted as SQL Server's implicit conversion does and kept as
-    /// the reads above take it: text to int/bit ('' is 0, "true"/"false" for bit), decimal/numeric (digits, sign,
+    /// the reads above take it: text to int/bit ('' is 0, "true"/"false" for bit), decimal (digits, sign,
     /// point; '' fails), money ('' is 0, commas ignored), float, datetime ('' is 1900-01-01), uniqueidentifier.
     /// Throws SQL Server's conversion error for a value that can't convert.
     /// </summary>
@@ -210,7 +193,7 @@ sealed class SqlType
                 dec = Math.Round(dec, intScale, MidpointRounding.AwayFromZero);
                 if (Kind == Kind.Decimal && Math.Abs(dec) >= (decimal)Math.Pow(10, Precision - Scale)) throw Fail($"Arithmetic overflow error converting {strFrom} to data type numeric.");
                 return (double)dec;
-            case Kind.Float: case Kind.Real:
+            case Kind.Float:
                 if (s == null) return v is long or double ? ToDouble(v) : throw Fail($"Operand type clash: {strFrom} is incompatible with {Name}");
                 return t == "" ? 0.0 : double.TryParse(t, NumberStyles.Float, Inv, out double dbl) ? dbl : throw Fail($"Error converting data type nvarchar to {Name}.");
             case Kind.DateTime:
@@ -248,10 +231,9 @@ sealed class SqlType
             case Kind.Bit: w.Byte(0x68); w.Byte(1); break;
             case Kind.Guid: w.Byte(0x24); w.Byte(16); break;
             case Kind.DateTime: w.Byte(0x6F); w.Byte(8); break;
-            case Kind.Decimal: w.Byte(Name == "numeric" ? (byte)0x6C : (byte)0x6A); w.Byte(17); w.Byte(Precision); w.Byte(Scale); break;
+            case Kind.Decimal: w.Byte(0x6A); w.Byte(17); w.Byte(Precision); w.Byte(Scale); break;
             case Kind.Money: w.Byte(0x6E); w.Byte(8); break;
             case Kind.Float: w.Byte(0x6D); w.Byte(8); break;
-            case Kind.Real: w.Byte(0x6D); w.Byte(4); break;
             case Kind.NVarChar: w.Byte(0xE7); w.UShort(IsPlp ? 0xFFFF : Length * 2); w.Bytes(TokenWriter.Collation); break;
             case Kind.VarBinary: w.Byte(0xA5); w.UShort(IsPlp ? 0xFFFF : Length); break;
         }
@@ -298,7 +280,6 @@ sealed class SqlType
                 w.Byte(8); w.Int((int)(lngMoney >> 32)); w.UInt((uint)lngMoney);
                 break;
             case Kind.Float: w.Byte(8); w.Bytes(BitConverter.GetBytes(ToDouble(v))); break;
-            case Kind.Real: w.Byte(4); w.Bytes(BitConverter.GetBytes((float)ToDouble(v))); break;
             case Kind.NVarChar: WriteBytes(w, Encoding.Unicode.GetBytes(ToText(v))); break;
             case Kind.VarBinary: WriteBytes(w, v is byte[] bytes ? bytes : Encoding.UTF8.GetBytes(ToText(v))); break;
         }
@@ -320,17 +301,7 @@ sealed class SqlType
         byte bytType = r.Byte();
         switch (bytType)
         {
-            // Fixed-length types: the value follows with no length.
-            case 0x1F: return null;
-            case 0x30: return (long)r.Byte();
-            case 0x32: return (long)(r.Byte() != 0 ? 1 : 0);
-            case 0x34: return (long)(short)r.UShort();
-            case 0x38: return (long)r.Int();
-            case 0x7F: return r.Long();
-            case 0x3B: return (double)BitConverter.ToSingle(r.Bytes(4));
-            case 0x3E: return BitConverter.ToDouble(r.Bytes(8));
-            case 0x3C: case 0x7A: case 0x3A: case 0x3D: return FixedValue(bytType, r, bytType switch { 0x3C or 0x3D => 8, _ => 4 });
-            // Types with a one-byte length.
+            // Types with a one-byte length (SqlClient sends the nullable form of each type).
             case 0x26: case 0x68: case 0x6D: case 0x6E: case 0x6F: case 0x24:
             {
                 r.Byte();
@@ -341,12 +312,11 @@ sealed class SqlType
                     case 0x24: return GuidText(new Guid(r.Bytes(16)));
                     case 0x68: return (long)(r.Byte() != 0 ? 1 : 0);
                     case 0x6D: return n == 4 ? BitConverter.ToSingle(r.Bytes(4)) : BitConverter.ToDouble(r.Bytes(8));
-                    case 0x6E: return FixedValue(n == 4 ? (byte)0x7A : (byte)0x3C, r, n);
-                    case 0x6F: return FixedValue(n == 4 ? (byte)0x3A : (byte)0x3D, r, n);
+                    case 0x6E: case 0x6F: return EightBytes(bytType, r);
                     default: return n switch { 1 => (long)r.Byte(), 2 => (long)(short)r.UShort(), 4 => (long)r.Int(), _ => r.Long() };
                 }
             }
-            case 0x6A: case 0x6C:
+            case 0x6C:
             {
                 r.Byte(); r.Byte();
                 byte bytScale = r.Byte();
@@ -357,30 +327,11 @@ sealed class SqlType
                 decimal dec = (decimal)mag / (decimal)Math.Pow(10, bytScale);
                 return (double)(blnPositive ? dec : -dec);
             }
-            case 0x28:
-            {
-                int n = r.Byte();
-                if (n == 0) return null;
-                return DateText(DateTime.MinValue.AddDays(ReadUInt24(r)));
-            }
-            case 0x29: case 0x2A: case 0x2B:
-            {
-                byte bytScale = r.Byte();
-                int n = r.Byte();
-                if (n == 0) return null;
-                int intTimeLen = bytScale <= 2 ? 3 : bytScale <= 4 ? 4 : 5;
-                var tb = r.Bytes(intTimeLen).Concat(new byte[8 - intTimeLen]).ToArray();
-                long lngTicks = BitConverter.ToInt64(tb) * (long)Math.Pow(10, 7 - bytScale);
-                if (bytType == 0x29) return new TimeSpan(lngTicks).ToString("c", Inv);
-                var dt = DateTime.MinValue.AddDays(ReadUInt24(r)).AddTicks(lngTicks);
-                if (bytType == 0x2B) dt = dt.AddMinutes((short)r.UShort());
-                return DateText(dt);
-            }
             // Types with a two-byte length (or partly length-prefixed when the maximum is 0xFFFF).
-            case 0xA7: case 0xAF: case 0xE7: case 0xEF: case 0xA5: case 0xAD:
+            case 0xE7: case 0xA5:
             {
                 int intMax = r.UShort();
-                bool blnText = bytType is not (0xA5 or 0xAD);
+                bool blnText = bytType == 0xE7;
                 if (blnText) r.Bytes(5);
                 byte[] data;
                 if (intMax == 0xFFFF) data = r.Plp();
@@ -390,46 +341,26 @@ sealed class SqlType
                     data = n == 0xFFFF ? null : r.Bytes(n);
                 }
                 if (data == null) return null;
-                if (!blnText) return data;
-                return bytType is 0xE7 or 0xEF ? Encoding.Unicode.GetString(data) : Encoding.Latin1.GetString(data);
+                return blnText ? Encoding.Unicode.GetString(data) : data;
             }
-            // text, ntext, image: four-byte lengths.
-            case 0x23: case 0x63: case 0x22:
+            // image: a four-byte length.
+            case 0x22:
             {
                 r.Int();
-                if (bytType != 0x22) r.Bytes(5);
                 int n = r.Int();
-                if (n == -1) return null;
-                byte[] data = r.Bytes(n);
-                return bytType switch { 0x63 => Encoding.Unicode.GetString(data), 0x23 => Encoding.Latin1.GetString(data), _ => data };
-            }
-            case 0xF1:
-            {
-                if (r.Byte() != 0) { r.BVarchar(); r.BVarchar(); r.UsVarchar(); }
-                byte[] data = r.Plp();
-                return data == null ? null : Encoding.Unicode.GetString(data);
+                return n == -1 ? null : r.Bytes(n);
             }
             default:
                 throw new NotSupportedException($"Parameter type 0x{bytType:X2} is not supported.");
         }
     }
 
-    static object FixedValue(byte bytType, TdsReader r, int n)
+    /// <summary>money (0x6E) or datetime (0x6F): eight bytes.</summary>
+    static object EightBytes(byte bytType, TdsReader r)
     {
-        switch (bytType)
-        {
-            case 0x3C: { long hi = r.Int(); long lo = r.UInt(); return (double)(((hi << 32) | lo) / 10000m); }
-            case 0x7A: return (double)(r.Int() / 10000m);
-            case 0x3A: { int intDays = r.UShort(); int intMinutes = r.UShort(); return DateText(new DateTime(1900, 1, 1).AddDays(intDays).AddMinutes(intMinutes)); }
-            default: { int intDays = r.Int(); int intTicks = r.Int(); return DateText(PartsToDate(intDays, intTicks)); }
-        }
+        long hi = r.Int(), lo = r.UInt();
+        if (bytType == 0x6E) return (double)(((hi << 32) | lo) / 10000m);
+        return DateText(PartsToDate((int)hi, (int)lo));
     }
-
-    static int ReadUInt24(TdsReader r) { var b = r.Bytes(3); return b[0] | (b[1] << 8) | (b[2] << 16); }
     #endregion
-}
-
-static class TdsReaderExtensions
-{
-    public static string UsVarchar(this TdsReader r) => r.Unicode(r.UShort());
 }

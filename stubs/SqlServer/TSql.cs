@@ -1,6 +1,6 @@
 // Stand-in for SQL Server: reads T-SQL text and turns the forms the program uses into SQLite's
-// (N'' literals, ISNULL, + on strings, FOR XML PATH('') lists, CREATE TABLE / ALTER TABLE with
-// SQL Server types, dbo. prefixes); splits batches into statements.
+// (N'' literals, ISNULL, + on strings, CREATE TABLE / ALTER TABLE with SQL Server types, dbo.
+// prefixes, values written converted to their column's type); splits batches into statements.
 using System.Text;
 
 namespace SqlServerStandIn;
@@ -16,16 +16,11 @@ sealed record Tok(TokKind Kind, string Text)
 }
 
 /// <summary>One column of CREATE TABLE / ALTER TABLE: its SQLite text and what SQLite cannot keep.</summary>
-sealed record ColumnDef(string Name, string SqlServerType, string SqliteText, bool IsIdentity, bool IsNotNull);
+sealed record ColumnDef(string Name, string SqlServerType, string SqliteText, bool IsNotNull);
 
 static class TSql
 {
-    static readonly HashSet<string> SetOptions = new(StringComparer.OrdinalIgnoreCase)
-    {
-        "FMTONLY", "NO_BROWSETABLE", "NOCOUNT", "ANSI_NULLS", "QUOTED_IDENTIFIER", "ANSI_PADDING", "ANSI_WARNINGS",
-        "ARITHABORT", "CONCAT_NULL_YIELDS_NULL", "XACT_ABORT", "TEXTSIZE", "DATEFORMAT", "LANGUAGE", "TRANSACTION",
-        "IMPLICIT_TRANSACTIONS", "ROWCOUNT", "NUMERIC_ROUNDABORT", "ANSI_NULL_DFLT_ON", "CURSOR_CLOSE_ON_COMMIT", "DEADLOCK_PRIORITY", "LOCK_TIMEOUT",
-    };
+    static readonly HashSet<string> SetOptions = new(StringComparer.OrdinalIgnoreCase) { "FMTONLY", "NO_BROWSETABLE" };
 
     #region Tokens
     public static List<Tok> Tokenize(string s)
@@ -44,12 +39,6 @@ static class TSql
             else if (c == '-' && j < s.Length && s[j] == '-')
             {
                 while (j < s.Length && s[j] != '\n') j++;
-                toks.Add(new Tok(TokKind.Space, " "));
-            }
-            else if (c == '/' && j < s.Length && s[j] == '*')
-            {
-                int k = s.IndexOf("*/", j + 1, StringComparison.Ordinal);
-                j = k < 0 ? s.Length : k + 2;
                 toks.Add(new Tok(TokKind.Space, " "));
             }
             else if (c == '\'' || ((c == 'N' || c == 'n') && j < s.Length && s[j] == '\''))
@@ -75,7 +64,7 @@ static class TSql
             }
             else if (char.IsDigit(c) || (c == '.' && j < s.Length && char.IsDigit(s[j])))
             {
-                while (j < s.Length && (char.IsDigit(s[j]) || s[j] == '.' || ((s[j] is 'e' or 'E') && j + 1 < s.Length && (char.IsDigit(s[j + 1]) || s[j + 1] is '-' or '+')))) j += (s[j] is 'e' or 'E') ? 2 : 1;
+                while (j < s.Length && (char.IsDigit(s[j]) || s[j] == '.')) j++;
                 toks.Add(new Tok(TokKind.Number, s[i..j]));
             }
             else if (char.IsLetter(c) || c is '_' or '#')
@@ -85,7 +74,7 @@ static class TSql
             }
             else
             {
-                if (j < s.Length && (s.Substring(i, 2) is "<>" or "<=" or ">=" or "!=" or "||")) j++;
+                if (j < s.Length && (s.Substring(i, 2) is "<>" or "<=" or ">=")) j++;
                 toks.Add(new Tok(TokKind.Punct, s[i..j]));
             }
             i = j;
@@ -183,7 +172,6 @@ static class TSql
                 if ((p >= 0 && toks[p].Kind == TokKind.String) || (n < toks.Count && toks[n].Kind == TokKind.String)) toks[i] = new Tok(TokKind.Punct, "||");
             }
         }
-        ForXmlPath(toks);
         return Join(toks);
     }
 
@@ -255,69 +243,18 @@ static class TSql
             if ((toks[i].Is("dbo") || (toks[i].Kind == TokKind.Quoted && toks[i].Name.Equals("dbo", StringComparison.OrdinalIgnoreCase))) && toks[i + 1].IsPunct("."))
                 toks.RemoveRange(i, 2);
     }
-
-    /// <summary>
-    /// (SELECT [DISTINCT] expr FROM ... FOR XML PATH(''), TYPE).value('.', 'nvarchar(max)') becomes
-    /// (SELECT XMLPATH_CONCAT[_DISTINCT](expr) FROM ...): the values joined with nothing between.
-    /// </summary>
-    static void ForXmlPath(List<Tok> toks)
-    {
-        for (int k = 0; k < toks.Count; k++)
-        {
-            if (!toks[k].Is("FOR") || Next(toks, k) >= toks.Count || !toks[Next(toks, k)].Is("XML")) continue;
-            int intOpen = k, intDepth = 0;
-            for (; intOpen >= 0; intOpen--)
-            {
-                if (toks[intOpen].IsPunct(")")) intDepth++;
-                else if (toks[intOpen].IsPunct("(") && intDepth-- == 0) break;
-            }
-            int intClose = Close(toks, intOpen);
-            int intSelect = Next(toks, intOpen), intList = Next(toks, intSelect);
-            bool blnDistinct = toks[intList].Is("DISTINCT");
-            if (blnDistinct) intList = Next(toks, intList);
-            int intFrom = intList;
-            for (intDepth = 0; intFrom < k; intFrom++)
-            {
-                if (toks[intFrom].IsPunct("(")) intDepth++;
-                else if (toks[intFrom].IsPunct(")")) intDepth--;
-                else if (intDepth == 0 && toks[intFrom].Is("FROM")) break;
-            }
-            int intEnd = intClose;
-            int d = Next(toks, intClose);
-            if (d < toks.Count && toks[d].IsPunct(".") && Next(toks, d) < toks.Count && toks[Next(toks, d)].Is("value"))
-                intEnd = Close(toks, Next(toks, Next(toks, d)));
-            string strNew = "(SELECT XMLPATH_CONCAT" + (blnDistinct ? "_DISTINCT(" : "(") + Join(toks.GetRange(intList, intFrom - intList)) + ") "
-                            + Join(toks.GetRange(intFrom, k - intFrom)) + ")";
-            toks.RemoveRange(intOpen, intEnd - intOpen + 1);
-            toks.Insert(intOpen, new Tok(TokKind.Space, strNew));
-            k = intOpen;
-        }
-    }
     #endregion
 
     #region Table definitions
-    /// <summary>CREATE TABLE name (defs) [ON ...] in SQLite's form, with the columns SQLite cannot describe.</summary>
-    public static (string Table, string Sql, List<ColumnDef> Columns) CreateTable(List<Tok> input)
+    /// <summary>CREATE TABLE name (column definitions) in SQLite's form.</summary>
+    public static string CreateTable(List<Tok> input)
     {
         var toks = new List<Tok>(input);
         DropDbo(toks);
         int i = Next(toks, Next(toks, 0));      // the name after CREATE TABLE
-        string strTable = toks[i].Name;
         int intOpen = Next(toks, i), intClose = Close(toks, intOpen);
-        var items = new List<string>();
-        var cols = new List<ColumnDef>();
-        foreach (List<Tok> item in SplitTopLevel(toks.GetRange(intOpen + 1, intClose - intOpen - 1)))
-        {
-            if (item[0].Is("CONSTRAINT") || item[0].Is("PRIMARY") || item[0].Is("UNIQUE") || item[0].Is("FOREIGN") || item[0].Is("CHECK"))
-                items.Add(TableConstraint(item));
-            else
-            {
-                ColumnDef col = Column(item);
-                cols.Add(col);
-                items.Add(col.SqliteText);
-            }
-        }
-        return (strTable, "CREATE TABLE [" + strTable + "] (" + string.Join(", ", items) + ")", cols);
+        IEnumerable<string> columns = SplitTopLevel(toks.GetRange(intOpen + 1, intClose - intOpen - 1)).Select(item => Column(item).SqliteText);
+        return "CREATE TABLE [" + toks[i].Name + "] (" + string.Join(", ", columns) + ")";
     }
 
     static List<List<Tok>> SplitTopLevel(List<Tok> toks)
@@ -334,19 +271,7 @@ static class TSql
         return result.Select(Trim).Where(l => l.Count > 0).ToList();
     }
 
-    static string TableConstraint(List<Tok> item)
-    {
-        var keep = new List<Tok>();
-        for (int i = 0; i < item.Count; i++)
-        {
-            if (item[i].Is("CLUSTERED") || item[i].Is("NONCLUSTERED")) continue;
-            if (item[i].Is("WITH") || item[i].Is("ON")) break;
-            keep.Add(item[i]);
-        }
-        return Join(Trim(keep));
-    }
-
-    /// <summary>A column definition: name, SQL Server type, then NULL / NOT NULL / DEFAULT / IDENTITY / PRIMARY KEY ...</summary>
+    /// <summary>A column definition: name, SQL Server type, then NULL / NOT NULL / DEFAULT / PRIMARY KEY</summary>
     public static ColumnDef Column(List<Tok> item)
     {
         string strName = item[0].Name;
@@ -357,18 +282,12 @@ static class TSql
         SqlType type = SqlType.Parse(strType);
         string strSqliteType = System.Text.RegularExpressions.Regex.Replace(strType, @"\(\s*max\s*\)", "(-1)", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
         if (type != null && type.NeedsRealAffinity) strSqliteType = System.Text.RegularExpressions.Regex.Replace(strSqliteType, @"^(\w+)", "$1 REAL");
-        bool blnIdentity = false, blnPrimary = false, blnNotNull = false;
+        bool blnPrimary = false, blnNotNull = false;
         var rest = new StringBuilder();
         for (int k = Next(item, intTypeEnd); k < item.Count; k = Next(item, k))
         {
             Tok t = item[k];
-            if (t.Is("IDENTITY"))
-            {
-                blnIdentity = true;
-                if (Next(item, k) < item.Count && item[Next(item, k)].IsPunct("(")) k = Close(item, Next(item, k));
-            }
-            else if (t.Is("CLUSTERED") || t.Is("NONCLUSTERED") || t.Is("ROWGUIDCOL")) { }
-            else if (t.Is("PRIMARY")) { blnPrimary = true; rest.Append(" PRIMARY"); }
+            if (t.Is("PRIMARY")) { blnPrimary = true; rest.Append(" PRIMARY"); }
             else if (t.Is("NOT") && Next(item, k) < item.Count && item[Next(item, k)].Is("NULL")) { blnNotNull = true; rest.Append(" NOT NULL"); k = Next(item, k); }
             else if (t.Is("DEFAULT"))
             {
@@ -383,14 +302,8 @@ static class TSql
             }
             else rest.Append(' ').Append(t.Kind == TokKind.String ? Translate(new List<Tok> { t }) : t.Text);
         }
-        string strSqlite;
-        if (blnIdentity && blnPrimary)
-            strSqlite = "[" + strName + "] INTEGER NOT NULL PRIMARY KEY AUTOINCREMENT";
-        else if (blnIdentity)
-            strSqlite = "[" + strName + "] INTEGER";      // numbered by a trigger (Engine)
-        else
-            strSqlite = "[" + strName + "] " + strSqliteType + (type != null && type.IsCaseInsensitiveText ? " COLLATE NOCASE" : "") + rest;
-        return new ColumnDef(strName, strType, strSqlite, blnIdentity, blnNotNull || blnPrimary);
+        string strSqlite = "[" + strName + "] " + strSqliteType + (type != null && type.IsCaseInsensitiveText ? " COLLATE NOCASE" : "") + rest;
+        return new ColumnDef(strName, strType, strSqlite, blnNotNull || blnPrimary);
     }
     #endregion
 }
