@@ -167,45 +167,41 @@ sealed class SqlType
     /// </summary>
     public object Write(object v)
     {
-        if (v is null or DBNull) return null;
+        if (v is DBNull) v = null;
+        if (v == null || Kind == Kind.VarBinary || (Kind == Kind.NVarChar && v is byte[])) return v;
+        if (v is byte[] b && Kind == Kind.Guid && b.Length == 16) return GuidText(new Guid(b));
         string s = v as string, t = s?.Trim();
-        string strFrom = s != null ? "nvarchar" : v is long ? "bigint" : v is double ? "float" : "varbinary";
-        Exception Fail(string strMessage) => new InvalidCastException(strMessage);
+        if (s == null && (v is byte[] || Kind == Kind.Guid)) throw new InvalidCastException($"Operand type clash: {(v is long ? "bigint" : v is double ? "float" : "varbinary")} is incompatible with {Name}");
         switch (Kind)
         {
             case Kind.Int: case Kind.BigInt: case Kind.SmallInt: case Kind.TinyInt: case Kind.Bit:
                 long lng;
-                if (s == null) lng = v is double d ? (long)Math.Truncate(d) : v is long l ? l : throw Fail($"Operand type clash: {strFrom} is incompatible with {Name}");
+                if (s == null) lng = v is double d ? (long)Math.Truncate(d) : (long)v;
                 else if (t == "") lng = 0;
                 else if (Kind == Kind.Bit && bool.TryParse(t, out bool bln)) lng = bln ? 1 : 0;
-                else if (!long.TryParse(t, NumberStyles.AllowLeadingSign, Inv, out lng)) throw Fail($"Conversion failed when converting the nvarchar value '{s}' to data type {Name}.");
+                else if (!long.TryParse(t, NumberStyles.AllowLeadingSign, Inv, out lng)) throw new InvalidCastException($"Conversion failed when converting the nvarchar value '{s}' to data type {Name}.");
                 if (Kind == Kind.Bit) return lng != 0 ? 1L : 0L;
                 (long lngMin, long lngMax) = Kind switch { Kind.Int => (int.MinValue, int.MaxValue), Kind.SmallInt => (short.MinValue, short.MaxValue), Kind.TinyInt => (0, 255), _ => (long.MinValue, long.MaxValue) };
-                if (lng < lngMin || lng > lngMax) throw Fail($"Arithmetic overflow error converting {strFrom} to data type {Name}.");
-                return lng;
+                return lng >= lngMin && lng <= lngMax ? lng : throw new InvalidCastException($"Arithmetic overflow error converting expression to data type {Name}.");
             case Kind.Decimal: case Kind.Money:
-                decimal dec;
-                if (s == null) dec = v is long or double ? ToDecimal(v) : throw Fail($"Operand type clash: {strFrom} is incompatible with {Name}");
-                else if (Kind == Kind.Money) dec = t == "" ? 0 : ExactPattern.IsMatch(t.Replace(",", "")) ? decimal.Parse(t.Replace(",", ""), NumberStyles.Float, Inv)
-                                                   : throw Fail("Cannot convert a char value to money. The char value has incorrect syntax.");
-                else dec = ExactPattern.IsMatch(t) ? decimal.Parse(t, NumberStyles.Float, Inv) : throw Fail("Error converting data type nvarchar to numeric.");
-                int intScale = Kind == Kind.Money ? 4 : Scale;
-                dec = Math.Round(dec, intScale, MidpointRounding.AwayFromZero);
-                if (Kind == Kind.Decimal && Math.Abs(dec) >= (decimal)Math.Pow(10, Precision - Scale)) throw Fail($"Arithmetic overflow error converting {strFrom} to data type numeric.");
+                string strNumber = Kind == Kind.Money ? t?.Replace(",", "") : t;
+                if (Kind == Kind.Money && strNumber == "") return 0.0;
+                if (s != null && !ExactPattern.IsMatch(strNumber))
+                    throw new InvalidCastException(Kind == Kind.Money ? "Cannot convert a char value to money. The char value has incorrect syntax." : "Error converting data type nvarchar to numeric.");
+                decimal dec = Math.Round(s != null ? decimal.Parse(strNumber, NumberStyles.Float, Inv) : ToDecimal(v), Kind == Kind.Money ? 4 : Scale, MidpointRounding.AwayFromZero);
+                if (Kind == Kind.Decimal && Math.Abs(dec) >= (decimal)Math.Pow(10, Precision - Scale)) throw new InvalidCastException("Arithmetic overflow error converting expression to data type numeric.");
                 return (double)dec;
             case Kind.Float:
-                if (s == null) return v is long or double ? ToDouble(v) : throw Fail($"Operand type clash: {strFrom} is incompatible with {Name}");
-                return t == "" ? 0.0 : double.TryParse(t, NumberStyles.Float, Inv, out double dbl) ? dbl : throw Fail($"Error converting data type nvarchar to {Name}.");
+                return s == null ? ToDouble(v) : t == "" ? 0.0 : double.TryParse(t, NumberStyles.Float, Inv, out double dbl) ? dbl
+                       : throw new InvalidCastException("Error converting data type nvarchar to float.");
             case Kind.DateTime:
-                if (s == null) return v is long or double ? DateText(new DateTime(1900, 1, 1).AddDays(ToDouble(v))) : throw Fail($"Operand type clash: {strFrom} is incompatible with {Name}");
-                return t == "" ? DateText(new DateTime(1900, 1, 1)) : DateTime.TryParse(t, Inv, DateTimeStyles.None, out DateTime dt) ? DateText(dt)
-                       : throw Fail("Conversion failed when converting date and/or time from character string.");
+                return s == null ? DateText(new DateTime(1900, 1, 1).AddDays(ToDouble(v))) : t == "" ? DateText(new DateTime(1900, 1, 1))
+                       : DateTime.TryParse(t, Inv, DateTimeStyles.None, out DateTime dt) ? DateText(dt)
+                       : throw new InvalidCastException("Conversion failed when converting date and/or time from character string.");
             case Kind.Guid:
-                if (v is byte[] b && b.Length == 16) return GuidText(new Guid(b));
-                if (s == null) throw Fail($"Operand type clash: {strFrom} is incompatible with uniqueidentifier");
-                return Guid.TryParseExact(t, "D", out Guid g) || Guid.TryParseExact(t, "B", out g) ? GuidText(g) : throw Fail("Conversion failed when converting from a character string to uniqueidentifier.");
-            case Kind.NVarChar: return v is byte[] ? v : ToText(v);
-            default: return v;
+                return Guid.TryParseExact(t, "D", out Guid g) || Guid.TryParseExact(t, "B", out g) ? GuidText(g)
+                       : throw new InvalidCastException("Conversion failed when converting from a character string to uniqueidentifier.");
+            default: return ToText(v);
         }
     }
 
