@@ -132,9 +132,9 @@ Public Class DialogsTests
             End Sub)
         Assert.Contains("Error converting data type nvarchar to numeric.", Assert.Single(lstMessages))
 
-        Dim drStage As clsDbtbJobStages.clsDrtbJobStages = clsDbtbJobStages.GetDataRow(guidJobStageID)
-        Assert.Equal(1200D, drStage.FCSale)
-        Assert.Equal(4, drStage.Manpower)
+        Dim drStage As DataRow = clsDbtbJobStages.GetDataRow(guidJobStageID)
+        Assert.Equal(1200D, CDec(drStage("FCSale")))
+        Assert.Equal(4, CInt(drStage("Manpower")))
     End Sub
 
     <Fact>

@@ -323,12 +323,11 @@ sealed class SqlType
                 decimal dec = (decimal)mag / (decimal)Math.Pow(10, bytScale);
                 return (double)(blnPositive ? dec : -dec);
             }
-            // Types with a two-byte length (or partly length-prefixed when the maximum is 0xFFFF).
-            case 0xE7: case 0xA5:
+            // nvarchar: a two-byte length (or partly length-prefixed when the maximum is 0xFFFF).
+            case 0xE7:
             {
                 int intMax = r.UShort();
-                bool blnText = bytType == 0xE7;
-                if (blnText) r.Bytes(5);
+                r.Bytes(5);
                 byte[] data;
                 if (intMax == 0xFFFF) data = r.Plp();
                 else
@@ -337,14 +336,7 @@ sealed class SqlType
                     data = n == 0xFFFF ? null : r.Bytes(n);
                 }
                 if (data == null) return null;
-                return blnText ? Encoding.Unicode.GetString(data) : data;
-            }
-            // image: a four-byte length.
-            case 0x22:
-            {
-                r.Int();
-                int n = r.Int();
-                return n == -1 ? null : r.Bytes(n);
+                return Encoding.Unicode.GetString(data);
             }
             default:
                 throw new NotSupportedException($"Parameter type 0x{bytType:X2} is not supported.");
