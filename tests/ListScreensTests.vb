@@ -211,6 +211,27 @@ Public Class ListScreensTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' New Row twice in a row: the first new row is saved as the second comes, the second when it is left.
+    ''' </summary>
+    <Fact>
+    Public Sub TwoNewRowsInARowAreBothSaved()
+        Execute("INSERT INTO [tbStates] ([StateID], [StateName], [IsActive]) VALUES (newid(), 'Beside', 1)")
+        Dim aNames() As String = {"S" & Guid.NewGuid().ToString().Substring(0, 6), "S" & Guid.NewGuid().ToString().Substring(0, 6)}
+
+        Using frmScreen As frmStateView = CType(OpenScreen(GetType(frmStateView)), frmStateView)
+            Dim dgvShown As DataGridView = ShownTable(frmScreen.gridView)
+            For Each strName As String In aNames
+                Assert.Empty(AnswerMessageBoxes(Sub() ClickItem(frmScreen.UltraExplorerBar1, "New Row")))
+                TypeIntoCell(dgvShown, dgvShown.CurrentCell.RowIndex, "State", strName)
+            Next
+            Assert.Empty(AnswerMessageBoxes(Sub() dgvShown.CurrentCell = dgvShown(0, 0)))
+        End Using
+        For Each strName As String In aNames
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM [tbStates] WHERE [StateName] = @Name AND [IsActive] = 1", New SqlParameter("@Name", strName))))
+        Next
+    End Sub
+
     <Fact>
     Public Sub EditedRowIsSavedAndDeleteRowRetiresIt()
         Dim strName As String = "Edit " & Guid.NewGuid().ToString().Substring(0, 8)
