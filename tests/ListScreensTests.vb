@@ -253,6 +253,26 @@ Public Class ListScreensTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A postcode past the screen's mask (four digits) is refused: the cell keeps its value and leaving the row saves nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub PostCodePastItsMaskIsNotSaved()
+        Dim strName As String = "Mask " & Guid.NewGuid().ToString().Substring(0, 8)
+        Dim guidLocationID As Guid = AddLocation(strName)
+
+        Using frmScreen As frmLocationView = CType(OpenScreen(GetType(frmLocationView)), frmLocationView)
+            Dim dgvShown As DataGridView = ShownTable(frmScreen.gridView)
+            Dim intRow As Integer = ShownRowIndex(dgvShown, "LocationName", strName)
+            TypeIntoCell(dgvShown, intRow, "PostCode", "61050")
+            Assert.Equal(800, CInt(frmScreen.gridView.ActiveRow.Cells("PostCode").Value))
+            dgvShown.CancelEdit()
+            dgvShown.CurrentCell = dgvShown(0, If(intRow = 0, 1, 0))
+            Application.DoEvents()
+        End Using
+        Assert.Equal(800, CInt(ValueOf("tbLocations", "LocationID", guidLocationID, "PostCode")))
+    End Sub
+
     <Fact>
     Public Sub DeleteRowWithNoRowChosenSaysSo()
         Execute("INSERT INTO [tbRegions] ([RegionID], [RegionName], [IsActive]) VALUES (newid(), 'Unchosen', 1)")
