@@ -204,6 +204,27 @@ Public Class ListScreensTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' New Row twice in a row: the first new row is saved as the second comes, the second when it is left.
+    ''' </summary>
+    <Fact>
+    Public Sub TwoNewRowsInARowAreBothSaved()
+        Execute("INSERT INTO [tbStates] ([StateID], [StateName], [IsActive]) VALUES (newid(), 'Beside', 1)")
+        Dim aNames() As String = {"S" & Guid.NewGuid().ToString().Substring(0, 6), "S" & Guid.NewGuid().ToString().Substring(0, 6)}
+
+        Using frmScreen As frmStateView = CType(OpenScreen(GetType(frmStateView)), frmStateView)
+            Dim dgvShown As DataGridView = ShownTable(frmScreen.gridView)
+            For Each strName As String In aNames
+                Assert.Empty(AnswerMessageBoxes(Sub() ClickItem(frmScreen.UltraExplorerBar1, "New Row")))
+                TypeIntoCell(dgvShown, dgvShown.CurrentCell.RowIndex, "State", strName)
+            Next
+            Assert.Empty(AnswerMessageBoxes(Sub() dgvShown.CurrentCell = dgvShown(0, 0)))
+        End Using
+        For Each strName As String In aNames
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM [tbStates] WHERE [StateName] = @Name AND [IsActive] = 1", New SqlParameter("@Name", strName))))
+        Next
+    End Sub
+
     <Fact>
     Public Sub EditedRowIsSavedAndDeleteRowRetiresIt()
         Dim strName As String = "Edit " & Guid.NewGuid().ToString().Substring(0, 8)
@@ -223,6 +244,26 @@ Public Class ListScreensTests
             Assert.False(CBool(ValueOf("tbLocations", "LocationID", guidLocationID, "IsActive")))
             Assert.Equal(-1, ShownRowIndex(ShownTable(frmScreen.gridView), "LocationName", strName))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' A postcode past the screen's mask (four digits) is refused: the cell keeps its value and leaving the row saves nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub PostCodePastItsMaskIsNotSaved()
+        Dim strName As String = "Mask " & Guid.NewGuid().ToString().Substring(0, 8)
+        Dim guidLocationID As Guid = AddLocation(strName)
+
+        Using frmScreen As frmLocationView = CType(OpenScreen(GetType(frmLocationView)), frmLocationView)
+            Dim dgvShown As DataGridView = ShownTable(frmScreen.gridView)
+            Dim intRow As Integer = ShownRowIndex(dgvShown, "LocationName", strName)
+            TypeIntoCell(dgvShown, intRow, "PostCode", "61050")
+            Assert.Equal(800, CInt(frmScreen.gridView.ActiveRow.Cells("PostCode").Value))
+            dgvShown.CancelEdit()
+            dgvShown.CurrentCell = dgvShown(0, If(intRow = 0, 1, 0))
+            Application.DoEvents()
+        End Using
+        Assert.Equal(800, CInt(ValueOf("tbLocations", "LocationID", guidLocationID, "PostCode")))
     End Sub
 
     <Fact>
