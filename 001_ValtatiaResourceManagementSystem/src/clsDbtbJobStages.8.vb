@@ -720,28 +720,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' <remarks>The Jobs export (frmJobsView1.ExportToExcel) draws these stages per rig.</remarks>
     Friend Overloads Shared Function GetJobStages(ByVal dtFrom As Date) As DataTable
 
-        Dim strSQL As String = GetJobStagesSelect() & _
-                               " AND js.[FinishDate] >= @FromDate" & _
-                               " ORDER BY js.[StartDate] ASC, js.[StageNo] ASC"
-
-        Try
-            Using scConnection As New SqlConnection(g_strConnectionString)
-                scConnection.Open()
-                Using scCommand As New SqlCommand(strSQL, scConnection)
-                    scCommand.Parameters.Add("@FromDate", SqlDbType.DateTime).Value = dtFrom
-                    scCommand.Parameters.Add("@IsActive", SqlDbType.Bit).Value = True
-                    Using sdaAdapter As New SqlDataAdapter(scCommand)
-                        Dim dtResult As New DataTable("tbJobStages")
-                        sdaAdapter.Fill(dtResult)
-                        Return dtResult
-                    End Using
-                End Using
-            End Using
-        Catch ex As System.Threading.ThreadAbortException
-            Throw
-        Catch ex As Exception
-            Throw New ApplicationException("clsDbtbJobStages.GetJobStages: Error retrieving data from table ""tbJobStages"": " & ex.Message, ex)
-        End Try
+        Return GetJobStages(" AND js.[FinishDate] >= @FromDate", New SqlParameter("@FromDate", SqlDbType.DateTime) With {.Value = dtFrom})
 
     End Function
 
@@ -756,16 +735,36 @@ Partial Friend NotInheritable Class clsDbtbJobStages
     ''' <remarks>The FC sale and margin totals (frmJobsView1.CalculateFCSaleMargin) read these.</remarks>
     Friend Overloads Shared Function GetJobStages(ByVal dtStart As Date, ByVal dtEnd As Date) As DataTable
 
-        Dim strSQL As String = GetJobStagesSelect() & _
-                               " AND js.[StartDate] <= @EndDate AND js.[FinishDate] >= @StartDate" & _
-                               " ORDER BY js.[StartDate] ASC, js.[StageNo] ASC"
+        Return GetJobStages(" AND js.[StartDate] <= @EndDate AND js.[FinishDate] >= @StartDate", _
+                            New SqlParameter("@StartDate", SqlDbType.DateTime) With {.Value = dtStart}, _
+                            New SqlParameter("@EndDate", SqlDbType.DateTime) With {.Value = dtEnd})
+
+    End Function
+
+    ''' <summary>
+    ''' Fills an untyped table from the SELECT shared by both GetJobStages overloads, with each
+    ''' overload's date conditions (strDateWhere) and their parameters. FC sale and margin fall
+    ''' back to the budget figures when they are NULL, as they do in the Jobs screen. The job's location is the
+    ''' tbLocations row whose StreetAddress2 is the job's Address2 (the Site Address 2 that the
+    ''' Jobs screen picks from tbLocations); grouping keeps one row per stage.
+    ''' </summary>
+    Private Overloads Shared Function GetJobStages(ByVal strDateWhere As String, ByVal ParamArray aspParams() As SqlParameter) As DataTable
+
+        Dim strSQL As String = "SELECT js.[JobStageID], js.[JobID], js.[RigID], j.[JobCode], j.[TenderNumber], j.[JobName], j.[RegionName]," & _
+               " l.[LocationName], js.[Probability], js.[Manpower], js.[StartDate], js.[FinishDate]," & _
+               " COALESCE(js.[FCSale], js.[BudgetSale]) AS [FCSale], COALESCE(js.[FCMargin], js.[BudgetMargin]) AS [FCMargin]" & _
+               " FROM [tbJobStages] AS js" & _
+               " INNER JOIN [tbJobs] AS j ON js.[JobID] = j.[JobID]" & _
+               " LEFT OUTER JOIN (SELECT [StreetAddress2], MIN([LocationName]) AS [LocationName] FROM [tbLocations] GROUP BY [StreetAddress2]) AS l" & _
+               " ON j.[Address2] = l.[StreetAddress2]" & _
+               " WHERE js.[IsActive] = @IsActive AND j.[IsActive] = @IsActive" & strDateWhere & _
+               " ORDER BY js.[StartDate] ASC, js.[StageNo] ASC"
 
         Try
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
                 Using scCommand As New SqlCommand(strSQL, scConnection)
-                    scCommand.Parameters.Add("@StartDate", SqlDbType.DateTime).Value = dtStart
-                    scCommand.Parameters.Add("@EndDate", SqlDbType.DateTime).Value = dtEnd
+                    scCommand.Parameters.AddRange(aspParams)
                     scCommand.Parameters.Add("@IsActive", SqlDbType.Bit).Value = True
                     Using sdaAdapter As New SqlDataAdapter(scCommand)
                         Dim dtResult As New DataTable("tbJobStages")
@@ -779,26 +778,6 @@ Partial Friend NotInheritable Class clsDbtbJobStages
         Catch ex As Exception
             Throw New ApplicationException("clsDbtbJobStages.GetJobStages: Error retrieving data from table ""tbJobStages"": " & ex.Message, ex)
         End Try
-
-    End Function
-
-    ''' <summary>
-    ''' The SELECT shared by both GetJobStages overloads, ending in its WHERE clause so that each
-    ''' overload appends its own date conditions. FC sale and margin fall back to the budget
-    ''' figures when they are NULL, as they do in the Jobs screen. The job's location is the
-    ''' tbLocations row whose StreetAddress2 is the job's Address2 (the Site Address 2 that the
-    ''' Jobs screen picks from tbLocations); grouping keeps one row per stage.
-    ''' </summary>
-    Private Shared Function GetJobStagesSelect() As String
-
-        Return "SELECT js.[JobStageID], js.[JobID], js.[RigID], j.[JobCode], j.[TenderNumber], j.[JobName], j.[RegionName]," & _
-               " l.[LocationName], js.[Probability], js.[Manpower], js.[StartDate], js.[FinishDate]," & _
-               " COALESCE(js.[FCSale], js.[BudgetSale]) AS [FCSale], COALESCE(js.[FCMargin], js.[BudgetMargin]) AS [FCMargin]" & _
-               " FROM [tbJobStages] AS js" & _
-               " INNER JOIN [tbJobs] AS j ON js.[JobID] = j.[JobID]" & _
-               " LEFT OUTER JOIN (SELECT [StreetAddress2], MIN([LocationName]) AS [LocationName] FROM [tbLocations] GROUP BY [StreetAddress2]) AS l" & _
-               " ON j.[Address2] = l.[StreetAddress2]" & _
-               " WHERE js.[IsActive] = @IsActive AND j.[IsActive] = @IsActive"
 
     End Function
 
