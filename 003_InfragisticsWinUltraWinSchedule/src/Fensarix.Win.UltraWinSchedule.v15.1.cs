@@ -1004,11 +1004,19 @@ namespace Infragistics.Win.UltraWinSchedule
 						break;
                     }
 					case TasksDataBindingPropertyIds.ConstraintDateTimeMember:
-						value = DataBindingUtils.DataBindConvert(rawValue, typeof(DateTime), culture, formatString, formatInfo, out valueSet);
+						value = DataBindingsBase.ConvertDateTimeHelper(rawValue,
+							this.DateSerializationMode,
+							this.DateDeserializationMode,
+							formatString, formatInfo);
+						valueSet = value is DateTime;
 						break;
 
 					case TasksDataBindingPropertyIds.DeadlineMember:
-						value = DataBindingUtils.DataBindConvert(rawValue, typeof(DateTime), culture, formatString, formatInfo, out valueSet);
+						value = DataBindingsBase.ConvertDateTimeHelper(rawValue,
+							this.DateSerializationMode,
+							this.DateDeserializationMode,
+							formatString, formatInfo);
+						valueSet = value is DateTime;
 						break;
 
 					case TasksDataBindingPropertyIds.MilestoneMember:
@@ -1064,6 +1072,7 @@ namespace Infragistics.Win.UltraWinSchedule
 
 				// BeginEdit and EndEdit bracket the single write. EndEdit runs in the finally
 				// block even when SetValue throws.
+				bool valueWritten = true;
 				DataBindingsBase.BeginEdit(boundObject);
 				try
 				{
@@ -1084,7 +1093,7 @@ namespace Infragistics.Win.UltraWinSchedule
 					}
 					catch
 					{
-						return false;
+						valueWritten = false;
 					}
 				}
 				finally
@@ -1094,7 +1103,7 @@ namespace Infragistics.Win.UltraWinSchedule
 
 				this.WireDataSource(true);
 
-				return true;
+				return valueWritten;
 			}
 
 			return false;
