@@ -161,8 +161,8 @@ Public Class ListScreensTests
     End Sub
 
     ''' <summary>
-    ''' With the test above, issue 9's grid test: a typed cell reaches the DataRow, and leaving the row
-    ''' raises AfterRowUpdate, whose handler saves the row.
+    ''' A typed cell reaches the DataRow, and leaving the row raises AfterRowUpdate, whose handler saves
+    ''' the row.
     ''' </summary>
     <Fact>
     Public Sub NewRowTypedAndLeftIsSaved()
@@ -343,8 +343,7 @@ Public Class ListScreensTests
         Dim guidRigID As Guid = AddRig(strName)
 
         Using frmScreen As frmPlantRegisterView = CType(OpenScreen(GetType(frmPlantRegisterView)), frmPlantRegisterView)
-            Dim lstShown As List(Of String) = FindControls(Of Button)(frmScreen.UltraExplorerBar1).Where(Function(b) b.Visible).Select(Function(b) b.Text).ToList()
-            Assert.Equal({"Export Excel"}, lstShown.ToArray())
+            Assert.Equal({"Export Excel"}, FindControls(Of Button)(frmScreen.UltraExplorerBar1).Where(Function(b) b.Visible).Select(Function(b) b.Text).ToArray())
             Dim dgvShown As DataGridView = ShownTable(frmScreen.gridView)
             dgvShown.CurrentCell = dgvShown(ColumnIndex(dgvShown, "Model"), ShownRowIndex(dgvShown, "Plant No", strName))
             Assert.False(dgvShown.BeginEdit(True))

@@ -262,7 +262,6 @@ sealed class Engine : IDisposable
         w.UShort(intCols);
         for (int i = 0; i < intCols; i++)
         {
-            ColumnInfo ci = infos[i];
             // Always nullable: the client reads a non-nullable column's INTN/BITN/... values as the fixed-length types.
             int intFlags = 0x01;
             if (!Browse || tableOf[i] > 0) intFlags |= 0x08;     // updatable "unknown"; 0 (read-only) for expressions

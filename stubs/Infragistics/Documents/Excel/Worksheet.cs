@@ -137,11 +137,10 @@ namespace Infragistics.Documents.Excel
             }
             set
             {
-                XLCellValue cellValue = value == null || value is DBNull
+                // ClosedXML gives a date a date format when the cell has none.
+                m_cell.Value = value == null || value is DBNull
                     ? Blank.Value
                     : XLCellValue.FromObject(value, CultureInfo.InvariantCulture);
-                // ClosedXML gives a date a date format when the cell has none.
-                m_cell.Value = cellValue;
             }
         }
 
