@@ -78,17 +78,17 @@ Public Class frmJobsView1
     ''' weekly FC figures and year-to-date totals.
     ''' </summary>
     Private Sub ExportToExcel(ByVal dtFrom As Date, ByVal strExportFileName As String)
-        ' Despite its name, dtEndDate is the first day of the week ending on dtFrom, six days
-        ' earlier. All day columns are counted from it.
-        Dim dtEndDate As Date = dtFrom.AddDays(-6)
+        ' The first day of the week ending on dtFrom, six days earlier. All day columns are
+        ' counted from it.
+        Dim dtWeekStart As Date = dtFrom.AddDays(-6)
         Dim nRowIndex As Integer = 7
         Dim nYearRowIndex As Integer = 8
-        Dim nRigIDRowIndex As Integer
-        Dim nRigModelRowIndex As Integer
-        Dim nRigNameRowIndex As Integer
-        Dim nRegionRowIndex As Integer
+        Dim nRigIDColIndex As Integer
+        Dim nRigModelColIndex As Integer
+        Dim nRigNameColIndex As Integer
+        Dim nRegionColIndex As Integer
         Dim nRowDataIndex As Integer
-        Dim nYardRowIndex As Integer
+        Dim nYardColIndex As Integer
         Dim nRowDateRangeIndex As Integer
         Dim nColumnStartIndex As Integer
         Dim nMaxColumns As Integer
@@ -98,13 +98,12 @@ Public Class frmJobsView1
         ' it. This is why the rig loop steps by 2.
         nRowDataIndex = 9
         nRowDateRangeIndex = nRowDataIndex
-        ' Despite their names, these ...RowIndex values are column positions, each passed to
-        ' Cells() of the rig's row.
-        nRigNameRowIndex = 6
-        nRegionRowIndex = 7
-        nRigModelRowIndex = 8
-        nRigIDRowIndex = 9
-        nYardRowIndex = 10
+        ' Column positions of the rig's cells in its row.
+        nRigNameColIndex = 6
+        nRegionColIndex = 7
+        nRigModelColIndex = 8
+        nRigIDColIndex = 9
+        nYardColIndex = 10
         nColumnStartIndex = 11
         nMaxColumns = 90
         ' Sixty rigs at two rows each fill rows 9 to 128 of the template. Unused pairs are
@@ -126,47 +125,47 @@ Public Class frmJobsView1
         ' The week-ending date is written to row 7 of the first day column, above the first
         ' rig row.
         currWorksheet.Rows(nRowIndex).Cells(nColumnStartIndex).Value = dtFrom
-        Dim dtJobStages As DataTable = clsDbtbJobStages.GetJobStages(dtEndDate)
-        For Each blnRow As DataRow In dtRigs.Rows
-            Dim nRigID As Guid = CType(blnRow("RigID"), Guid)
-            Dim strRigName As String = blnRow("RigName") & ""
-            Dim strRigModel As String = blnRow("RigModel") & ""
-            Dim strLegacyID As String = blnRow("ResourceID") & ""
-            Dim strRegionName As String = blnRow("RegionName") & ""
-            Dim strYardName As String = blnRow("Address2") & ""
-            currWorksheet.Rows(nRowDataIndex).Cells(nRigNameRowIndex).Value = strRigName
-            currWorksheet.Rows(nRowDataIndex).Cells(nRegionRowIndex).Value = strRegionName
-            currWorksheet.Rows(nRowDataIndex).Cells(nRigModelRowIndex).Value = strRigModel
-            currWorksheet.Rows(nRowDataIndex).Cells(nRigIDRowIndex).Value = strLegacyID
-            currWorksheet.Rows(nRowDataIndex).Cells(nYardRowIndex).Value = strYardName
-            Dim aryJobStages() As DataRow = dtJobStages.Select("RigID='" & nRigID.ToString() & "'")
-            For Each blnJobStage As DataRow In aryJobStages
-                Dim strJobNumber As String = blnJobStage("JobCode") & ""
-                Dim strTenderNumber As String = blnJobStage("TenderNumber") & ""
-                Dim strJobName As String = blnJobStage("JobName") & ""
-                Dim strJobRegionName As String = blnJobStage("RegionName") & ""
-                Dim strJobLocationName As String = blnJobStage("LocationName") & ""
+        Dim dtJobStages As DataTable = clsDbtbJobStages.GetJobStages(dtWeekStart)
+        For Each drRig As DataRow In dtRigs.Rows
+            Dim guidRigID As Guid = CType(drRig("RigID"), Guid)
+            Dim strRigName As String = drRig("RigName") & ""
+            Dim strRigModel As String = drRig("RigModel") & ""
+            Dim strLegacyID As String = drRig("ResourceID") & ""
+            Dim strRegionName As String = drRig("RegionName") & ""
+            Dim strYardName As String = drRig("Address2") & ""
+            currWorksheet.Rows(nRowDataIndex).Cells(nRigNameColIndex).Value = strRigName
+            currWorksheet.Rows(nRowDataIndex).Cells(nRegionColIndex).Value = strRegionName
+            currWorksheet.Rows(nRowDataIndex).Cells(nRigModelColIndex).Value = strRigModel
+            currWorksheet.Rows(nRowDataIndex).Cells(nRigIDColIndex).Value = strLegacyID
+            currWorksheet.Rows(nRowDataIndex).Cells(nYardColIndex).Value = strYardName
+            Dim aryJobStages() As DataRow = dtJobStages.Select("RigID='" & guidRigID.ToString() & "'")
+            For Each drJobStage As DataRow In aryJobStages
+                Dim strJobNumber As String = drJobStage("JobCode") & ""
+                Dim strTenderNumber As String = drJobStage("TenderNumber") & ""
+                Dim strJobName As String = drJobStage("JobName") & ""
+                Dim strJobRegionName As String = drJobStage("RegionName") & ""
+                Dim strJobLocationName As String = drJobStage("LocationName") & ""
                 ' CInt and CDate throw on DBNull, so any stage here without a probability,
                 ' manpower or dates ends the export through the caller's error message.
-                Dim nProbability As Integer = CInt(blnJobStage("Probability"))
-                Dim nManpower As Integer = CInt(blnJobStage("Manpower"))
-                Dim dtStartDate As Date = CDate(blnJobStage("StartDate"))
-                Dim dtFinishDate As Date = CDate(blnJobStage("FinishDate"))
+                Dim nProbability As Integer = CInt(drJobStage("Probability"))
+                Dim nManpower As Integer = CInt(drJobStage("Manpower"))
+                Dim dtStartDate As Date = CDate(drJobStage("StartDate"))
+                Dim dtFinishDate As Date = CDate(drJobStage("FinishDate"))
                 Dim nMaxColIndex As Integer = nColumnStartIndex + nMaxColumns
                 ' When a stage finishes after the week-ending date, the rig's region and yard
                 ' cells are overwritten with the job's region and location. If several stages
                 ' qualify, the last one in table order wins.
                 If dtFinishDate > dtFrom Then
-                    currWorksheet.Rows(nRowDataIndex).Cells(nRegionRowIndex).Value = strJobRegionName
-                    currWorksheet.Rows(nRowDataIndex).Cells(nYardRowIndex).Value = strJobLocationName
+                    currWorksheet.Rows(nRowDataIndex).Cells(nRegionColIndex).Value = strJobRegionName
+                    currWorksheet.Rows(nRowDataIndex).Cells(nYardColIndex).Value = strJobLocationName
                 End If
                 ' The column is 11 plus the days since the week start. With the week starting
                 ' on day 8, a stage starting on day 10 lands in column 13. A stage that began
                 ' earlier is clipped to the week start and column 11.
-                Dim span As TimeSpan = dtStartDate - dtEndDate
+                Dim span As TimeSpan = dtStartDate - dtWeekStart
                 Dim nFromColIndex As Integer
                 If span.TotalDays <= 0 Then
-                    dtStartDate = dtEndDate
+                    dtStartDate = dtWeekStart
                     nFromColIndex = nColumnStartIndex
                 Else
                     nFromColIndex = CInt(nColumnStartIndex + span.TotalDays)
@@ -190,14 +189,14 @@ Public Class frmJobsView1
                         jobInfo = strTenderNumber & " - " & strJobName & " + " & nProbability.ToString() & " %"
                     End If
                     'Cells merge
-                    Dim tbxHeadCount As String = currWorksheet.Rows(nRowDataIndex + 1).Cells(nFromColIndex).Value & ""
+                    Dim strExistingJobInfo As String = currWorksheet.Rows(nRowDataIndex + 1).Cells(nFromColIndex).Value & ""
                     ' The row under each rig row carries job labels in each stage's first day
                     ' column. Stages starting the same day on the same rig are joined with
                     ' three spaces instead of overwriting each other.
-                    If tbxHeadCount.Trim() = "" Then
+                    If strExistingJobInfo.Trim() = "" Then
                         currWorksheet.Rows(nRowDataIndex + 1).Cells(nFromColIndex).Value = jobInfo
                     Else
-                        currWorksheet.Rows(nRowDataIndex + 1).Cells(nFromColIndex).Value = tbxHeadCount & "   " & jobInfo
+                        currWorksheet.Rows(nRowDataIndex + 1).Cells(nFromColIndex).Value = strExistingJobInfo & "   " & jobInfo
                     End If
                     'Count headcount
                     Dim nIndex As Integer = nFromColIndex
@@ -240,17 +239,17 @@ Public Class frmJobsView1
             nRowDataIndex += 2
         Next
         'Hide empty rows
-        Dim nRowIndexToHide As Integer = CInt(nMaxRigs - nTotalRigs)
-        nRowIndexToHide = CInt(nRowIndexToHide * 2)
+        Dim nRowIndexToHide As Integer = nMaxRigs - nTotalRigs
+        nRowIndexToHide = nRowIndexToHide * 2
         currWorksheet.HideRows(nRowDataIndex, nRowIndexToHide)
 
         'Build FC Sale and Margin for the next weeks
-        For nCurrentMonth As Integer = 0 To 12
+        For nWeekIndex As Integer = 0 To 12
             Dim currDate As Date = dtFrom
-            currDate = currDate.AddDays(7 * nCurrentMonth)
+            currDate = currDate.AddDays(7 * nWeekIndex)
             Dim itemFCSaleMargin As clsSaleMargin = CalculateFCSaleMargin(currDate, False)
-            Dim FCSaleCell As Infragistics.Documents.Excel.WorksheetCell = currWorksheet.Rows(138).Cells(nColumnStartIndex + nCurrentMonth)
-            Dim FCMarginCell As Infragistics.Documents.Excel.WorksheetCell = currWorksheet.Rows(139).Cells(nColumnStartIndex + nCurrentMonth)
+            Dim FCSaleCell As Infragistics.Documents.Excel.WorksheetCell = currWorksheet.Rows(138).Cells(nColumnStartIndex + nWeekIndex)
+            Dim FCMarginCell As Infragistics.Documents.Excel.WorksheetCell = currWorksheet.Rows(139).Cells(nColumnStartIndex + nWeekIndex)
             FCSaleCell.Value = itemFCSaleMargin.FCSale
             FCMarginCell.Value = itemFCSaleMargin.FCMargin
         Next
@@ -263,7 +262,7 @@ Public Class frmJobsView1
         FCMarginCellYtd.Value = itemFCSaleMarginYtd.FCMargin
 
         'Excel Report Area
-        Dim nRowEndIndex As Integer = CInt(nRowIndexToHide + nRowDataIndex + 7)
+        Dim nRowEndIndex As Integer = nRowIndexToHide + nRowDataIndex + 7
         ' Columns G to CX are 0-based indexes 6 to 101. They run from the rig name column to
         ' nColumnStartIndex + nMaxColumns, the last day column a stage can fill.
         Dim printArea As Infragistics.Documents.Excel.WorksheetRegion = currWorksheet.GetRegion("G3:CX" & nRowEndIndex.ToString())
@@ -307,24 +306,24 @@ Public Class frmJobsView1
             ' Suppresses the per-cell database writes in gridView_AfterCellUpdate while
             ' defaults are filled in. Finally resets the flag even if a step throws.
             m_blnAddNewStage = True
-            Dim g_jobID As Guid = CType(currRow.Cells("JobID").Value, Guid)
-            Dim g_jobStageID As Guid = Guid.NewGuid()
+            Dim guidJobID As Guid = CType(currRow.Cells("JobID").Value, Guid)
+            Dim guidJobStageID As Guid = Guid.NewGuid()
             Dim newChild As UltraGridRow = currRow.ChildBands(0).Band.AddNew()
-            Dim b_isActive As Boolean = True
-            Dim g_userID As Guid = g_userInfo.UserID
-            Dim d_createdDate As Date = Date.Now
+            Dim blnIsActive As Boolean = True
+            Dim guidUserID As Guid = g_userInfo.UserID
+            Dim dtCreatedDate As Date = Date.Now
             ' "Lost" is only a starting value; the JobStatus column formula recomputes it from
             ' Probability and the dates.
             newChild.Cells("JobStatus").Value = "Lost"
-            newChild.Cells("JobStageID").Value = g_jobStageID.ToString()
-            newChild.Cells("JobID").Value = g_jobID
+            newChild.Cells("JobStageID").Value = guidJobStageID.ToString()
+            newChild.Cells("JobID").Value = guidJobID
             ' The new row is already in its collection when counted, so a job's first stage
             ' gets 1 and its second gets 2.
             newChild.Cells("StageNo").Value = newChild.ParentCollection.Count
-            newChild.Cells("IsActive").Value = b_isActive
-            newChild.Cells("CreatedBy").Value = g_userID
-            newChild.Cells("CreatedDate").Value = d_createdDate
-            clsDbtbJobStages.Insert(g_jobStageID, g_jobID, CInt(newChild.Cells("StageNo").Value), Nothing, Nothing, Nothing, Nothing, Nothing, "Lost", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, b_isActive, g_userID, Nothing, d_createdDate, Nothing)
+            newChild.Cells("IsActive").Value = blnIsActive
+            newChild.Cells("CreatedBy").Value = guidUserID
+            newChild.Cells("CreatedDate").Value = dtCreatedDate
+            clsDbtbJobStages.Insert(guidJobStageID, guidJobID, CInt(newChild.Cells("StageNo").Value), Nothing, Nothing, Nothing, Nothing, Nothing, "Lost", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, blnIsActive, guidUserID, Nothing, dtCreatedDate, Nothing)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Information")
         Finally
@@ -350,32 +349,32 @@ Public Class frmJobsView1
         Dim dtRigs As DataTable = clsDbtbRigs.GetRigsForExporting
         nTotalRigs = dtRigs.Rows.Count
         Dim dtJobStages As DataTable = clsDbtbJobStages.GetJobStages(dtStartWeekTemp, dtEndWeekTemp)
-        For Each blnRow As DataRow In dtRigs.Rows
-            Dim nRigID As Guid = CType(blnRow("RigID"), Guid)
+        For Each drRig As DataRow In dtRigs.Rows
+            Dim guidRigID As Guid = CType(drRig("RigID"), Guid)
             ' Only stages tied to a rig from GetRigsForExporting are counted. Stages with no
             ' rig add nothing.
-            Dim aryJobStages() As DataRow = dtJobStages.Select("RigID='" & nRigID.ToString() & "'")
-            For Each blnJobStage As DataRow In aryJobStages
-                Dim strJobNumber As String = blnJobStage("JobCode") & ""
-                Dim strTenderNumber As String = blnJobStage("TenderNumber") & ""
-                Dim strJobName As String = blnJobStage("JobName") & ""
-                Dim strJobLocationName As String = blnJobStage("LocationName") & ""
-                Dim nProbability As Integer = CInt(blnJobStage("Probability"))
-                Dim nManpower As Integer = CInt(blnJobStage("Manpower"))
-                Dim dtStartDate As Date = CDate(blnJobStage("StartDate"))
-                Dim dtFinishDate As Date = CDate(blnJobStage("FinishDate"))
-                Dim decFCSale As Decimal = clsMethods.ConvertToDecimal(blnJobStage("FCSale"))
-                Dim decFCMargin As Decimal = clsMethods.ConvertToDecimal(blnJobStage("FCMargin"))
+            Dim aryJobStages() As DataRow = dtJobStages.Select("RigID='" & guidRigID.ToString() & "'")
+            For Each drJobStage As DataRow In aryJobStages
+                Dim strJobNumber As String = drJobStage("JobCode") & ""
+                Dim strTenderNumber As String = drJobStage("TenderNumber") & ""
+                Dim strJobName As String = drJobStage("JobName") & ""
+                Dim strJobLocationName As String = drJobStage("LocationName") & ""
+                Dim nProbability As Integer = CInt(drJobStage("Probability"))
+                Dim nManpower As Integer = CInt(drJobStage("Manpower"))
+                Dim dtStartDate As Date = CDate(drJobStage("StartDate"))
+                Dim dtFinishDate As Date = CDate(drJobStage("FinishDate"))
+                Dim decFCSale As Decimal = clsMethods.ConvertToDecimal(drJobStage("FCSale"))
+                Dim decFCMargin As Decimal = clsMethods.ConvertToDecimal(drJobStage("FCMargin"))
                 Dim nTotalWorkingDays As Integer = clsMethods.GetTotalWorkingDays(dtStartDate, dtFinishDate)
                 ' Stages with no working days are skipped, which also keeps the division below
                 ' from hitting zero.
                 If nTotalWorkingDays > 0 Then
-                    Dim decFCSalePerDay As Decimal = CType(decFCSale / nTotalWorkingDays, Decimal)
+                    Dim decFCSalePerDay As Decimal = decFCSale / nTotalWorkingDays
                     ' The daily rate is rounded to three decimals. For example, 10,000 over 7
                     ' working days gives 1,428.571 a day, and a window covering 3 of those
                     ' days adds 4,285.713.
                     decFCSalePerDay = Decimal.Parse(decFCSalePerDay.ToString("N3"))
-                    Dim decFCMarginPerDay As Decimal = CType(decFCMargin / nTotalWorkingDays, Decimal)
+                    Dim decFCMarginPerDay As Decimal = decFCMargin / nTotalWorkingDays
                     decFCMarginPerDay = Decimal.Parse(decFCMarginPerDay.ToString("N3"))
                     'Calculate FC Sale and Margin within the week range
                     Dim dtStartDateTemp As Date = dtStartDate
@@ -504,14 +503,14 @@ Public Class frmJobsView1
         Dim currRow As UltraGridRow = e.Cell.Row
         Dim keyCell As UltraGridCell = currRow.Cells(0)
         Dim strCaption As String = e.Cell.Column.Header.Caption
-        Dim g_jobStageID As Guid
+        Dim guidJobStageID As Guid
         Dim colParams As List(Of SqlParameter)
         Dim strDBFieldName As String
         ' Stage edits are written to the database one cell at a time, except while new-stage
         ' defaults are being filled in.
         If Not m_blnAddNewStage Then
             If keyCell.Column.Header.Caption = "JobStageID" Then
-                g_jobStageID = CType(currRow.Cells("JobStageID").Value, Guid)
+                guidJobStageID = CType(currRow.Cells("JobStageID").Value, Guid)
                 strDBFieldName = currRow.Cells("JobStatus").Value
                 colParams = New List(Of SqlParameter)
                 ' The Plant No column displays the rig name, but its value is the RigID from
@@ -524,7 +523,7 @@ Public Class frmJobsView1
                 End If
                 ' Status, Budget% and FC% are formula columns and are not written back.
                 If strCaption <> "Status" And strCaption <> "Budget%" And strCaption <> "FC%" Then
-                    clsDbtbJobStages.Update(g_jobStageID, colParams.ToArray())
+                    clsDbtbJobStages.Update(guidJobStageID, colParams.ToArray())
                 End If
             End If
         End If
@@ -991,20 +990,20 @@ Public Class frmJobsView1
             ' Uses the same defaults as AddNewStage, but ActiveRow here is a stage row, so the
             ' new stage is added in that row's band.
             m_blnAddNewStage = True
-            Dim g_jobID As Guid = CType(gridView.ActiveRow.Cells("JobID").Value, Guid)
-            Dim g_jobStageID As Guid = Guid.NewGuid()
+            Dim guidJobID As Guid = CType(gridView.ActiveRow.Cells("JobID").Value, Guid)
+            Dim guidJobStageID As Guid = Guid.NewGuid()
             Dim newChild As UltraGridRow = gridView.ActiveRow.Band.AddNew()
-            Dim b_isActive As Boolean = True
-            Dim g_userID As Guid = g_userInfo.UserID
-            Dim d_createdDate As Date = Date.Now
-            newChild.Cells("JobStageID").Value = g_jobStageID.ToString()
-            newChild.Cells("JobID").Value = g_jobID
+            Dim blnIsActive As Boolean = True
+            Dim guidUserID As Guid = g_userInfo.UserID
+            Dim dtCreatedDate As Date = Date.Now
+            newChild.Cells("JobStageID").Value = guidJobStageID.ToString()
+            newChild.Cells("JobID").Value = guidJobID
             newChild.Cells("StageNo").Value = newChild.ParentCollection.Count
             newChild.Cells("JobStatus").Value = "Lost"
-            newChild.Cells("IsActive").Value = b_isActive
-            newChild.Cells("CreatedBy").Value = g_userID
-            newChild.Cells("CreatedDate").Value = d_createdDate
-            clsDbtbJobStages.Insert(g_jobStageID, g_jobID, CInt(newChild.Cells("StageNo").Value), Nothing, Nothing, Nothing, Nothing, Nothing, "Lost", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, b_isActive, g_userID, Nothing, d_createdDate, Nothing)
+            newChild.Cells("IsActive").Value = blnIsActive
+            newChild.Cells("CreatedBy").Value = guidUserID
+            newChild.Cells("CreatedDate").Value = dtCreatedDate
+            clsDbtbJobStages.Insert(guidJobStageID, guidJobID, CInt(newChild.Cells("StageNo").Value), Nothing, Nothing, Nothing, Nothing, Nothing, "Lost", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, blnIsActive, guidUserID, Nothing, dtCreatedDate, Nothing)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error")
         Finally
@@ -1015,10 +1014,10 @@ Public Class frmJobsView1
         Try
             Dim doDeleteJob As DialogResult = MessageBox.Show("Are you sure you want to delete this stage?", "Deleting State", MessageBoxButtons.YesNo)
             If doDeleteJob = Windows.Forms.DialogResult.Yes Then
-                Dim g_jobStageID As Guid = CType(gridView.ActiveRow.Cells("JobStageID").Value, Guid)
+                Dim guidJobStageID As Guid = CType(gridView.ActiveRow.Cells("JobStageID").Value, Guid)
                 ' The stage is removed from the database first. Delete(False) then drops the
                 ' grid row without the grid's own confirmation prompt.
-                clsDbtbJobStages.Delete(g_jobStageID)
+                clsDbtbJobStages.Delete(guidJobStageID)
                 gridView.ActiveRow.Delete(False)
             End If
         Catch ex As Exception
