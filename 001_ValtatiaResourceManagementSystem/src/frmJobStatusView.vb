@@ -3,7 +3,7 @@ Public Class frmJobStatusView
     Private m_dtSource As New DataTable("tbJobStatus")
     Private m_toolTipInfo As New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo
 
-    Private Function GetStates() As DataTable
+    Private Function GetJobStatuses() As DataTable
         Dim dt As New DataTable("State")
         Try
             Dim sSQL As String = "Select JobStatusID, JobStatusName, IsActive"
@@ -27,8 +27,8 @@ Public Class frmJobStatusView
                     Dim row As Infragistics.Win.UltraWinGrid.UltraGridRow = gridView.DisplayLayout.Bands(0).AddNew()
                     ' The key is made here, so the new row carries its JobStatusID when it is
                     ' saved.
-                    Dim stateID As Guid = Guid.NewGuid()
-                    row.Cells("JobStatusID").Value = stateID
+                    Dim guidJobStatusID As Guid = Guid.NewGuid()
+                    row.Cells("JobStatusID").Value = guidJobStatusID
                     ' New rows start active, or the next reload would filter them out.
                     row.Cells("IsActive").Value = True
 
@@ -36,12 +36,12 @@ Public Class frmJobStatusView
                 Case "Delete Row"
                     If Not gridView.ActiveRow() Is Nothing Then
                         If MessageBox.Show("Are you sure you want to delete this record?", "Confirm...", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
-                            Dim stateID As Guid = gridView.ActiveRow.Cells("JobStatusID").Value
+                            Dim guidJobStatusID As Guid = gridView.ActiveRow.Cells("JobStatusID").Value
                             Dim lst As List(Of System.Data.SqlClient.SqlParameter) = New List(Of System.Data.SqlClient.SqlParameter)
                             ' Retiring sets IsActive to False instead of deleting the row; the
                             ' reload then drops it from the list.
                             lst.Add(New System.Data.SqlClient.SqlParameter("@IsActive", False))
-                            clsDbtbJobStatus.Update(stateID, lst.ToArray)
+                            clsDbtbJobStatus.Update(guidJobStatusID, lst.ToArray)
                             LoadData()
 
                         End If
@@ -57,7 +57,7 @@ Public Class frmJobStatusView
     End Sub
     Private Sub LoadData()
         Try
-            m_dtSource = Me.GetStates
+            m_dtSource = Me.GetJobStatuses
             Me.gridView.DataSource = m_dtSource
             With Me.gridView
                 ' Hidden columns stay in the table because the saves write them back.
@@ -80,7 +80,7 @@ Public Class frmJobStatusView
         m_daAdapter.Update(m_dtSource)
     End Sub
 
-    Private Sub frmRegionView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmJobStatusView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.LoadData()
 
     End Sub

@@ -44,10 +44,9 @@ Public Class frmPlantRegisterView
 	End Function
 
 	Private Sub ExportToExcel(ByVal strFileName As String)
-		Dim outputFile As String = strFileName
 		Try
 
-			Me.UltraGridExcelExporter1.Export(gridView, outputFile)
+			Me.UltraGridExcelExporter1.Export(gridView, strFileName)
 			MessageBox.Show("Exported Successfully!", "Information")
 		Catch ex1 As System.IO.IOException
 			' Matched on the exception text, so only this wording gets the friendly message.

@@ -30,9 +30,8 @@ Public Class frmProductTypeView
 
     Private Sub UltraExplorerBar1_ItemClick(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinExplorerBar.ItemEventArgs) Handles UltraExplorerBar1.ItemClick
         Try
-            Dim strID As String = e.Item.Key
             ' These keys must match the item Keys set in the designer.
-            Select Case strID
+            Select Case e.Item.Key
                 Case "New Row"
                     Dim row As UltraGridRow = gridView.DisplayLayout.Bands(0).AddNew
                     ' The key is made here because the insert writes whatever ProductTypeID the
@@ -77,15 +76,15 @@ Public Class frmProductTypeView
     Private Sub gridView_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles gridView.AfterRowUpdate
         ' The builder derives the insert and update commands from the select text in GetData,
         ' keyed on ProductTypeID, so a column dropped from that query is no longer saved.
-        Dim dr As New SqlClient.SqlCommandBuilder(m_daAdapter)
-        dr.GetUpdateCommand()
+        Dim cb As New SqlClient.SqlCommandBuilder(m_daAdapter)
+        cb.GetUpdateCommand()
         ' Commits the pending cell edit into m_dtSource before the adapter reads the row states.
         gridView.UpdateData()
         m_daAdapter.AcceptChangesDuringFill = True
         m_daAdapter.AcceptChangesDuringUpdate = True
         m_daAdapter.Update(m_dtSource)
     End Sub
-    Private Sub frmRegionView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmProductTypeView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadData()
     End Sub
 

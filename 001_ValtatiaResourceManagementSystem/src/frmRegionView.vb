@@ -27,7 +27,7 @@ Public Class frmRegionView
 #Region "UltraExplorerBar1_ItemClick"
     Private Sub UltraExplorerBar1_ItemClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinExplorerBar.ItemEventArgs) Handles UltraExplorerBar1.ItemClick
         Dim oCurrentRow As Infragistics.Win.UltraWinGrid.UltraGridRow
-        Dim intID As Guid
+        Dim guidRegionID As Guid
         Dim Parameters As List(Of SqlParameter)
 
         Try
@@ -36,8 +36,8 @@ Public Class frmRegionView
                     oCurrentRow = gridView.DisplayLayout.Bands(0).AddNew
                     ' RegionID is hidden and cannot be typed, so new rows get a client-generated
                     ' Guid key.
-                    intID = Guid.NewGuid
-                    oCurrentRow.Cells.Item("RegionID").Value = intID
+                    guidRegionID = Guid.NewGuid
+                    oCurrentRow.Cells.Item("RegionID").Value = guidRegionID
                     ' New rows start active so they still appear after the next reload.
                     oCurrentRow.Cells.Item("IsActive").Value = True
 

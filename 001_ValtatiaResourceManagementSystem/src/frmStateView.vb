@@ -11,13 +11,13 @@ Public Class frmStateView
     Private Function GetStates() As DataTable
         Dim dtStates As New DataTable("State")
         Try
-            Dim m_strSQL As String = "Select StateID, StateName, IsActive"
-            m_strSQL = m_strSQL & " FROM tbStates "
-            m_strSQL = m_strSQL & " WHERE IsActive=1"
-            m_strSQL = m_strSQL & " ORDER BY StateName"
+            Dim strSQL As String = "Select StateID, StateName, IsActive"
+            strSQL = strSQL & " FROM tbStates "
+            strSQL = strSQL & " WHERE IsActive=1"
+            strSQL = strSQL & " ORDER BY StateName"
             ' The adapter is kept because AfterRowUpdate builds its insert and update commands
             ' from this SELECT, so StateID must stay in the column list. Each reload replaces it.
-            m_daAdapter = New SqlDataAdapter(m_strSQL, mdlDeclaration.g_strConnectionString)
+            m_daAdapter = New SqlDataAdapter(strSQL, mdlDeclaration.g_strConnectionString)
             m_daAdapter.Fill(dtStates)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error")
@@ -27,30 +27,29 @@ Public Class frmStateView
     End Function
     Private Sub UltraExplorerBar1_ItemClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinExplorerBar.ItemEventArgs) Handles UltraExplorerBar1.ItemClick
         Try
-            Dim m_sKey As String = e.Item.Key
-            Select Case m_sKey
+            Select Case e.Item.Key
                 Case "New Row"
                     Dim newRow As Infragistics.Win.UltraWinGrid.UltraGridRow
                     newRow = gridView.DisplayLayout.Bands(0).AddNew
-                    Dim m_guidNewID As System.Guid = System.Guid.NewGuid
+                    Dim guidNewID As System.Guid = System.Guid.NewGuid
                     ' StateID is hidden in the grid, so new rows get their key here rather than
                     ' from the user.
-                    newRow.Cells("StateID").Value = m_guidNewID
+                    newRow.Cells("StateID").Value = guidNewID
                     ' Only rows with IsActive = 1 are loaded, so a new row must start active to
                     ' show up after a reload.
                     newRow.Cells("IsActive").Value = True
                     Exit Select
                 Case "Delete Row"
-                    Dim m_guidID As System.Guid
-                    Dim m_colParameters As List(Of SqlParameter)
+                    Dim guidID As System.Guid
+                    Dim lstParameters As List(Of SqlParameter)
                     If Not gridView.ActiveRow Is Nothing Then
                         If MessageBox.Show("Are you sure you want to delete this record?", "Confirm...", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
-                            m_guidID = CType(gridView.ActiveRow.Cells("StateID").Value, System.Guid)
-                            m_colParameters = New List(Of SqlParameter)
+                            guidID = CType(gridView.ActiveRow.Cells("StateID").Value, System.Guid)
+                            lstParameters = New List(Of SqlParameter)
                             ' Deleting only sets IsActive to false. The reload then drops the row
                             ' from the grid.
-                            m_colParameters.Add(New SqlParameter("@IsActive", False))
-                            clsDbtbStates.Update(m_guidID, m_colParameters.ToArray)
+                            lstParameters.Add(New SqlParameter("@IsActive", False))
+                            clsDbtbStates.Update(guidID, lstParameters.ToArray)
                             LoadData()
                         End If
                     Else
@@ -85,7 +84,7 @@ Public Class frmStateView
         m_daAdapter.Update(m_dtSource)
     End Sub
 
-    Private Sub frmRegionView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmStateView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadData()
 
     End Sub
