@@ -725,7 +725,7 @@ Friend Class clsDstbLocations
 
                 Loop
             Finally
-                ' Runs on the early return at 649 as well, so both memory streams are closed on
+                ' Runs on the early return above as well, so both memory streams are closed on
                 ' every path.
                 If (Not (s1) Is Nothing) Then
                     s1.Close

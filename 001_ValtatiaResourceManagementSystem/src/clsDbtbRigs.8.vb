@@ -54,11 +54,11 @@ Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlClien
 			' therefore pass new parameter objects on each call, not ones already attached to
 			' another command.
 			cmSELECT.Parameters.AddRange(aspParams)
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataTableLike = New clsDttbRigs()
 				' Fill opens a closed connection and closes it again afterwards; an open
 				' connection is left open. No matching rows gives an empty table, not an error.
-				odpRulds.Fill(GetDataTableLike)
+				daSelect.Fill(GetDataTableLike)
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -109,9 +109,9 @@ Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String
 
 		Using cmSELECT As New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
 			cmSELECT.Parameters.AddRange(aspParams)
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataTableLikeSort = New clsDttbRigs()
-				odpRulds.Fill(GetDataTableLikeSort)
+				daSelect.Fill(GetDataTableLikeSort)
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -139,11 +139,11 @@ Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.Sq
 			' conversion.
 			cmSELECT.Parameters.AddWithValue("@RigID", guidRigID)
 
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataTable = New clsDttbRigs()
 				' When no row has this RigID the table is simply empty. Callers must check the row
 				' count rather than expect an exception.
-				odpRulds.Fill(GetDataTable)
+				daSelect.Fill(GetDataTable)
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -169,9 +169,9 @@ Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, By
 		Using cmSELECT As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
 			cmSELECT.Parameters.AddWithValue("@RigID", guidRigID)
 
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataTableSort = New clsDttbRigs()
-				odpRulds.Fill(GetDataTableSort)
+				daSelect.Fill(GetDataTableSort)
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -197,11 +197,11 @@ Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlC
 	Try
 		Dim strSELECT As String = "SELECT [RigID], [RigName], [ResourceID], [ResourceType], [ResourceSubType], [Manufacturer], [RigModel], [Torque], [Yard], [LocationID], [OperatingWeight], [YearManufacture], [DateInService], [DateOutService], [ResourceRate], [FuelRate], [RigIndex], [StandardDepth], [MaxDepth], [IsActive], [CreatedDate], [ModifiedDate] FROM [tbRigs]"
 		Using cmSELECT As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSELECT, scConnection, stTransaction)
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataSet = New clsDstbRigs()
 				' Rows go into the DataTable named "tbRigs" inside the dataset. Fill creates one
 				' by that name if the dataset has none.
-				odpRulds.Fill(GetDataSet, "tbRigs")
+				daSelect.Fill(GetDataSet, "tbRigs")
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -224,9 +224,9 @@ Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVa
 		 & "ORDER BY " & strOrderBy
 
 		Using cmSELECT As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSELECT, scConnection, stTransaction)
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataSetSort = New clsDstbRigs()
-				odpRulds.Fill(GetDataSetSort, "tbRigs")
+				daSelect.Fill(GetDataSetSort, "tbRigs")
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -260,9 +260,9 @@ Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlC
 
 		Using cmSELECT As New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
 			cmSELECT.Parameters.AddRange(aspParams)
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataSet = New clsDstbRigs()
-				odpRulds.Fill(GetDataSet, "tbRigs")
+				daSelect.Fill(GetDataSet, "tbRigs")
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -297,9 +297,9 @@ Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVa
 
 		Using cmSELECT As New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
 			cmSELECT.Parameters.AddRange(aspParams)
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataSetSort = New clsDstbRigs()
-				odpRulds.Fill(GetDataSetSort, "tbRigs")
+				daSelect.Fill(GetDataSetSort, "tbRigs")
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -351,9 +351,9 @@ Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlClient.
 
 		Using cmSELECT As New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
 			cmSELECT.Parameters.AddRange(aspParams)
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataSetLike = New clsDstbRigs()
-				odpRulds.Fill(GetDataSetLike, "tbRigs")
+				daSelect.Fill(GetDataSetLike, "tbRigs")
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -399,9 +399,9 @@ Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, 
 
 		Using cmSELECT As New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
 			cmSELECT.Parameters.AddRange(aspParams)
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataSetLikeSort = New clsDstbRigs()
-				odpRulds.Fill(GetDataSetLikeSort, "tbRigs")
+				daSelect.Fill(GetDataSetLikeSort, "tbRigs")
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -431,9 +431,9 @@ Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlC
 		Using cmSELECT As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
 			cmSELECT.Parameters.AddWithValue("@RigID", guidRigID)
 
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetDataSet = New clsDstbRigs()
-				odpRulds.Fill(GetDataSet, "tbRigs")
+				daSelect.Fill(GetDataSet, "tbRigs")
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException
@@ -456,9 +456,9 @@ Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlClient.SqlCo
 		Using cmSELECT As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
 			cmSELECT.Parameters.AddWithValue("@RigID", guidRigID)
 
-			Using odpRulds As New SqlClient.SqlDataAdapter(cmSELECT)
+			Using daSelect As New SqlClient.SqlDataAdapter(cmSELECT)
 				GetRecord = New clsDstbRigs()
-				odpRulds.Fill(GetRecord, "tbRigs")
+				daSelect.Fill(GetRecord, "tbRigs")
 			End Using
 		End Using
 	Catch exThd As System.Threading.ThreadAbortException

@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
                                         ")"
 
         Dim guidNewID As Guid
-        Dim scName As SqlClient.SqlConnection
+        Dim scConnection As SqlClient.SqlConnection
         Dim scCommand As SqlClient.SqlCommand
 
         Try
@@ -93,17 +93,17 @@ Partial Friend NotInheritable Class clsDbtbRigs
             guidNewID = Guid.NewGuid
 
             ' Open a connection to the database
-            scName = New SqlClient.SqlConnection(g_strConnectionString)
+            scConnection = New SqlClient.SqlConnection(g_strConnectionString)
             ' Using closes and disposes the connection even when Open or the insert throws, in
             ' which case the Close below is skipped. Each call uses its own connection, so two
             ' calls are never part of one transaction.
-            Using (scName)
+            Using (scConnection)
                 ' A bad connection string or unreachable server fails here and comes back wrapped
                 ' as ApplicationException.
-                scName.Open()
+                scConnection.Open()
 
                 ' Execute the INSERT operation
-                scCommand = New SqlClient.SqlCommand(c_strSql, scName)
+                scCommand = New SqlClient.SqlCommand(c_strSql, scConnection)
 
                 Using (scCommand)
                     ' RigID is always supplied and never NULL.
@@ -266,7 +266,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
                 End Using
 
                 ' Close the database connection gracefully.
-                scName.Close()
+                scConnection.Close()
 
             End Using
 
@@ -367,22 +367,22 @@ Partial Friend NotInheritable Class clsDbtbRigs
                                           "@ModifiedDate" & _
                                         ")"
 
-        Dim scName As SqlClient.SqlConnection
+        Dim scConnection As SqlClient.SqlConnection
         Dim scCommand As SqlClient.SqlCommand
 
         Try
 
             ' Open a connection to the database
-            scName = New SqlClient.SqlConnection(g_strConnectionString)
+            scConnection = New SqlClient.SqlConnection(g_strConnectionString)
             ' Using closes and disposes the connection even when Open or the insert throws. Each
             ' call uses its own connection, so separate calls are not in one transaction.
-            Using (scName)
+            Using (scConnection)
                 ' A bad connection string or unreachable server fails here and comes back wrapped
                 ' as ApplicationException.
-                scName.Open()
+                scConnection.Open()
 
                 ' Execute the INSERT operation
-                scCommand = New SqlClient.SqlCommand(c_strSql, scName)
+                scCommand = New SqlClient.SqlCommand(c_strSql, scConnection)
 
                 Using (scCommand)
                     ' The key is used as given, and nothing here checks that it is new. A repeated
@@ -518,7 +518,7 @@ Partial Friend NotInheritable Class clsDbtbRigs
                 End Using
 
                 ' Close the database connection gracefully.
-                scName.Close()
+                scConnection.Close()
 
             End Using
 

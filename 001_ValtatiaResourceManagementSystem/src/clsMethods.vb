@@ -148,8 +148,8 @@ Public Class clsMethods
     End Function
 
     Public Shared Function GetISOWeekOfYear(dt As Date) As Integer
-        Dim currentCulture As Globalization.CultureInfo = System.Globalization.CultureInfo.InvariantCulture
-        Dim cultureCalendar As Globalization.Calendar = currentCulture.Calendar
+        Dim invariantCulture As Globalization.CultureInfo = System.Globalization.CultureInfo.InvariantCulture
+        Dim cultureCalendar As Globalization.Calendar = invariantCulture.Calendar
         Dim weekRule As Globalization.CalendarWeekRule = Globalization.CalendarWeekRule.FirstDay
         Dim firstDayOfWeek As DayOfWeek = DayOfWeek.Monday
         Dim currentDayOfWeek As DayOfWeek = cultureCalendar.GetDayOfWeek(dt)

@@ -34,7 +34,7 @@ Public Module mdlUpgrade
 
             scConnection.Close()
         Finally
-            If Not scConnection Is Nothing Then DirectCast(scConnection, IDisposable).Dispose()
+            If Not scConnection Is Nothing Then scConnection.Dispose()
         End Try
     End Sub
 
@@ -139,7 +139,7 @@ Public Module mdlUpgrade
 
             srDReader.Close()
         Finally
-            If Not scCommand Is Nothing Then DirectCast(scCommand, IDisposable).Dispose()
+            If Not scCommand Is Nothing Then scCommand.Dispose()
         End Try
         Return lstTables
     End Function
@@ -159,7 +159,7 @@ Public Module mdlUpgrade
                 daAdapter.Fill(GetTableDescription)
             End Using
         Finally
-            If Not scCommand Is Nothing Then DirectCast(scCommand, IDisposable).Dispose()
+            If Not scCommand Is Nothing Then scCommand.Dispose()
         End Try
     End Function
 

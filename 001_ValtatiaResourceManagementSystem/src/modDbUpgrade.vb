@@ -64,10 +64,10 @@ Module modDbUpgrade
         ' then a column set to 1. The connection must already be open.
         strSQLQuery = "INSERT INTO tbYards VALUES (newid() , @YardName, @YardIndex, 1)"
 
-        Using sqlCGolfButtonsmd As New SqlClient.SqlCommand(strSQLQuery, scConnection)
-            sqlCGolfButtonsmd.Parameters.AddWithValue("@YardName", strYardName)
-            sqlCGolfButtonsmd.Parameters.AddWithValue("@YardIndex", intYardIndex)
-            sqlCGolfButtonsmd.ExecuteNonQuery()
+        Using scCommand As New SqlClient.SqlCommand(strSQLQuery, scConnection)
+            scCommand.Parameters.AddWithValue("@YardName", strYardName)
+            scCommand.Parameters.AddWithValue("@YardIndex", intYardIndex)
+            scCommand.ExecuteNonQuery()
         End Using
 
     End Sub
