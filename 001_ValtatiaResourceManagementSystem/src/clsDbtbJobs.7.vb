@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbtbJobs
 
 #Region "Methods"
 
-    Friend Shared Function GetJobs(ByVal strJobNo As String, ByVal strTenderNo As String, ByVal strRegionName As String, ByVal strProductType As String, ByVal strJobStatus As String) As DataTable
+    Friend Shared Function GetJobs(ByVal strJobName As String, ByVal strTenderNo As String, ByVal strRegionName As String, ByVal strProductType As String, ByVal strJobStatus As String) As DataTable
 
         Try
             Dim strSQL As String
@@ -51,7 +51,7 @@ Partial Friend NotInheritable Class clsDbtbJobs
             'SumFCMargin
             strSQL += " LEFT JOIN (SELECT JobID, SUM(FCMargin) as [SumFCMargin] FROM tbJobStages WHERE IsActive=1 GROUP BY JobID) " & _
                                 " as js7 ON j.[JobID] = js7.[JobID]"
-            ' Rows with a null JobName always match, whatever the search text. An empty strJobNo
+            ' Rows with a null JobName always match, whatever the search text. An empty strJobName
             ' becomes "%%" and matches every non-null name. Any %, _ or [ typed in the search text
             ' acts as a LIKE wildcard.
             strSQL &= " WHERE j.IsActive=1 AND (j.JobName LIKE @JobName OR j.JobName is null)"
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class clsDbtbJobs
                 objSQLConnection.Open()
                 Using objSQLCmd As New SqlCommand(strSQL, objSQLConnection)
                     'Add parameter values
-                    objSQLCmd.Parameters.AddWithValue("@JobName", "%" & strJobNo & "%")
+                    objSQLCmd.Parameters.AddWithValue("@JobName", "%" & strJobName & "%")
 
                     ' These conditions must stay in step with the WHERE clauses above. A clause
                     ' added without its parameter fails at execution with an undeclared-variable
@@ -751,9 +751,7 @@ Partial Friend NotInheritable Class clsDbtbJobs
 
                 ' There is no DBNull guard here. Reading JobID on a new row before it is set
                 ' throws InvalidCastException, not StrongTypingException.
-                Dim objGuid As System.Guid = CType((Me.Item(Me.m_dttbJobs.JobIDColumn)), System.Guid)
-
-                Return objGuid
+                Return CType(Me.Item(Me.m_dttbJobs.JobIDColumn), System.Guid)
 
             End Get
             Set(ByVal Value As System.Guid)
