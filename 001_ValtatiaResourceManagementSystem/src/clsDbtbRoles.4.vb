@@ -97,14 +97,14 @@ Partial Friend NotInheritable Class clsDbtbRoles
 
 				'	put together data adapter object
 				Using sdaDataAdapter As New SqlDataAdapter(scmCommand)
-					'	put together strongly-typed dataset object
-					Dim dstDataSet As New clsDttbRoles
+					'	put together strongly-typed data table object
+					Dim dttDataTable As New clsDttbRoles
 
-					'	execute query; populate dataset object
-					sdaDataAdapter.Fill(dstDataSet)
+					'	execute query; populate data table object
+					sdaDataAdapter.Fill(dttDataTable)
 
-					'	return strongly-typed dataset object
-					Return dstDataSet
+					'	return strongly-typed data table object
+					Return dttDataTable
 				End Using
 
 			End Using
@@ -149,14 +149,14 @@ Partial Friend NotInheritable Class clsDbtbRoles
 				cmdCommand.Parameters.AddWithValue("@RoleID", intRoleID)
 
 				Using daDataAdapter As New SqlDataAdapter(cmdCommand)
-					'	put together strongly-typed dataset object
-					Dim dstDataSet As New clsDttbRoles
+					'	put together strongly-typed data table object
+					Dim dttDataTable As New clsDttbRoles
 
-					'	execute query; populate dataset object
-					daDataAdapter.Fill(dstDataSet)
+					'	execute query; populate data table object
+					daDataAdapter.Fill(dttDataTable)
 
-					'	return strongly-typed dataset object
-					Return dstDataSet
+					'	return strongly-typed data table object
+					Return dttDataTable
 				End Using
 
 			End Using
@@ -196,14 +196,14 @@ Partial Friend NotInheritable Class clsDbtbRoles
 				cmdCommand.Parameters.AddWithValue("@RoleID", intRoleID)
 
 				Using daDataAdapter As New SqlDataAdapter(cmdCommand)
-					'	put together strongly-typed dataset object
-					Dim dstDataSet As New clsDttbRoles
+					'	put together strongly-typed data table object
+					Dim dttDataTable As New clsDttbRoles
 
-					'	execute query; populate dataset object
-					daDataAdapter.Fill(dstDataSet)
+					'	execute query; populate data table object
+					daDataAdapter.Fill(dttDataTable)
 
-					'	return strongly-typed dataset object
-					Return dstDataSet
+					'	return strongly-typed data table object
+					Return dttDataTable
 				End Using
 
 			End Using

@@ -57,12 +57,12 @@ Partial Friend NotInheritable Class clsDbtbSchedules
                     dataAdapterCmd.Parameters.AddRange(aspParams)
                     Using dataAdapter As New SqlDataAdapter(dataAdapterCmd)
                         ' Create and fill the dataset
-                        Dim da As New clsDstbSchedules
+                        Dim dstSchedules As New clsDstbSchedules
                         ' Rows go into the dataset table named "tbSchedules". If the typed
                         ' dataset's table had a different name, Fill would add a new untyped table
                         ' instead of filling the typed one.
-                        dataAdapter.Fill(da, "tbSchedules")
-                        GetDataSetLikeSort = da
+                        dataAdapter.Fill(dstSchedules, "tbSchedules")
+                        GetDataSetLikeSort = dstSchedules
                     End Using ' Automatically disposed
                 End Using ' Automatically disposed
                 Connection.Close()
@@ -94,9 +94,9 @@ Partial Friend NotInheritable Class clsDbtbSchedules
                     dataAdapterCmd.Parameters.AddWithValue("@ScheduleID", guidScheduleID)
                     Using dataAdapter As New SqlDataAdapter(dataAdapterCmd)
                         ' Create and fill the dataset
-                        Dim da As New clsDstbSchedules
-                        dataAdapter.Fill(da, "tbSchedules")
-                        GetDataSet = da
+                        Dim dstSchedules As New clsDstbSchedules
+                        dataAdapter.Fill(dstSchedules, "tbSchedules")
+                        GetDataSet = dstSchedules
                     End Using ' Automatically disposed
                 End Using ' Automatically disposed
                 Connection.Close()
@@ -127,9 +127,9 @@ Partial Friend NotInheritable Class clsDbtbSchedules
                     dataAdapterCmd.Parameters.AddWithValue("@ScheduleID", guidScheduleID)
                     Using dataAdapter As New SqlDataAdapter(dataAdapterCmd)
                         ' Create and fill the dataset
-                        Dim da As New clsDstbSchedules
-                        dataAdapter.Fill(da, "tbSchedules")
-                        GetDataSetSort = da
+                        Dim dstSchedules As New clsDstbSchedules
+                        dataAdapter.Fill(dstSchedules, "tbSchedules")
+                        GetDataSetSort = dstSchedules
                     End Using ' Automatically disposed
                 End Using ' Automatically disposed
                 Connection.Close()
@@ -159,9 +159,9 @@ Partial Friend NotInheritable Class clsDbtbSchedules
                 Using dataAdapterCmd As New SqlCommand(strSQLCmd, Connection)
                     dataAdapterCmd.Parameters.AddWithValue("@ScheduleID", guidScheduleID)
                     Using dataAdapter As New SqlDataAdapter(dataAdapterCmd)
-                        Dim da As New clsDstbSchedules
-                        dataAdapter.Fill(da, "tbSchedules")
-                        GetRecord = da
+                        Dim dstSchedules As New clsDstbSchedules
+                        dataAdapter.Fill(dstSchedules, "tbSchedules")
+                        GetRecord = dstSchedules
                     End Using ' Automatically disposed
                 End Using ' Automatically disposed
                 Connection.Close()
@@ -204,9 +204,9 @@ Partial Friend NotInheritable Class clsDbtbSchedules
                     dataAdapterCmd.Parameters.AddRange(aspParams)
                     Using dataAdapter As New SqlDataAdapter(dataAdapterCmd)
                         ' Create and fill the dataset
-                        Dim da As New clsDstbSchedules
-                        dataAdapter.Fill(da, "tbSchedules")
-                        GetRecord = da
+                        Dim dstSchedules As New clsDstbSchedules
+                        dataAdapter.Fill(dstSchedules, "tbSchedules")
+                        GetRecord = dstSchedules
                     End Using ' Automatically disposed
                 End Using ' Automatically disposed
                 Connection.Close()
@@ -252,9 +252,9 @@ Partial Friend NotInheritable Class clsDbtbSchedules
                     dataAdapterCmd.Parameters.AddRange(aspParams)
                     Using dataAdapter As New SqlDataAdapter(dataAdapterCmd)
                         ' Create and fill the dataset
-                        Dim da As New clsDstbSchedules
-                        dataAdapter.Fill(da, "tbSchedules")
-                        GetRecordLike = da
+                        Dim dstSchedules As New clsDstbSchedules
+                        dataAdapter.Fill(dstSchedules, "tbSchedules")
+                        GetRecordLike = dstSchedules
                     End Using ' Automatically disposed
                 End Using ' Automatically disposed
                 Connection.Close()
