@@ -6,7 +6,7 @@
 # Usage: bash start.sh [screen]    screen: the class name of a screen, frmJobsView1 when none is given.
 set -euo pipefail
 cd "$(dirname "$0")"
-src=001_ValtatiaResourceManagementSystem/src
+src=ValtatiaResourceManagementSystem/src
 data="${XDG_DATA_HOME:-$HOME/.local/share}/Valtatia/ResourceManagementSystem"
 mkdir -p "$data"
 dotnet build $src/ValtatiaResourceManagementSystem.vbproj -nologo -v q -clp:ErrorsOnly

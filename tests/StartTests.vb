@@ -62,10 +62,10 @@ Public Class StartTests
     ''' <summary>Database/CreateDatabase.sql, found from the test assembly's folder upwards.</summary>
     Private Shared Function SchemaFile() As String
         Dim strFolder As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until IO.Directory.Exists(IO.Path.Combine(strFolder, "001_ValtatiaResourceManagementSystem"))
+        Do Until IO.Directory.Exists(IO.Path.Combine(strFolder, "ValtatiaResourceManagementSystem"))
             strFolder = IO.Path.GetDirectoryName(strFolder.TrimEnd(IO.Path.DirectorySeparatorChar))
         Loop
-        Return IO.Path.Combine(strFolder, "001_ValtatiaResourceManagementSystem", "src", "Database", "CreateDatabase.sql")
+        Return IO.Path.Combine(strFolder, "ValtatiaResourceManagementSystem", "src", "Database", "CreateDatabase.sql")
     End Function
 
     Private Shared Function FreePort() As Integer

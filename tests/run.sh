@@ -14,7 +14,7 @@ if [ -f stubs/SqlServer/SqlServer.csproj ]; then
   export VRMS_SQLSERVER_DLL="$work/server/SqlServer.dll"
   port=$(python3 -c 'import socket; s = socket.socket(); s.bind(("127.0.0.1", 0)); print(s.getsockname()[1])')
   dotnet "$work/server/SqlServer.dll" "$port" "$work/test.db" \
-    001_ValtatiaResourceManagementSystem/src/Database/CreateDatabase.sql > "$work/server.log" 2>&1 &
+    ValtatiaResourceManagementSystem/src/Database/CreateDatabase.sql > "$work/server.log" 2>&1 &
   server=$!
   for _ in $(seq 1 100); do grep -q listening "$work/server.log" && break; sleep 0.2; done
   export VRMS_CONNECTION_STRING="Data Source=127.0.0.1,$port;Initial Catalog=ValtatiaResourceManagementSystem;User ID=sa;Password=test"
