@@ -679,7 +679,10 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
 			' any semicolon, quote, hyphen or parenthesis returns False.
 			If Not (Char.IsLetterOrDigit(chOrder) OrElse " _,.[]".IndexOf(chOrder) >= 0) Then Return False
 		Next
-		Return True
+		' Each comma-separated term must be one column name, plain or bracketed and optionally
+		' dotted, followed by at most ASC or DESC. Any other word in a term returns False.
+		Dim strTerm As String = "(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?"
+		Return Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*" & strTerm & "(\s*,\s*" & strTerm & ")*\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase)
 	End Function
 
 End Class
