@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class clsDbtbTasks
 		' A null or empty string passes this check, but it leaves "ORDER BY" with nothing after
 		' it, and the server rejects the statement. "[TaskStartTime] DESC, TaskName" passes. Any
 		' value containing a quote, semicolon, dash or parenthesis fails.
-		If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+		If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 		End If
 	End Sub
