@@ -150,11 +150,11 @@ Public Class clsMethods
     Public Shared Function GetISOWeekOfYear(dt As Date) As Integer
         Dim invariantCulture As Globalization.CultureInfo = System.Globalization.CultureInfo.InvariantCulture
         Dim cultureCalendar As Globalization.Calendar = invariantCulture.Calendar
-        Dim weekRule As Globalization.CalendarWeekRule = Globalization.CalendarWeekRule.FirstDay
+        Dim weekRule As Globalization.CalendarWeekRule = Globalization.CalendarWeekRule.FirstFourDayWeek
         Dim firstDayOfWeek As DayOfWeek = DayOfWeek.Monday
         Dim currentDayOfWeek As DayOfWeek = cultureCalendar.GetDayOfWeek(dt)
         ' Monday to Wednesday are moved three days forward, to Thursday to Saturday of the same
-        ' week, before counting with Monday-start weeks and the FirstDay rule.
+        ' week, before counting with Monday-start weeks and the FirstFourDayWeek rule.
         If (currentDayOfWeek >= DayOfWeek.Monday AndAlso currentDayOfWeek <= DayOfWeek.Wednesday) Then
             dt = dt.AddDays(3)
         End If
