@@ -21,16 +21,28 @@ Public Class clsSettings
     End Property
 
     ''' <summary>
-    ''' Every instance, including those created by the deserializer and the fallback defaults in
-    ''' LoadSettings, saves itself to SettingsFile when the application exits.
+    ''' The most recently created instance, other than those returned by LoadSettings(strPath),
+    ''' saves itself to SettingsFile when the application exits.
     ''' </summary>
     Public Sub New()
         Try
-            AddHandler Application.ApplicationExit, AddressOf SaveSettings
+            SetExitHandler(AddressOf SaveSettings)
         Catch ex As Exception
 
         End Try
 
+    End Sub
+
+    Private Shared s_ExitHandler As EventHandler
+
+    Private Shared Sub SetExitHandler(handler As EventHandler)
+        If s_ExitHandler IsNot Nothing Then
+            RemoveHandler Application.ApplicationExit, s_ExitHandler
+        End If
+        s_ExitHandler = handler
+        If handler IsNot Nothing Then
+            AddHandler Application.ApplicationExit, handler
+        End If
     End Sub
 
     Public Sub SaveSettings()
@@ -129,9 +141,10 @@ Public Class clsSettings
     End Function
 
     ''' <summary>
-    ''' Fallback defaults are saved to SettingsFile, not to strPath.
+    ''' Defaults for a missing or unreadable file are saved to strPath.
     ''' </summary>
     Public Shared Function LoadSettings(strPath As String) As clsSettings
+        Dim previousHandler As EventHandler = s_ExitHandler
         Try
             Dim file As New FileInfo(strPath)
             If Not file.Directory.Exists Then
@@ -146,13 +159,15 @@ Public Class clsSettings
                 End Using
             Else
                 settings = New clsSettings()
-                settings.SaveSettings()
+                settings.SaveSettings(strPath)
             End If
             Return settings
         Catch
             Dim setting As New clsSettings()
-            setting.SaveSettings()
+            setting.SaveSettings(strPath)
             Return setting
+        Finally
+            SetExitHandler(previousHandler)
         End Try
     End Function
 
