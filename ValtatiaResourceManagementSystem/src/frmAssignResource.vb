@@ -104,10 +104,11 @@ Public Class frmAssignResource
 
     Private Sub frmAssignResource_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            ' A load failure is only shown, and the dialog still opens.
+            ' A load failure is only shown, and the dialog still opens with OK disabled.
             LoadData()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            btnOK.Enabled = False
         End Try
     End Sub
 #End Region
