@@ -153,7 +153,7 @@ Public Class frmJobStageAddEdit
                 p.Add(New SqlParameter("@FCPercent", strFCPercent))
 
                 p.Add(New SqlParameter("@ModifiedBy", g_guidUserID))
-                p.Add(New SqlParameter("@ModifiedDate", Date.UtcNow))
+                p.Add(New SqlParameter("@ModifiedDate", Date.Now))
 
                 clsDbtbJobStages.Update(guidJobStageID, p.ToArray)
                 MessageBox.Show("Saved sucessfully!", "Information")
