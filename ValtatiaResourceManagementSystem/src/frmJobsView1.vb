@@ -211,16 +211,16 @@ Public Class frmJobsView1
                             If cell.Value = Nothing Then
                                 cell.ApplyFormula("=" & nManpower.ToString() & "*" & nProbability.ToString() & "*0.01")
                             Else
-                                Dim nCurrHeadCount As Integer = CInt(cell.Value)
-                                cell.ApplyFormula("=" & nCurrHeadCount.ToString() & "+(" & nManpower.ToString() & "*" & nProbability.ToString() & "*0.01)")
+                                Dim nCurrHeadCount As Double = CDbl(cell.Value)
+                                cell.ApplyFormula("=" & nCurrHeadCount.ToString(System.Globalization.CultureInfo.InvariantCulture) & "+(" & nManpower.ToString() & "*" & nProbability.ToString() & "*0.01)")
                             End If
                             cell.CellFormat.Fill = Infragistics.Documents.Excel.CellFill.CreatePatternFill(workbookFill.BackgroundColorInfo, Drawing.Color.Gray, Infragistics.Documents.Excel.FillPatternStyle.ThinDiagonalStripe)
                         Else
                             If cell.Value = Nothing Then
                                 cell.Value = nManpower
                             Else
-                                Dim nCurrHeadCount As Integer = CInt(cell.Value)
-                                cell.ApplyFormula("=" & nCurrHeadCount.ToString() & "+" & nManpower.ToString())
+                                Dim nCurrHeadCount As Double = CDbl(cell.Value)
+                                cell.ApplyFormula("=" & nCurrHeadCount.ToString(System.Globalization.CultureInfo.InvariantCulture) & "+" & nManpower.ToString())
                             End If
                             ' A confirmed stage turns its day cells light blue. A second
                             ' confirmed stage on the same rig and day finds light blue already
@@ -286,9 +286,10 @@ Public Class frmJobsView1
 
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Try
-                    Dim stream As IO.Stream = .OpenFile()
-                    dataWorkbook.Save(stream)
-                    stream.Close()
+                    Using stream As IO.Stream = .OpenFile()
+                        dataWorkbook.Save(stream)
+                        stream.Close()
+                    End Using
                     MessageBox.Show("Saved Successfully!", "Information")
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
@@ -738,7 +739,7 @@ Public Class frmJobsView1
 
         currLayout.Bands(0).Columns("FCPercent").MinWidth = 100
         currLayout.Bands(0).Columns("FCPercent").Header.Caption = "FC%"
-        currLayout.Bands(0).Columns("FCPercent").Format = "$#,###0.0'%'"
+        currLayout.Bands(0).Columns("FCPercent").Format = "#,###0.0'%'"
         currLayout.Bands(0).Columns("FCPercent").Formula = "IF([FCSale]<>'', IF([FCSale]<>0, [FCMargin] / [FCSale] * 100, 0), 0)"
 
         'Child Band
@@ -784,7 +785,7 @@ Public Class frmJobsView1
         currLayout.Bands(1).Columns("BudgetPercent").Format = "#,###0.0'%'"
         currLayout.Bands(1).Columns("BudgetPercent").Formula = "IF([BudgetSale]<>'', IF([BudgetSale]<> 0, [BudgetMargin] / [BudgetSale] * 100, 0), 0)"
         currLayout.Bands(1).Columns("FCPercent").Header.Caption = "FC%"
-        currLayout.Bands(1).Columns("FCPercent").Format = "$#,###0.0'%'"
+        currLayout.Bands(1).Columns("FCPercent").Format = "#,###0.0'%'"
         currLayout.Bands(1).Columns("FCPercent").Formula = "IF([FCSale]<>'', IF([FCSale]<> 0 , [FCMargin] / [FCSale] * 100, 0) , 0)"
 
         currLayout.Bands(1).Columns("JobStatus").ValueList = cboJobStatus
@@ -957,8 +958,8 @@ Public Class frmJobsView1
         e.Layout.Bands(0).Columns("StreetAddress2").Header.Caption = "Site Address"
     End Sub
     Private Sub chkStartDate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkStartDate.CheckedChanged
-        dtpStartDate.Enabled = chkStartDate.Enabled
-        dtpEndDate.Enabled = chkStartDate.Enabled
+        dtpStartDate.Enabled = chkStartDate.Checked
+        dtpEndDate.Enabled = chkStartDate.Checked
     End Sub
 
     Private Sub AddStageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddStageToolStripMenuItem.Click
