@@ -55,6 +55,9 @@ Public Class frmPlantRegisterView
 				' Assigning the WithEvents field reattaches the InitializeColumn handler to the
 				' new exporter.
 				UltraGridExcelExporter1 = New UltraGridExcelExporter()
+			Else
+				MsgBox(ex1.ToString)
+				UltraGridExcelExporter1 = New UltraGridExcelExporter()
 			End If
 
 		Catch ex As Exception
