@@ -83,13 +83,17 @@ Public Class frmRegionView
     Private Sub gridView_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles gridView.AfterRowUpdate
         ' The builder derives its commands from the SELECT in the last GetRegions call, so that
         ' query must keep RegionID as its key column.
-        Dim oCommandBuilder As SqlCommandBuilder = New SqlCommandBuilder(m_daAdapter)
-        Dim oUpdate As SqlCommand = oCommandBuilder.GetUpdateCommand()
-        ' Commits pending grid edits into m_dtSource before Update writes them to the database.
-        gridView.UpdateData()
-        m_daAdapter.AcceptChangesDuringFill = True
-        m_daAdapter.AcceptChangesDuringUpdate = True
-        m_daAdapter.Update(m_dtSource)
+        Try
+            Dim oCommandBuilder As SqlCommandBuilder = New SqlCommandBuilder(m_daAdapter)
+            Dim oUpdate As SqlCommand = oCommandBuilder.GetUpdateCommand()
+            ' Commits pending grid edits into m_dtSource before Update writes them to the database.
+            gridView.UpdateData()
+            m_daAdapter.AcceptChangesDuringFill = True
+            m_daAdapter.AcceptChangesDuringUpdate = True
+            m_daAdapter.Update(m_dtSource)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error")
+        End Try
 
     End Sub
 #End Region
