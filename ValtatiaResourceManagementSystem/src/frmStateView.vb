@@ -75,13 +75,17 @@ Public Class frmStateView
     End Sub
 
     Private Sub gridView_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles gridView.AfterRowUpdate
-        Dim cb As New SqlCommandBuilder(m_daAdapter)
-        cb.GetUpdateCommand()
-        ' Pending cell edits are pushed into m_dtSource before the adapter writes it back.
-        gridView.UpdateData()
-        m_daAdapter.AcceptChangesDuringFill = True
-        m_daAdapter.AcceptChangesDuringUpdate = True
-        m_daAdapter.Update(m_dtSource)
+        Try
+            Dim cb As New SqlCommandBuilder(m_daAdapter)
+            cb.GetUpdateCommand()
+            ' Pending cell edits are pushed into m_dtSource before the adapter writes it back.
+            gridView.UpdateData()
+            m_daAdapter.AcceptChangesDuringFill = True
+            m_daAdapter.AcceptChangesDuringUpdate = True
+            m_daAdapter.Update(m_dtSource)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error")
+        End Try
     End Sub
 
     Private Sub frmStateView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
