@@ -149,7 +149,7 @@ Public Module mdlUpgrade
         ' missing index row into 0, so CBool never sees DBNull.
         Dim strDescSql As String = "SELECT c.[name], c.[precision], c.[scale], isc.[CHARACTER_MAXIMUM_LENGTH] AS size, c.[is_nullable], c.[is_identity], ISNULL(i.[is_primary_key], 0) AS is_primary_key, " & _
                                     "isc.[DATA_TYPE] AS datatype, isc.[COLUMN_DEFAULT] AS [default] " & _
-                                    "FROM sys.columns c INNER JOIN INFORMATION_SCHEMA.COLUMNS isc ON isc.[TABLE_NAME] = @TableName AND isc.[COLUMN_NAME] = c.[name] LEFT JOIN sys.indexes i ON i.[object_id] = c.[object_id] AND i.[index_id] = c.[column_id] WHERE c.[object_id] = OBJECT_ID(@TableName)"
+                                    "FROM sys.columns c INNER JOIN INFORMATION_SCHEMA.COLUMNS isc ON isc.[TABLE_NAME] = @TableName AND isc.[COLUMN_NAME] = c.[name] LEFT JOIN sys.indexes i ON i.[object_id] = c.[object_id] AND i.[is_primary_key] = 1 AND EXISTS (SELECT 1 FROM sys.index_columns ic WHERE ic.[object_id] = i.[object_id] AND ic.[index_id] = i.[index_id] AND ic.[column_id] = c.[column_id]) WHERE c.[object_id] = OBJECT_ID(@TableName)"
         Dim scCommand As New SqlCommand(strDescSql, scConnection)
         Try
             scCommand.Parameters.AddWithValue("@TableName", strTableName)
@@ -191,11 +191,26 @@ Public Module mdlUpgrade
     End Sub
 
     Private Sub AlterTableField(ByVal scConnection As SqlConnection, ByVal strTable As String, ByVal ufField As UpgradeField)
-        Dim strCommandText As String = "ALTER TABLE [" & strTable & "] ALTER COLUMN " & ufField.GetAlterTableColumnDefinition
+        Dim strCommandText As String = "ALTER TABLE [" & strTable & "] ALTER COLUMN " & GetAlterColumnDefinition(ufField)
         Using scCommand As New SqlCommand(strCommandText, scConnection)
             scCommand.ExecuteNonQuery()
         End Using
     End Sub
+
+    Private Function GetAlterColumnDefinition(ByVal ufField As UpgradeField) As String
+        ' ALTER COLUMN accepts only name, type and nullability.
+        GetAlterColumnDefinition = "[" & ufField.FieldName & "] " & ufField.FieldType.ToString.ToUpper
+        If ufField.PrecisionSpecified And ufField.ScaleSpecified Then
+            GetAlterColumnDefinition &= "(" & ufField.Precision & "," & ufField.Scale & ")"
+        ElseIf ufField.PrecisionSpecified Then
+            GetAlterColumnDefinition &= "(" & ufField.Precision & ")"
+        End If
+        If Not ufField.DefaultValue Is Nothing AndAlso Not ufField.IsNullable Then
+            GetAlterColumnDefinition &= " NOT NULL"
+        Else
+            GetAlterColumnDefinition &= " NULL"
+        End If
+    End Function
 
     Private Sub AlterTableValue(ByVal scConnection As SqlConnection, ByVal strTable As String, ByVal urRecord As UpgradeRecord)
         Dim iRet As Integer
@@ -404,7 +419,7 @@ Public Class UpgradeField
                 TypeOf Me.DefaultValue Is Int64 OrElse TypeOf Me.DefaultValue Is UInt64 OrElse _
                 TypeOf Me.DefaultValue Is Single OrElse TypeOf Me.DefaultValue Is Double OrElse _
                 TypeOf Me.DefaultValue Is Decimal Then
-                GetCreateTableColumnDefinition &= " DEFAULT " & CStr(Me.DefaultValue)
+                GetCreateTableColumnDefinition &= " DEFAULT " & System.Convert.ToString(Me.DefaultValue, System.Globalization.CultureInfo.InvariantCulture)
             Else
                 GetCreateTableColumnDefinition &= " DEFAULT " & CStr(Me.DefaultValue)
             End If
@@ -457,7 +472,7 @@ Public Class UpgradeField
                 TypeOf Me.DefaultValue Is Int64 OrElse TypeOf Me.DefaultValue Is UInt64 OrElse _
                 TypeOf Me.DefaultValue Is Single OrElse TypeOf Me.DefaultValue Is Double OrElse _
                 TypeOf Me.DefaultValue Is Decimal Then
-                GetAlterTableColumnDefinition &= " DEFAULT " & CStr(Me.DefaultValue)
+                GetAlterTableColumnDefinition &= " DEFAULT " & System.Convert.ToString(Me.DefaultValue, System.Globalization.CultureInfo.InvariantCulture)
             Else
                 GetAlterTableColumnDefinition &= " DEFAULT " & CStr(Me.DefaultValue)
             End If
@@ -479,7 +494,7 @@ Public Class UpgradeField
         'first we check for the type of column and if it's not the same we have to performe an alter table
         If Me.FieldType = SqlDbType.Variant And CStr(drColDef.Item("datatype")) <> "sql_variant" Then
             Return False
-        ElseIf CStr(drColDef.Item("datatype")) <> Me.FieldType.ToString.ToLower Then
+        ElseIf Me.FieldType <> SqlDbType.Variant AndAlso CStr(drColDef.Item("datatype")) <> Me.FieldType.ToString.ToLower Then
             Return False
         End If
 
@@ -492,9 +507,14 @@ Public Class UpgradeField
                 SqlDbType.SmallInt, SqlDbType.SmallMoney, SqlDbType.Text, SqlDbType.Timestamp, SqlDbType.TinyInt, _
                 SqlDbType.Variant, SqlDbType.Xml, SqlDbType.Date
             ' size is CHARACTER_MAXIMUM_LENGTH, counted in characters for text types, so
-            ' nvarchar(50) gives 50. Precision must be numeric text here, or CDbl throws.
+            ' nvarchar(50) gives 50. Precision must be numeric text or MAX here, or CDbl throws;
+            ' MAX matches a size of -1.
             Case SqlDbType.Binary, SqlDbType.Char, SqlDbType.NChar, SqlDbType.NVarChar, SqlDbType.VarBinary, SqlDbType.VarChar
-                If CDbl(Me.Precision) <> CInt(drColDef.Item("size")) Then Return False
+                If String.Equals(Me.Precision, "MAX", StringComparison.OrdinalIgnoreCase) Then
+                    If CInt(drColDef.Item("size")) <> -1 Then Return False
+                ElseIf CDbl(Me.Precision) <> CInt(drColDef.Item("size")) Then
+                    Return False
+                End If
             Case SqlDbType.Time, SqlDbType.DateTime2, SqlDbType.DateTimeOffset
                 ' For these types Precision holds the fractional-second digits, which are compared
                 ' with the column's scale, e.g. DATETIME2(7) gives 7.
@@ -503,7 +523,7 @@ Public Class UpgradeField
                 If CDbl(Me.Precision) <> CInt(drColDef.Item("precision")) Or Me.Scale <> CInt(drColDef.Item("scale")) Then Return False
         End Select
 
-        If drColDef.Item("is_nullable").ToString.ToUpper = "NO" And Me.IsNullable Then Return False
+        If Not CBool(drColDef.Item("is_nullable")) And Me.IsNullable Then Return False
         ' Identity and primary key must match in both directions. A mismatch leads to ALTER COLUMN
         ' with the full definition.
         If CBool(drColDef.Item("is_identity")) <> Me.IsIdentity Then Return False

@@ -1,5 +1,5 @@
 // Stand-in for SQL Server: carries out T-SQL statements on SQLite for one client connection and
-// writes the TDS result tokens; keeps the catalog views (sys.columns, sys.indexes,
+// writes the TDS result tokens; keeps the catalog views (sys.columns, sys.indexes, sys.index_columns,
 // INFORMATION_SCHEMA.TABLES / COLUMNS) that the program's upgrade module reads.
 using System.Globalization;
 using Microsoft.Data.Sqlite;
@@ -52,6 +52,7 @@ sealed class Engine : IDisposable
              "scale TINYINT, is_nullable BIT, is_identity BIT, is_computed BIT);" +
              "CREATE TABLE sys.indexes (object_id INT, name NVARCHAR(128) COLLATE NOCASE, index_id INT, type TINYINT, is_unique BIT, " +
              "is_primary_key BIT, is_unique_constraint BIT);" +
+             "CREATE TABLE sys.index_columns (object_id INT, index_id INT, column_id INT);" +
              "CREATE TABLE INFORMATION_SCHEMA.TABLES (TABLE_CATALOG NVARCHAR(128) COLLATE NOCASE, TABLE_SCHEMA NVARCHAR(128) COLLATE NOCASE, " +
              "TABLE_NAME NVARCHAR(128) COLLATE NOCASE, TABLE_TYPE NVARCHAR(10) COLLATE NOCASE);" +
              "CREATE TABLE INFORMATION_SCHEMA.COLUMNS (TABLE_CATALOG NVARCHAR(128) COLLATE NOCASE, TABLE_SCHEMA NVARCHAR(128) COLLATE NOCASE, " +
@@ -357,10 +358,10 @@ sealed class Engine : IDisposable
         SetOverride(strTable, col.Name, col.SqlServerType, col.IsNotNull);
     }
 
-    /// <summary>Fills sys.columns, sys.indexes, INFORMATION_SCHEMA.TABLES and .COLUMNS from the database's tables.</summary>
+    /// <summary>Fills sys.columns, sys.indexes, sys.index_columns, INFORMATION_SCHEMA.TABLES and .COLUMNS from the database's tables.</summary>
     void RefreshCatalog()
     {
-        Exec("DELETE FROM sys.columns; DELETE FROM sys.indexes; DELETE FROM INFORMATION_SCHEMA.TABLES; DELETE FROM INFORMATION_SCHEMA.COLUMNS");
+        Exec("DELETE FROM sys.columns; DELETE FROM sys.indexes; DELETE FROM sys.index_columns; DELETE FROM INFORMATION_SCHEMA.TABLES; DELETE FROM INFORMATION_SCHEMA.COLUMNS");
         m_objects.Clear();
         var tables = new List<(string Name, string Type)>();
         using (var cmd = m_conn.CreateCommand())
@@ -381,6 +382,7 @@ sealed class Engine : IDisposable
                 (byte bytPrecision, byte bytScale, short shtMaxLength) = t.CatalogSizes();
                 bool blnNullable = !(c.NotNull || c.IsKey);
                 Insert("sys.columns", intId, c.Name, c.Ordinal, shtMaxLength, bytPrecision, bytScale, blnNullable ? 1 : 0, 0, 0);
+                if (c.IsKey) Insert("sys.index_columns", intId, 1, c.Ordinal);
                 bool blnNumeric = t.Kind is not (Kind.NVarChar or Kind.VarBinary or Kind.Guid or Kind.DateTime);
                 Insert("INFORMATION_SCHEMA.COLUMNS", "VRMS", "dbo", strTable, c.Name, c.Ordinal, c.Default == null ? null : "(" + c.Default + ")",
                        blnNullable ? "YES" : "NO", t.Name, t.CharacterMaximumLength, blnNumeric ? bytPrecision : null, blnNumeric ? bytScale : null);
