@@ -69,15 +69,19 @@ Public Class frmJobStatusView
         End Try
     End Sub
     Private Sub gridView_AfterRowUpdate(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles gridView.AfterRowUpdate
-        Dim cb As New SqlClient.SqlCommandBuilder(m_daAdapter)
-        Dim cmd As SqlClient.SqlCommand = cb.GetUpdateCommand()
-        ' Pushes pending grid edits into m_dtSource before the adapter saves it.
-        gridView.UpdateData()
-        m_daAdapter.AcceptChangesDuringFill = True
-        m_daAdapter.AcceptChangesDuringUpdate = True
-        ' Sends the added and changed rows of m_dtSource to tbJobStatus through the adapter's
-        ' command builder.
-        m_daAdapter.Update(m_dtSource)
+        Try
+            Dim cb As New SqlClient.SqlCommandBuilder(m_daAdapter)
+            Dim cmd As SqlClient.SqlCommand = cb.GetUpdateCommand()
+            ' Pushes pending grid edits into m_dtSource before the adapter saves it.
+            gridView.UpdateData()
+            m_daAdapter.AcceptChangesDuringFill = True
+            m_daAdapter.AcceptChangesDuringUpdate = True
+            ' Sends the added and changed rows of m_dtSource to tbJobStatus through the adapter's
+            ' command builder.
+            m_daAdapter.Update(m_dtSource)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error")
+        End Try
     End Sub
 
     Private Sub frmJobStatusView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load

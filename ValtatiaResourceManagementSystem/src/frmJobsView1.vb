@@ -524,7 +524,11 @@ Public Class frmJobsView1
                 End If
                 ' Status, Budget% and FC% are formula columns and are not written back.
                 If strCaption <> "Status" And strCaption <> "Budget%" And strCaption <> "FC%" Then
-                    clsDbtbJobStages.Update(guidJobStageID, colParams.ToArray())
+                    Try
+                        clsDbtbJobStages.Update(guidJobStageID, colParams.ToArray())
+                    Catch ex As Exception
+                        MessageBox.Show(ex.Message, "Error")
+                    End Try
                 End If
             End If
         End If
@@ -541,18 +545,22 @@ Public Class frmJobsView1
     ''' Saves the whole jobs table through m_daJobs once a marked job row is committed.
     ''' </summary>
     Private Sub gridView_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles gridView.AfterRowUpdate
-        Dim currRow As UltraGridRow = e.Row
-        Dim keyCell As UltraGridCell = currRow.Cells(0)
-        Dim strCaption As String = e.Row.Cells(0).Column.Header.Caption
-        If keyCell.Column.Header.Caption = "JobID" And m_blnDoUpdateJob Then
-            Dim cmdBuilder As New SqlCommandBuilder(m_daJobs)
-            Dim updCmd As SqlCommand = cmdBuilder.GetUpdateCommand()
-            ' Pushes pending grid edits into m_dtJobs before the adapter sends them.
-            gridView.UpdateData()
-            m_daJobs.AcceptChangesDuringFill = True
-            m_daJobs.AcceptChangesDuringUpdate = True
-            m_daJobs.Update(m_dtJobs)
-        End If
+        Try
+            Dim currRow As UltraGridRow = e.Row
+            Dim keyCell As UltraGridCell = currRow.Cells(0)
+            Dim strCaption As String = e.Row.Cells(0).Column.Header.Caption
+            If keyCell.Column.Header.Caption = "JobID" And m_blnDoUpdateJob Then
+                Dim cmdBuilder As New SqlCommandBuilder(m_daJobs)
+                Dim updCmd As SqlCommand = cmdBuilder.GetUpdateCommand()
+                ' Pushes pending grid edits into m_dtJobs before the adapter sends them.
+                gridView.UpdateData()
+                m_daJobs.AcceptChangesDuringFill = True
+                m_daJobs.AcceptChangesDuringUpdate = True
+                m_daJobs.Update(m_dtJobs)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error")
+        End Try
 
     End Sub
 

@@ -74,12 +74,16 @@ Public Class frmLocationView
     ''' call.
     ''' </summary>
     Private Sub gridView_AfterRowUpdate(ByVal sender As Object, ByVal e As RowEventArgs) Handles gridView.AfterRowUpdate
-        Dim cb As New SqlClient.SqlCommandBuilder(m_daAdapter)
-        Dim cmdupdate As SqlClient.SqlCommand = cb.GetUpdateCommand()
-        Me.gridView.UpdateData()
-        m_daAdapter.AcceptChangesDuringFill = True
-        m_daAdapter.AcceptChangesDuringUpdate = True
-        m_daAdapter.Update(m_dtSource)
+        Try
+            Dim cb As New SqlClient.SqlCommandBuilder(m_daAdapter)
+            Dim cmdupdate As SqlClient.SqlCommand = cb.GetUpdateCommand()
+            Me.gridView.UpdateData()
+            m_daAdapter.AcceptChangesDuringFill = True
+            m_daAdapter.AcceptChangesDuringUpdate = True
+            m_daAdapter.Update(m_dtSource)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error")
+        End Try
     End Sub
 
     Private Sub frmLocationView_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

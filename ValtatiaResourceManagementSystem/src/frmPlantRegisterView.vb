@@ -135,24 +135,28 @@ Public Class frmPlantRegisterView
 	End Sub
 
 	Private Sub gridView_AfterCellUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles gridView.AfterCellUpdate
-		Dim activeCell As UltraGridCell = e.Cell
-		' The row's RigID must already hold a Guid. New rows get one in the New Row handler before
-		' any other cell is set.
-		Dim cellRigID As Guid = e.Cell.Row.Cells("RigID").Value
-		Dim listParam As New List(Of SqlParameter)
-		' Branches match the header caption, not the column key, so renaming a caption in
-		' InitializeLayout changes which branch runs. Any other column is saved under "@" plus its
-		' key; editing FuelRate sends @FuelRate.
-		Select Case e.Cell.Column.Header.Caption
-			Case "RigID"
-				'do nothing
-			Case "Yard"
-				listParam.Add(New SqlParameter("@LocationID", e.Cell.Value))
-				clsDbtbRigs.Update(cellRigID, listParam.ToArray())
-			Case Else
-				listParam.Add(New SqlParameter("@" + e.Cell.Column.Key.ToString(), e.Cell.Value))
-				clsDbtbRigs.Update(cellRigID, listParam.ToArray())
-		End Select
+		Try
+			Dim activeCell As UltraGridCell = e.Cell
+			' The row's RigID must already hold a Guid. New rows get one in the New Row handler before
+			' any other cell is set.
+			Dim cellRigID As Guid = e.Cell.Row.Cells("RigID").Value
+			Dim listParam As New List(Of SqlParameter)
+			' Branches match the header caption, not the column key, so renaming a caption in
+			' InitializeLayout changes which branch runs. Any other column is saved under "@" plus its
+			' key; editing FuelRate sends @FuelRate.
+			Select Case e.Cell.Column.Header.Caption
+				Case "RigID"
+					'do nothing
+				Case "Yard"
+					listParam.Add(New SqlParameter("@LocationID", e.Cell.Value))
+					clsDbtbRigs.Update(cellRigID, listParam.ToArray())
+				Case Else
+					listParam.Add(New SqlParameter("@" + e.Cell.Column.Key.ToString(), e.Cell.Value))
+					clsDbtbRigs.Update(cellRigID, listParam.ToArray())
+			End Select
+		Catch ex As Exception
+			MessageBox.Show(ex.Message, "Error")
+		End Try
 	End Sub
 
 	Private Sub frmRigsView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

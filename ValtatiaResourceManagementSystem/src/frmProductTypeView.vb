@@ -74,15 +74,19 @@ Public Class frmProductTypeView
         End Try
     End Sub
     Private Sub gridView_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles gridView.AfterRowUpdate
-        ' The builder derives the insert and update commands from the select text in GetData,
-        ' keyed on ProductTypeID, so a column dropped from that query is no longer saved.
-        Dim cb As New SqlClient.SqlCommandBuilder(m_daAdapter)
-        cb.GetUpdateCommand()
-        ' Commits the pending cell edit into m_dtSource before the adapter reads the row states.
-        gridView.UpdateData()
-        m_daAdapter.AcceptChangesDuringFill = True
-        m_daAdapter.AcceptChangesDuringUpdate = True
-        m_daAdapter.Update(m_dtSource)
+        Try
+            ' The builder derives the insert and update commands from the select text in GetData,
+            ' keyed on ProductTypeID, so a column dropped from that query is no longer saved.
+            Dim cb As New SqlClient.SqlCommandBuilder(m_daAdapter)
+            cb.GetUpdateCommand()
+            ' Commits the pending cell edit into m_dtSource before the adapter reads the row states.
+            gridView.UpdateData()
+            m_daAdapter.AcceptChangesDuringFill = True
+            m_daAdapter.AcceptChangesDuringUpdate = True
+            m_daAdapter.Update(m_dtSource)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error")
+        End Try
     End Sub
     Private Sub frmProductTypeView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadData()
