@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbtbDocs
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' A null or empty clause passes this check without being matched.
         If Not String.IsNullOrEmpty(strOrderBy) AndAlso _
-           Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+           Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
     End Sub

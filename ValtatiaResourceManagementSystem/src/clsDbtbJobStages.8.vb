@@ -700,7 +700,7 @@ Partial Friend NotInheritable Class clsDbtbJobStages
         ' "[StageNo] ASC, StartDate DESC" passes, while parentheses, quotes, semicolons and "-"
         ' fail. Nothing is treated as an empty string, and an empty or blank value passes, leaving
         ' a bare "ORDER BY" that the server rejects.
-        If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],.]*$") Then
+        If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             ' The parameter name given to ArgumentException is "strOrderBy", matching the argument
             ' of every public sort method that calls this check.
             Throw New ArgumentException("Invalid ORDER BY criteria.", "strOrderBy")

@@ -477,11 +477,11 @@ Partial Friend NotInheritable Class clsDbtbJobs
     ' Reject an order by clause that could end the statement or carry further SQL.
 
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-        ' Only these four tokens are rejected. Any other text is placed after ORDER BY unchanged,
-        ' so a misspelt column or direction is sent to SQL Server and fails there. Nothing passes
-        ' this check and concatenates as an empty string, which leaves a bare ORDER BY that the
-        ' server rejects.
-        If strOrderBy IsNot Nothing AndAlso (strOrderBy.Contains(";") OrElse strOrderBy.Contains("'") OrElse strOrderBy.Contains("--") OrElse strOrderBy.Contains("/*")) Then
+        ' Only a comma list of column names, each optionally followed by ASC or DESC, passes, and
+        ' it is placed after ORDER BY unchanged, so a misspelt column is sent to SQL Server and
+        ' fails there. Nothing passes this check and concatenates as an empty string, which leaves
+        ' a bare ORDER BY that the server rejects.
+        If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid order by clause.")
         End If
         Return strOrderBy

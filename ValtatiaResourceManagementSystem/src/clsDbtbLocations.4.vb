@@ -928,7 +928,7 @@ Partial Friend NotInheritable Class clsDbtbLocations
 		' "[Suburb] DESC, LocationName" passes, while "Suburb;" or "ISNULL(Suburb, '')" is
 		' rejected because semicolons, parentheses and quotes are outside the set. The pattern
 		' ends in *, so an empty string matches, and Nothing skips the test altogether.
-		If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+		If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			' Every caller invokes this inside its own Try, so callers receive this wrapped in an
 			' ApplicationException with this exception as InnerException.
 			Throw New ArgumentException("Invalid sort expression: " & strOrderBy)

@@ -645,7 +645,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
         ' "[ProductTypeName] DESC, [IsActive]" passes, while a semicolon, quote, dash or
         ' parenthesis is rejected. The * also accepts an empty string, and Nothing skips the
         ' check.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then _
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then _
          Throw New ApplicationException("Invalid ORDER BY list: " & strOrderBy)
         ' The list is returned unchanged, because the check only accepts or rejects it.
         Return strOrderBy

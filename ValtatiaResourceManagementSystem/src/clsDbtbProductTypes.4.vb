@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbtbProductTypes
         ' and dots pass. For example, "[ProductTypeName] DESC, [IsActive]" is accepted, while any
         ' text with a semicolon, quote, dash or parenthesis throws.
         If strOrderBy IsNot Nothing AndAlso _
-         Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+         Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             ' Every caller builds its SQL inside its Try block, so callers receive this exception
             ' wrapped in a second ApplicationException, with this one as the inner exception.
             Throw New ApplicationException("Invalid sort clause: " + strOrderBy)

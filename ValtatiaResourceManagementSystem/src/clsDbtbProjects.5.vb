@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbtbProjects
     ' "[ProjectName] DESC, ProjectKey" is accepted, but any text containing a semicolon, quote,
     ' parenthesis or dash is rejected before it is pasted into the SQL. Nothing and the empty
     ' string both pass unchanged.
-    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\]\.,]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
     Return strOrderBy
   End Function
   

@@ -104,7 +104,7 @@ Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String
 		' text is added to the SQL. "[RigName] DESC, YearManufacture" passes. A Nothing value is
 		' checked as an empty string, yet the statement still needs at least one column after
 		' ORDER BY to be valid.
-		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		strSELECT_WHERE &= " ORDER BY " & strOrderBy
 
 		Using cmSELECT As New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
@@ -163,7 +163,7 @@ Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, By
 	Try
 		' The check comes before the SQL is built, so text that fails it is never part of a
 		' command.
-		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		Dim strSELECT_WHERE As String = "SELECT [RigID], [RigName], [ResourceID], [ResourceType], [ResourceSubType], [Manufacturer], [RigModel], [Torque], [Yard], [LocationID], [OperatingWeight], [YearManufacture], [DateInService], [DateOutService], [ResourceRate], [FuelRate], [RigIndex], [StandardDepth], [MaxDepth], [IsActive], [CreatedDate], [ModifiedDate] FROM [tbRigs] " _
 		 & "WHERE [RigID] = @RigID ORDER BY " & strOrderBy
 		Using cmSELECT As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
@@ -219,7 +219,7 @@ End Function
 ''' </summary>
 Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDstbRigs
 	Try
-		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		Dim strSELECT As String = "SELECT [RigID], [RigName], [ResourceID], [ResourceType], [ResourceSubType], [Manufacturer], [RigModel], [Torque], [Yard], [LocationID], [OperatingWeight], [YearManufacture], [DateInService], [DateOutService], [ResourceRate], [FuelRate], [RigIndex], [StandardDepth], [MaxDepth], [IsActive], [CreatedDate], [ModifiedDate] FROM [tbRigs] " _
 		 & "ORDER BY " & strOrderBy
 
@@ -292,7 +292,7 @@ Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVa
 
 		' A failed check throws inside the Try, so the caller gets it wrapped in the
 		' ApplicationException below.
-		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		strSELECT_WHERE &= " ORDER BY " & strOrderBy
 
 		Using cmSELECT As New SqlClient.SqlCommand(strSELECT_WHERE, scConnection, stTransaction)
@@ -393,7 +393,7 @@ Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, 
 		Next
 		If strBuildSELECT.Count > 0 Then strSELECT_WHERE &= " WHERE " & Join(strBuildSELECT.ToArray, " AND ")
 
-		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+		If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		' This is added after the WHERE clause, because ORDER BY must come last in the statement.
 		strSELECT_WHERE &= " ORDER BY " & strOrderBy
 

@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
             ' semicolon or hyphen is refused. An empty string also passes and leaves a bare ORDER
             ' BY, which the server rejects. Nothing makes IsMatch throw. Either way the error is
             ' wrapped by the Catch below.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s,.\[\]]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
 
             Using cn As New SqlConnection(g_strConnectionString)
@@ -226,7 +226,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
                    "FROM [tbSchedules]"
             If alstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(alstrWhere.ToArray, " AND ")
             ' Same pattern and empty-string behaviour as in GetDataTableSort.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s,.\[\]]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
 
             Using cn As New SqlConnection(g_strConnectionString)
@@ -300,7 +300,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
 
         Try
             ' Validated before the SQL text is built and before the connection opens.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s,.\[\]]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             Dim strSQL As String = _
                 "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] " & _
                    "FROM [tbSchedules] WHERE [ScheduleID] = @ScheduleID ORDER BY " & strOrderBy
@@ -378,7 +378,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
         Try
             ' Same sort-string rule as the GetDataTable variants. An empty string still leaves a
             ' bare ORDER BY.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s,.\[\]]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             Dim strSQL As String = _
                 "SELECT [ScheduleID], [JobStageID], [RigID], [RigName], [IsActive], [CreatedBy], [ModifiedBy], [CreatedDate], [ModifiedDate] " & _
                    "FROM [tbSchedules] ORDER BY " & strOrderBy
@@ -482,7 +482,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
                    "FROM [tbSchedules]"
             If alstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(alstrWhere.ToArray, " AND ")
             ' The sort string is checked after the WHERE clause and before the connection opens.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s,.\[\]]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
 
             Using cn As New SqlConnection(g_strConnectionString)

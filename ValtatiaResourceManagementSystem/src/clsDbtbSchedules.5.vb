@@ -475,7 +475,7 @@ Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVa
 		' Only word characters, spaces, brackets, commas and dots are allowed. "[RigName] DESC,
 		' CreatedDate" passes, while anything containing ";", quotes or "-" is rejected before it
 		' reaches the SQL text.
-		If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+		If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		End If
 		Return strOrderBy

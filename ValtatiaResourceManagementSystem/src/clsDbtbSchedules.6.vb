@@ -454,7 +454,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
             ' A value like "[RigName] DESC, [CreatedDate]" is accepted, while quotes, semicolons,
             ' parentheses and "--" are refused before any text reaches the statement. Nothing is
             ' tested as an empty string, and an empty value also matches.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then _
+            If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then _
                     Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             Dim strSQL As String = "SELECT " & _
@@ -585,7 +585,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
 
             ' Same whitelist as the unfiltered sort. It must stay before the clause is appended,
             ' because the order text is joined into the statement as it stands.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then _
+            If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then _
                     Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             ' ORDER BY has to follow the WHERE clause, so this append stays after the filter is
@@ -723,7 +723,7 @@ Partial Friend NotInheritable Class clsDbtbSchedules
 
             ' Same whitelist check. A refused value throws before the command is built, so the
             ' server is never contacted, and the catch below wraps the error.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then _
+            If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then _
                     Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             ' ORDER BY has to follow the WHERE clause, so this append stays after the filter is

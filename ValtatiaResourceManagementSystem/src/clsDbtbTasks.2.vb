@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbtbTasks
         Dim dttbTasks As clsDttbTasks
         Try
             ' Only column names, brackets, commas, dots and sort keywords are allowed in the sort expression.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             ' strOrderBy goes into the SQL text because ORDER BY cannot take parameters, hence the
