@@ -37,6 +37,8 @@ Public Class frmJobStageAddEdit
             btnDelete.Enabled = m_blnIsEdit
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error")
+            ' A stage that failed to load is not saved over with the unfilled fields.
+            If m_dr IsNot Nothing Then btnSave.Enabled = False
         End Try
 
 
@@ -87,6 +89,7 @@ Public Class frmJobStageAddEdit
             LoadData()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error")
+            If m_dr IsNot Nothing Then btnSave.Enabled = False
         End Try
 
     End Sub
