@@ -12,9 +12,11 @@ Public Class MethodsTests
 
     <Fact>
     Public Sub IsoWeekFollowsThursdayRule()
-        ' 2026-12-31 is a Thursday of ISO week 53; 2024-12-30, a Monday, is in week 1 of 2025.
+        ' 2026-12-31 is a Thursday of ISO week 53; 2024-12-30, a Monday, is in week 1 of 2025; 2021-01-01,
+        ' a Friday, is in week 53 of 2020.
         Assert.Equal(53, clsMethods.GetISOWeekOfYear(#12/31/2026#))
         Assert.Equal(1, clsMethods.GetISOWeekOfYear(#12/30/2024#))
+        Assert.Equal(53, clsMethods.GetISOWeekOfYear(#1/1/2021#))
     End Sub
 
     <Fact>
@@ -31,6 +33,10 @@ Public Class MethodsTests
         objSettings.ConnectionString = "Data Source=127.0.0.1,1433;Initial Catalog=Test"
         objSettings.SaveSettings(strPath)
         Assert.Equal(objSettings.ConnectionString, clsSettings.LoadSettings(strPath).ConnectionString)
+        ' A missing file's defaults are written to the path asked for.
+        Dim strMissingPath As String = IO.Path.Combine(IO.Path.GetDirectoryName(strPath), "missing.xml")
+        clsSettings.LoadSettings(strMissingPath)
+        Assert.True(IO.File.Exists(strMissingPath))
     End Sub
 
 End Class

@@ -148,4 +148,26 @@ Public Class StartTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub UpgradeAltersAnExistingColumnToItsNewDefinition()
+        ' The new table's decimal default is written under a culture with a decimal comma; the second
+        ' version asks for its NOT NULL NVARCHAR(MAX) column to be nullable.
+        Dim ciCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Using srvFresh As New FreshServer()
+                DoUpgradeDatabase(srvFresh.ConnectionString, New UpgradeDatabase(g_udUpgrades.SelectVersionSql, g_udUpgrades.UpdateVersionSql,
+                    g_udUpgrades.InsertVersionSql, g_udUpgrades.Versions(0),
+                    New UpgradeVersion("2.0.0.0", New UpgradeTable("tbNotes", New UpgradeField("NoteID", SqlDbType.Int, "", -1, True),
+                        New UpgradeField("Note", SqlDbType.NVarChar, "MAX"), New UpgradeField("Rate", SqlDbType.Decimal, "18", 2, False, False, 1.5D))),
+                    New UpgradeVersion("2.0.0.1", New UpgradeTable("tbNotes", New UpgradeField("Note", SqlDbType.NVarChar, "MAX", -1, False, True)))))
+
+                Assert.Equal("2.0.0.1", Scalar(srvFresh.ConnectionString, "SELECT [Value] FROM [tbDBVersion] WHERE [Property] = 'DatabaseVersion'"))
+                Assert.Equal("YES", Scalar(srvFresh.ConnectionString, "SELECT [IS_NULLABLE] FROM INFORMATION_SCHEMA.COLUMNS WHERE [TABLE_NAME] = 'tbNotes' AND [COLUMN_NAME] = 'Note'"))
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = ciCulture
+        End Try
+    End Sub
+
 End Class
