@@ -211,16 +211,16 @@ Public Class frmJobsView1
                             If cell.Value = Nothing Then
                                 cell.ApplyFormula("=" & nManpower.ToString() & "*" & nProbability.ToString() & "*0.01")
                             Else
-                                Dim nCurrHeadCount As Double = CDbl(cell.Value)
-                                cell.ApplyFormula("=" & nCurrHeadCount.ToString(System.Globalization.CultureInfo.InvariantCulture) & "+(" & nManpower.ToString() & "*" & nProbability.ToString() & "*0.01)")
+                                Dim dblCurrHeadCount As Double = CDbl(cell.Value)
+                                cell.ApplyFormula("=" & dblCurrHeadCount.ToString(System.Globalization.CultureInfo.InvariantCulture) & "+(" & nManpower.ToString() & "*" & nProbability.ToString() & "*0.01)")
                             End If
                             cell.CellFormat.Fill = Infragistics.Documents.Excel.CellFill.CreatePatternFill(workbookFill.BackgroundColorInfo, Drawing.Color.Gray, Infragistics.Documents.Excel.FillPatternStyle.ThinDiagonalStripe)
                         Else
                             If cell.Value = Nothing Then
                                 cell.Value = nManpower
                             Else
-                                Dim nCurrHeadCount As Double = CDbl(cell.Value)
-                                cell.ApplyFormula("=" & nCurrHeadCount.ToString(System.Globalization.CultureInfo.InvariantCulture) & "+" & nManpower.ToString())
+                                Dim dblCurrHeadCount As Double = CDbl(cell.Value)
+                                cell.ApplyFormula("=" & dblCurrHeadCount.ToString(System.Globalization.CultureInfo.InvariantCulture) & "+" & nManpower.ToString())
                             End If
                             ' A confirmed stage turns its day cells light blue. A second
                             ' confirmed stage on the same rig and day finds light blue already
