@@ -191,26 +191,11 @@ Public Module mdlUpgrade
     End Sub
 
     Private Sub AlterTableField(ByVal scConnection As SqlConnection, ByVal strTable As String, ByVal ufField As UpgradeField)
-        Dim strCommandText As String = "ALTER TABLE [" & strTable & "] ALTER COLUMN " & GetAlterColumnDefinition(ufField)
+        Dim strCommandText As String = "ALTER TABLE [" & strTable & "] ALTER COLUMN " & ufField.GetAlterColumnDefinition
         Using scCommand As New SqlCommand(strCommandText, scConnection)
             scCommand.ExecuteNonQuery()
         End Using
     End Sub
-
-    Private Function GetAlterColumnDefinition(ByVal ufField As UpgradeField) As String
-        ' ALTER COLUMN accepts only name, type and nullability.
-        GetAlterColumnDefinition = "[" & ufField.FieldName & "] " & ufField.FieldType.ToString.ToUpper
-        If ufField.PrecisionSpecified And ufField.ScaleSpecified Then
-            GetAlterColumnDefinition &= "(" & ufField.Precision & "," & ufField.Scale & ")"
-        ElseIf ufField.PrecisionSpecified Then
-            GetAlterColumnDefinition &= "(" & ufField.Precision & ")"
-        End If
-        If Not ufField.DefaultValue Is Nothing AndAlso Not ufField.IsNullable Then
-            GetAlterColumnDefinition &= " NOT NULL"
-        Else
-            GetAlterColumnDefinition &= " NULL"
-        End If
-    End Function
 
     Private Sub AlterTableValue(ByVal scConnection As SqlConnection, ByVal strTable As String, ByVal urRecord As UpgradeRecord)
         Dim iRet As Integer
@@ -432,25 +417,32 @@ Public Class UpgradeField
         End If
     End Function
 
-    Friend Function GetAlterTableColumnDefinition() As String
-        GetAlterTableColumnDefinition = "[" & Me.FieldName & "] " & Me.FieldType.ToString.ToUpper
+    ''' <summary>
+    ''' Name, type and nullability only, which is all ALTER COLUMN accepts.
+    ''' </summary>
+    Friend Function GetAlterColumnDefinition() As String
+        GetAlterColumnDefinition = "[" & Me.FieldName & "] " & Me.FieldType.ToString.ToUpper
         If Me.PrecisionSpecified And Me.ScaleSpecified Then
-            GetAlterTableColumnDefinition &= "(" & Me.Precision & "," & Me.Scale & ")"
+            GetAlterColumnDefinition &= "(" & Me.Precision & "," & Me.Scale & ")"
         ElseIf Me.PrecisionSpecified And Not Me.ScaleSpecified Then
-            GetAlterTableColumnDefinition &= "(" & Me.Precision & ")"
+            GetAlterColumnDefinition &= "(" & Me.Precision & ")"
         End If
         ' Without a DefaultValue the column is written as NULL, whatever IsNullable says. SQL
         ' Server refuses to add a NOT NULL column without a default to a table that already has
         ' rows.
         If Not Me.DefaultValue Is Nothing Then
             If Me.IsNullable Then
-                GetAlterTableColumnDefinition &= " NULL"
+                GetAlterColumnDefinition &= " NULL"
             Else
-                GetAlterTableColumnDefinition &= " NOT NULL"
+                GetAlterColumnDefinition &= " NOT NULL"
             End If
         Else
-            GetAlterTableColumnDefinition &= " NULL"
+            GetAlterColumnDefinition &= " NULL"
         End If
+    End Function
+
+    Friend Function GetAlterTableColumnDefinition() As String
+        GetAlterTableColumnDefinition = GetAlterColumnDefinition()
         If Not Me.DefaultValue Is Nothing Then
             If Me.DefaultValue Is Nothing OrElse TypeOf Me.DefaultValue Is DBNull Then
                 GetAlterTableColumnDefinition &= " DEFAULT NULL"
