@@ -509,8 +509,9 @@ Public Class UpgradeField
                 End If
             Case SqlDbType.Time, SqlDbType.DateTime2, SqlDbType.DateTimeOffset
                 ' For these types Precision holds the fractional-second digits, which are compared
-                ' with the column's scale, e.g. DATETIME2(7) gives 7.
-                If CDbl(Me.Precision) <> CInt(drColDef.Item("scale")) Then Return False
+                ' with the column's scale, e.g. DATETIME2(7) gives 7. A field without a precision is
+                ' created with SQL Server's default of 7.
+                If CDbl(If(Me.PrecisionSpecified, Me.Precision, "7")) <> CInt(drColDef.Item("scale")) Then Return False
             Case SqlDbType.Decimal
                 If CDbl(Me.Precision) <> CInt(drColDef.Item("precision")) Or Me.Scale <> CInt(drColDef.Item("scale")) Then Return False
         End Select
