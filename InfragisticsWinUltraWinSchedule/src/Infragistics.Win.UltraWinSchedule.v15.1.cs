@@ -1258,11 +1258,11 @@ namespace Infragistics.Win.UltraWinSchedule
 
 			public override int Add(object value)
 			{
-				this.flatList = null;
+				// The returned index is the task's position in the flat list, taken before the insert
+				// appends it after every task and its children.
+				int childIndex = this.FlatList.Count;
 
-				// The returned index is the task's position among root tasks, taken before the
-				// insert appends at the end.
-				int childIndex = this.tasks.Count;
+				this.flatList = null;
 
 				// Index -1 appends. A value that is not a Task reaches InsertHelper as null.
 				this.tasks.InsertHelper(-1, value as Task, TasksCollection.Notification.All, false);
@@ -1291,10 +1291,35 @@ namespace Infragistics.Win.UltraWinSchedule
 
 			public override void RemoveAt(int index)
 			{
+				// The index is into the flat list, so the task is removed from the collection that
+				// holds it, which is the root collection or a summary task's Tasks.
+				Task task = this.FlatList[index];
+
 				// The cache is dropped before removal so the next read reflects the change.
 				this.flatList = null;
 
-				this.tasks.RemoveHelper(index, TasksCollection.Notification.All, false, false);
+				RemoveFromHierarchy(this.tasks, task);
+			}
+
+			/// <summary>
+			/// Walks the hierarchy as PopulateFlatList does and removes the task from the collection
+			/// that holds it. Returns false when the task is not under these tasks.
+			/// </summary>
+			private static bool RemoveFromHierarchy(TasksCollection tasks, Task task)
+			{
+				for (int i = 0, count = tasks.Count; i < count; i++)
+				{
+					if (tasks[i] == task)
+					{
+						tasks.RemoveHelper(i, TasksCollection.Notification.All, false, false);
+						return true;
+					}
+
+					if (tasks[i].IsSummary && RemoveFromHierarchy(tasks[i].Tasks, task))
+						return true;
+				}
+
+				return false;
 			}
 
 			#endregion //RemoveAt		
