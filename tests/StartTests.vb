@@ -172,14 +172,14 @@ Public Class StartTests
 
     <Fact>
     Public Sub UpgradeTakesADateTime2FieldWithoutPrecisionAsTheDefaultScale()
-        ' The stand-in server has no datetime2 columns, so the catalog row is built as GetTableDescription reads it.
+        ' The stand-in server has no datetime2 columns, so the catalog row holds only what CompareColumn reads of it.
         Dim dtDesc As New Data.DataTable()
-        For Each strColumn As String In {"datatype", "size", "precision", "scale", "is_nullable", "is_identity", "is_primary_key"}
+        For Each strColumn As String In {"datatype", "scale", "is_nullable", "is_identity", "is_primary_key"}
             dtDesc.Columns.Add(strColumn)
         Next
         Dim ufStamp As New UpgradeField("Stamp", SqlDbType.DateTime2)
-        Assert.True(ufStamp.CompareColumn(dtDesc.Rows.Add("datetime2", 8, 27, 7, False, False, False)))
-        Assert.False(ufStamp.CompareColumn(dtDesc.Rows.Add("datetime2", 7, 23, 3, False, False, False)))
+        Assert.True(ufStamp.CompareColumn(dtDesc.Rows.Add("datetime2", 7, False, False, False)))
+        Assert.False(ufStamp.CompareColumn(dtDesc.Rows.Add("datetime2", 3, False, False, False)))
     End Sub
 
 End Class
