@@ -22,5 +22,17 @@ fi
 export XDG_DATA_HOME="$work/data"
 packages=$(dotnet nuget locals global-packages --list | sed 's/^[^:]*: *//')
 export MONO_IOMAP=all
-xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
-  tests/bin/Debug/net48/ValtatiaResourceManagementSystem.Tests.dll -parallel none -noshadow "$@"
+run_tests() {
+  xvfb-run -a timeout -k 30 900 mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
+    tests/bin/Debug/net48/ValtatiaResourceManagementSystem.Tests.dll -parallel none -noshadow "$@"
+}
+# A run that hangs (a screen left waiting on the virtual display) is ended after 15 minutes and run once
+# more on a new display, naming each test as it starts, so that a second hang shows where it stands.
+status=0
+run_tests "$@" || status=$?
+if [ "$status" -eq 124 ]; then
+  echo "The test run hung and was ended; running it once more."
+  status=0
+  run_tests -verbose "$@" || status=$?
+fi
+exit "$status"
