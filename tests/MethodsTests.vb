@@ -37,6 +37,7 @@ Public Class MethodsTests
         Dim strMissingPath As String = IO.Path.Combine(IO.Path.GetDirectoryName(strPath), "missing.xml")
         clsSettings.LoadSettings(strMissingPath)
         Assert.True(IO.File.Exists(strMissingPath))
+        IO.Directory.Delete(IO.Path.GetDirectoryName(strPath), True)
     End Sub
 
 End Class
