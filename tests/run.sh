@@ -22,6 +22,10 @@ fi
 export XDG_DATA_HOME="$work/data"
 packages=$(dotnet nuget locals global-packages --list | sed 's/^[^:]*: *//')
 export MONO_IOMAP=all
+# Mono keeps the file dialogs' last folder under the home folder, and a save dialog that starts in a
+# folder since removed does not close on Save; each run has a home folder of its own.
+export HOME="$work/home"
+mkdir "$HOME"
 run_tests() {
   xvfb-run -a timeout -k 30 900 mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
     tests/bin/Debug/net48/ValtatiaResourceManagementSystem.Tests.dll -parallel none -noshadow "$@"
