@@ -26,17 +26,5 @@ export MONO_IOMAP=all
 # folder since removed does not close on Save; each run has a home folder of its own.
 export HOME="$work/home"
 mkdir "$HOME"
-run_tests() {
-  xvfb-run -a timeout -k 30 900 mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
-    tests/bin/Debug/net48/ValtatiaResourceManagementSystem.Tests.dll -parallel none -noshadow "$@"
-}
-# A run that hangs (a screen left waiting on the virtual display) is ended after 15 minutes and run once
-# more on a new display, naming each test as it starts, so that a second hang shows where it stands.
-status=0
-run_tests "$@" || status=$?
-if [ "$status" -eq 124 ]; then
-  echo "The test run hung and was ended; running it once more."
-  status=0
-  run_tests -verbose "$@" || status=$?
-fi
-exit "$status"
+xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
+  tests/bin/Debug/net48/ValtatiaResourceManagementSystem.Tests.dll -parallel none -noshadow "$@"
